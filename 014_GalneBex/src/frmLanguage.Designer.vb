@@ -27,7 +27,7 @@ Partial Class frmLanguage
         '
         'CtrlLanguage1
         '
-        Me.CtrlLanguage1.DialogStyle = CtrlLanguage.DialogStyle.Normal
+        Me.CtrlLanguage1.DialogStyle = 0
         Me.CtrlLanguage1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.CtrlLanguage1.LabelFont = New System.Drawing.Font("Arial", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.CtrlLanguage1.LanguageList = Nothing
