@@ -69,7 +69,7 @@ Partial Public Class Multipage_Viewer
                 End If
                 pdfEnc.Metadata = New Pdf.PdfMetadata("sceye PDF-File", "Telratro Software AG", "document", "", "", "sceye 5.5", DateTime.Now, DateTime.Now)
                 pdfEnc.SizeMode = Pdf.PdfPageSizeMode.FitToPage
-                pdfEnc.PageSize = New Size(595, 822)	' a4 
+                pdfEnc.PageSize = New Size(595, 842)	' a4 
 
                 pdfEnc.Save(strmPdf, pdfImages, AddressOf PDFProgressEvent)
 
@@ -343,8 +343,8 @@ Partial Public Class Multipage_Viewer
         For Each strToken In strDictionary.Keys
             ' Existing tokens are kept, so the first text given for a token wins unless
             ' bClearDictionary is set.
-            If m_strDictLanguage.ContainsKey(strToken) = False Then
-                m_strDictLanguage.Add(strToken, strDictionary(strToken))
+            If m_strDictLanguage.ContainsKey(strToken.ToUpper) = False Then
+                m_strDictLanguage.Add(strToken.ToUpper, strDictionary(strToken))
             End If
         Next
 
@@ -760,8 +760,7 @@ Partial Public Class Multipage_Viewer
 #Region " translation "
 
     Private Function GetLanguage(strKey As String, Optional strDefaultText As String = "") As String
-        ' Lookups use the upper-cased key, so a token is found only if it is stored in that
-        ' form or if the dictionary compares without regard to case.
+        ' SetLanguage stores the keys upper-cased, so the lookup ignores case.
         If m_strDictLanguage.ContainsKey(strKey.ToUpper) = True Then
             Return m_strDictLanguage(strKey.ToUpper)
         Else

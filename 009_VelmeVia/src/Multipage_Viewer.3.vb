@@ -22,7 +22,7 @@ Partial Class Multipage_Viewer
 
         ' Page indices are shifted by PageOffset to skip the leading dummy items. The result is
         ' the Tag, which holds the full image path.
-        If iIndex >= 0 And iIndex <= DC_GetPageCount() Then
+        If iIndex >= 0 And iIndex < DC_GetPageCount() Then
             strRet = MyRadCarousel.Items(PageOffset + iIndex).Tag
         End If
 
@@ -30,7 +30,7 @@ Partial Class Multipage_Viewer
     End Function
 
     Public Sub DC_SelectItem(ByVal Index As Integer)
-        If Index >= 0 And Index <= DC_GetPageCount() Then
+        If Index >= 0 And Index < DC_GetPageCount() Then
             CarouselSetIndex(False, Index)
         End If
     End Sub
@@ -548,7 +548,6 @@ Partial Class Multipage_Viewer
             Dim Handle As IntPtr
 
             aPt = e.Location
-            ClientToScreen(Handle, aPt)
             RadContextMenu.Show(MyRadCarousel, aPt)
         End If
     End Sub

@@ -451,7 +451,6 @@ Partial Public Class Multipage_Viewer
         ElseIf e.Button = MouseButtons.Right Then
 
             m_RightClickPoint = e.Location
-            ClientToScreen(IntPtr.Zero, m_RightClickPoint)
             RadContextMenu.Show(WorkspaceViewer1, m_RightClickPoint)
 
         End If

@@ -31,6 +31,10 @@ Partial Public Class Multipage_Viewer
         ''' on 7 may return either name.
         ''' </summary>
         quality_normal = 7
+        ''' <summary>
+        ''' Original keeps the JPEG quality of the export at 85 instead of a compression level.
+        ''' </summary>
+        Original = 0
     End Enum
 
     Public Enum KeyCommand
@@ -45,6 +49,17 @@ Partial Public Class Multipage_Viewer
         key_ViewerRotateRight = 8
         key_CarouselPos1 = 9
         key_CarouselEnd = 10
+    End Enum
+
+    ''' <summary>
+    ''' Message ids raised through Messages; errors use 0, as the plain RaiseEvent Messages(0, ...) do.
+    ''' </summary>
+    Public Enum LogMessageType
+        ErrorMessage = 0
+    End Enum
+
+    Public Enum ViewerMessages
+        [ERROR] = 0
     End Enum
     Public Delegate Sub GetCurrentWindowPositionEventHandler(ByRef x As Integer, ByRef y As Integer)
     Public Delegate Sub MessagesEventHandler(iMsgID As Integer, strMsg As String)
@@ -521,6 +536,17 @@ Partial Public Class Multipage_Viewer
         MyRadCarousel.Refresh()
         MyRadCarousel.Invalidate()
 
+    End Sub
+    Private Sub UseBigThumbs(bEnabled As Boolean)
+        ' Only the size is set here; the caller rebuilds the thumbnails with DC_RefreshCarousel.
+        If bEnabled Then
+            m_ThumbSize = New System.Drawing.Size(300, 300)
+            RaiseEvent WriteRegistry(strRegistryFolderName, "ShowBigThumbs", "1")
+        Else
+            m_ThumbSize = New System.Drawing.Size(200, 200)
+            RaiseEvent WriteRegistry(strRegistryFolderName, "ShowBigThumbs", "0")
+        End If
+        ShowBigThumbsToolStripMenuItem.Checked = bEnabled
     End Sub
 
     Private Sub ShowBackgroundImageToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles ShowBackgroundImageToolStripMenuItem.Click

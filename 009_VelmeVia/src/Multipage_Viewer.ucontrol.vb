@@ -335,7 +335,7 @@ Partial Public Class Multipage_Viewer
                 sizeResampleSize = Nothing
             End Using
 
-            If e.ImageIndex = MyRadCarousel.Items.Count Then
+            If e.ImageIndex >= DC_GetPageCount() - 1 Then
                 e.HasMorePages = False
             Else
                 e.HasMorePages = True

@@ -269,6 +269,10 @@ Public Class VelmeVia
         RaiseEvent ScanRequest()
     End Sub
 
+    Private Sub Multipage_Viewer1_Messages(iMsgID As Integer, strMsg As String) Handles Multipage_Viewer1.Messages
+        RaiseEvent Messages(iMsgID, strMsg)
+    End Sub
+
 
 #End Region
 
