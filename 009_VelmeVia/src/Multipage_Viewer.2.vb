@@ -729,9 +729,9 @@ Partial Public Class Multipage_Viewer
         Dim thumbWidth As Integer
         Dim t As Integer = 100
 
-        ' A Bitmap built from a file keeps that file locked until it is disposed, which
-        ' happens below.
-        ticketImage = New Bitmap(FilenamePath)
+        ' The file is read through a stream, so the path is resolved like every other file access
+        ' of the viewer (also where System.Drawing opens files natively, as under Mono).
+        ticketImage = Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(FilenamePath)))
 
         bigDimension = ticketImage.Size.Height
         If ticketImage.Size.Width > bigDimension Then

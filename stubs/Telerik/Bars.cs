@@ -56,7 +56,7 @@ namespace Telerik.WinControls.UI
 
         public RadProgressBar()
         {
-            SetStyle(ControlStyles.OptimizedDoubleBuffer | ControlStyles.UserPaint | ControlStyles.ResizeRedraw, true);
+            SetStyle(ControlStyles.OptimizedDoubleBuffer | ControlStyles.UserPaint | ControlStyles.ResizeRedraw | ControlStyles.SupportsTransparentBackColor, true);
         }
 
         public int Minimum { get; set; }
@@ -83,7 +83,7 @@ namespace Telerik.WinControls.UI
 
         public RadWaitingBar()
         {
-            SetStyle(ControlStyles.OptimizedDoubleBuffer | ControlStyles.UserPaint | ControlStyles.ResizeRedraw, true);
+            SetStyle(ControlStyles.OptimizedDoubleBuffer | ControlStyles.UserPaint | ControlStyles.ResizeRedraw | ControlStyles.SupportsTransparentBackColor, true);
             timer.Tick += (s, e) => { offset = (offset + 8) % Math.Max(1, Width); Invalidate(); };
         }
 

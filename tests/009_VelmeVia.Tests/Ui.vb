@@ -1,0 +1,116 @@
+Imports System.Collections.Concurrent
+Imports System.IO
+Imports System.Reflection
+Imports System.Threading
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Runs each test on one UI thread, with VelmeVia docked on a shown form, and acts for the user:
+''' presses menu items and answers the dialogs the viewer opens.
+''' </summary>
+Friend Module Ui
+    Private ReadOnly Work As New BlockingCollection(Of Action)
+    Private UiThread As Thread
+
+    ''' <summary>Runs the body with a fresh viewer on a shown form; rethrows what it throws.</summary>
+    Sub WithViewer(body As Action(Of VelmeVia.VelmeVia))
+        Dim failure As Exception = Nothing
+        Dim done As New ManualResetEventSlim()
+        If UiThread Is Nothing Then
+            UiThread = New Thread(Sub()
+                                      For Each a In Work.GetConsumingEnumerable()
+                                          a()
+                                      Next
+                                  End Sub) With {.IsBackground = True}
+            UiThread.SetApartmentState(ApartmentState.STA)
+            UiThread.Start()
+        End If
+        Work.Add(Sub()
+                     Try
+                         Using f As New Form With {.Size = New Size(900, 700), .Text = "VelmeVia"}
+                             Dim v As New VelmeVia.VelmeVia With {.Dock = DockStyle.Fill}
+                             f.Controls.Add(v)
+                             f.Show()
+                             Pump(200)
+                             body(v)
+                         End Using
+                     Catch ex As Exception
+                         failure = ex
+                     End Try
+                     done.Set()
+                 End Sub)
+        done.Wait()
+        If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+    End Sub
+
+    Sub Pump(ms As Integer)
+        Dim until = DateTime.Now.AddMilliseconds(ms)
+        Do
+            Application.DoEvents()
+            Thread.Sleep(10)
+        Loop While DateTime.Now < until
+    End Sub
+
+    Function WaitFor(condition As Func(Of Boolean), Optional ms As Integer = 10000) As Boolean
+        Dim until = DateTime.Now.AddMilliseconds(ms)
+        Do
+            If condition() Then Return True
+            Application.DoEvents()
+            Thread.Sleep(10)
+        Loop While DateTime.Now < until
+        Return condition()
+    End Function
+
+    ''' <summary>The viewer inside VelmeVia.</summary>
+    Function Mpv(v As VelmeVia.VelmeVia) As VelmeVia.Multipage_Viewer
+        Return DirectCast(v.Controls(0), VelmeVia.Multipage_Viewer)
+    End Function
+
+    ''' <summary>A control, menu item or timer of the viewer, by its designer name.</summary>
+    Function Part(Of T)(v As VelmeVia.VelmeVia, name As String) As T
+        Dim fld = GetType(VelmeVia.Multipage_Viewer).GetField("_" & name, BindingFlags.Instance Or BindingFlags.NonPublic)
+        Return DirectCast(fld.GetValue(Mpv(v)), T)
+    End Function
+
+    ''' <summary>Once a form with the title appears (a modal dialog), acts on it as the user would.</summary>
+    Sub Answer(title As String, act As Action(Of Form))
+        Dim t As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms
+                                   If f.Text = title AndAlso f.Visible Then
+                                       t.Stop()
+                                       act(f)
+                                       t.Dispose()
+                                       Exit For
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+    End Sub
+
+    Function Find(Of T As Control)(parent As Control, predicate As Func(Of T, Boolean)) As T
+        For Each c As Control In parent.Controls
+            If TypeOf c Is T AndAlso predicate(DirectCast(c, T)) Then Return DirectCast(c, T)
+            Dim inner = Find(c, predicate)
+            If inner IsNot Nothing Then Return inner
+        Next
+        Return Nothing
+    End Function
+
+    Function TempDir() As String
+        Dim d = Path.Combine(Path.GetTempPath(), "velmevia_test_" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(d)
+        Return d
+    End Function
+
+    ''' <summary>Runs a command line tool and returns what it printed.</summary>
+    Function Tool(file As String, args As String) As String
+        Dim psi As New ProcessStartInfo(file, args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
+        Using p = Process.Start(psi)
+            Dim text = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            Return text
+        End Using
+    End Function
+End Module
