@@ -3,7 +3,10 @@
 using System;
 using System.Drawing;
 using System.Drawing.Drawing2D;
+using System.Drawing.Imaging;
+using System.Runtime.InteropServices;
 using SDInterpolation = System.Drawing.Drawing2D.InterpolationMode;
+using SDPixelFormat = System.Drawing.Imaging.PixelFormat;
 
 namespace Atalasoft.Imaging.ImageProcessing
 {
@@ -123,14 +126,7 @@ namespace Atalasoft.Imaging.ImageProcessing.Transforms
         protected override AtalaImage Run(AtalaImage image)
         {
             double a = ((angle % 360) + 360) % 360;
-            if (a % 90 == 0)
-            {
-                var copy = image.Clone();
-                copy.Bitmap.RotateFlip(a == 90 ? RotateFlipType.Rotate90FlipNone : a == 180 ? RotateFlipType.Rotate180FlipNone
-                    : a == 270 ? RotateFlipType.Rotate270FlipNone : RotateFlipType.RotateNoneFlipNone);
-                if (a == 90 || a == 270) copy.Resolution = new Dpi(image.Resolution.Y, image.Resolution.X);
-                return copy;
-            }
+            if (a % 90 == 0) return Quarter(image, (int)(a / 90));
             double rad = a * Math.PI / 180, cos = Math.Abs(Math.Cos(rad)), sin = Math.Abs(Math.Sin(rad));
             int w = (int)Math.Ceiling(image.Width * cos + image.Height * sin);
             int h = (int)Math.Ceiling(image.Width * sin + image.Height * cos);
@@ -145,6 +141,34 @@ namespace Atalasoft.Imaging.ImageProcessing.Transforms
                     g.DrawImage(image.Bitmap, new Rectangle(-image.Width / 2, -image.Height / 2, image.Width, image.Height));
                 }
                 return new AtalaImage(target, image.PixelFormat, image.Resolution);
+            }
+        }
+
+        /// <summary>Turns by quarter turns pixel for pixel (System.Drawing's RotateFlip fails here on 24-bit images).</summary>
+        private static AtalaImage Quarter(AtalaImage image, int turns)
+        {
+            int w = image.Width, h = image.Height;
+            bool swap = turns % 2 == 1;
+            var src = image.Bitmap.LockBits(new Rectangle(0, 0, w, h), ImageLockMode.ReadOnly, SDPixelFormat.Format24bppRgb);
+            var from = new byte[src.Stride * h];
+            Marshal.Copy(src.Scan0, from, 0, from.Length);
+            int srcStride = src.Stride;
+            image.Bitmap.UnlockBits(src);
+            using (var target = new Bitmap(swap ? h : w, swap ? w : h, SDPixelFormat.Format24bppRgb))
+            {
+                var dst = target.LockBits(new Rectangle(Point.Empty, target.Size), ImageLockMode.WriteOnly, SDPixelFormat.Format24bppRgb);
+                var to = new byte[dst.Stride * target.Height];
+                for (int y = 0; y < h; y++)
+                    for (int x = 0; x < w; x++)
+                    {
+                        int tx = turns == 1 ? h - 1 - y : turns == 2 ? w - 1 - x : turns == 3 ? y : x;
+                        int ty = turns == 1 ? x : turns == 2 ? h - 1 - y : turns == 3 ? w - 1 - x : y;
+                        Array.Copy(from, y * srcStride + 3 * x, to, ty * dst.Stride + 3 * tx, 3);
+                    }
+                Marshal.Copy(to, 0, dst.Scan0, to.Length);
+                target.UnlockBits(dst);
+                var dpi = swap ? new Dpi(image.Resolution.Y, image.Resolution.X) : image.Resolution;
+                return new AtalaImage(target, image.PixelFormat, dpi);
             }
         }
     }

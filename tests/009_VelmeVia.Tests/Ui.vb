@@ -14,7 +14,7 @@ Friend Module Ui
     Private UiThread As Thread
 
     ''' <summary>Runs the body with a fresh viewer on a shown form; rethrows what it throws.</summary>
-    Sub WithViewer(body As Action(Of VelmeVia.VelmeVia))
+    Sub WithViewer(body As Action(Of VelmeVia.VelmeVia), Optional setup As Action(Of VelmeVia.VelmeVia) = Nothing)
         Dim failure As Exception = Nothing
         Dim done As New ManualResetEventSlim()
         If UiThread Is Nothing Then
@@ -31,6 +31,7 @@ Friend Module Ui
                          Using f As New Form With {.Size = New Size(900, 700), .Text = "VelmeVia"}
                              Dim v As New VelmeVia.VelmeVia With {.Dock = DockStyle.Fill}
                              f.Controls.Add(v)
+                             If setup IsNot Nothing Then setup(v)
                              f.Show()
                              Pump(200)
                              body(v)
@@ -88,6 +89,29 @@ Friend Module Ui
                            End Sub
         t.Start()
     End Sub
+
+    ''' <summary>Loads a new document of the pages 1..count and returns its file name.</summary>
+    Function Load(v As VelmeVia.VelmeVia, count As Integer, Optional text As String = "") As String
+        Dim file = MakeTiff(Path.Combine(TempDir(), "doc.tif"), count, text)
+        Assert.True(v.LoadFile(file))
+        Pump(100)
+        Return file
+    End Function
+
+    ''' <summary>Opens the current page in the image viewer (zoom in) and returns the viewer.</summary>
+    Function OpenViewer(v As VelmeVia.VelmeVia) As Atalasoft.Imaging.WinControls.WorkspaceViewer
+        Dim wv = Part(Of Atalasoft.Imaging.WinControls.WorkspaceViewer)(v, "WorkspaceViewer1")
+        v.SendKeyCommand(VelmeVia.VelmeVia.KeyCommand.key_ViewerZoomIn)
+        Assert.True(WaitFor(Function() wv.Visible AndAlso wv.Image IsNot Nothing))
+        Return wv
+    End Function
+
+    ''' <summary>The size of page index of the document, read from its page file.</summary>
+    Function PageSize(v As VelmeVia.VelmeVia, index As Integer) As Size
+        Using img As New Atalasoft.Imaging.AtalaImage(Mpv(v).DC_GetPageFilename(index))
+            Return img.Size
+        End Using
+    End Function
 
     Function Find(Of T As Control)(parent As Control, predicate As Func(Of T, Boolean)) As T
         For Each c As Control In parent.Controls
