@@ -453,6 +453,8 @@ Partial Public Class Multipage_Viewer
 
         Dim strReturn As String
         strReturn = ""
+        ' Paths with "/" (as Mono's dialogs give them) are read as "\" paths.
+        strFullName = strFullName.Replace("/", "\")
 
         If strFullName.Contains("\") Then
             Dim ipos As Integer
@@ -476,6 +478,7 @@ Partial Public Class Multipage_Viewer
         Dim iPos As Integer
 
         iPos = -1
+        strFullName = strFullName.Replace("/", "\")
 
         ' if path contains no '\' then its not a path but rather a filename
         If Not strFullName.Contains("\") Then

@@ -311,9 +311,9 @@ Partial Public Class Multipage_Viewer
                 strFileNameBase = strFileNameBase.Substring(0, strFileNameBase.LastIndexOf("."))
                 Dim iPage As Integer = 1
                 Try
-                    ' Numbering follows the order of Directory.GetFiles and counts every .jpg in
-                    ' the folder, not only the pages just exported.
-                    For Each Filename As String In Directory.GetFiles(GetFolderNameFromFullName(strTiffFilename_Target), "*.jpg")
+                    ' Numbering follows the sorted names ("JPGFile [001].jpg", ...), so the pages
+                    ' keep their order on any file system; it counts every .jpg in the folder.
+                    For Each Filename As String In Directory.GetFiles(GetFolderNameFromFullName(strTiffFilename_Target), "*.jpg").OrderBy(Function(f) f, StringComparer.Ordinal)
                         Dim strSourceFile As String = Filename
                         Dim strTargetFilename As String = GetFolderNameFromFullName(strJPGFilename) & "\" & strFileNameBase
                         Try
