@@ -335,7 +335,7 @@ Partial Public Class Multipage_Viewer
                 sizeResampleSize = Nothing
             End Using
 
-            If e.ImageIndex = MyRadCarousel.Items.Count Then
+            If e.ImageIndex >= DC_GetPageCount() - 1 Then
                 e.HasMorePages = False
             Else
                 e.HasMorePages = True
@@ -453,6 +453,8 @@ Partial Public Class Multipage_Viewer
 
         Dim strReturn As String
         strReturn = ""
+        ' Paths with "/" (as Mono's dialogs give them) are read as "\" paths.
+        strFullName = strFullName.Replace("/", "\")
 
         If strFullName.Contains("\") Then
             Dim ipos As Integer
@@ -476,6 +478,7 @@ Partial Public Class Multipage_Viewer
         Dim iPos As Integer
 
         iPos = -1
+        strFullName = strFullName.Replace("/", "\")
 
         ' if path contains no '\' then its not a path but rather a filename
         If Not strFullName.Contains("\") Then
