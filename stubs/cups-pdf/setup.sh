@@ -9,10 +9,10 @@ mkdir -p "$out"
 chmod 1777 "$out"
 grep -q "^Out $out\$" "$conf" || sed -i "s|^#\?Out .*|Out $out|" "$conf"
 grep -q "^AnonDirName $out\$" "$conf" || sed -i "s|^#\?AnonDirName .*|AnonDirName $out|" "$conf"
-if ! lpstat -r >/dev/null 2>&1; then
+if ! lpstat -r 2>/dev/null | grep -q "is running"; then
     mkdir -p /run/cups
     setsid cupsd -f </dev/null >/dev/null 2>&1 &
-    for i in $(seq 100); do lpstat -r >/dev/null 2>&1 && break; sleep 0.1; done
+    for i in $(seq 100); do lpstat -r 2>/dev/null | grep -q "is running" && break; sleep 0.1; done
 fi
 lpstat -p PDF >/dev/null 2>&1 || lpadmin -p PDF -E -v cups-pdf:/ -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd
 lpadmin -d PDF
