@@ -50,6 +50,8 @@ Public Class frmDocuwareTransfer
         LoginForm.ShowDialog()
         sLogin = LoginForm.UsernameTextBox.Text
         sPassword = LoginForm.PasswordTextBox.Text
+        Me.Show()
+        Me.Refresh()
 
         ' Stored credentials are overwritten only by non-blank input, and before validation, so a
         ' blank entry keeps the remembered value.
@@ -71,8 +73,9 @@ Public Class frmDocuwareTransfer
         End If
 
 
-        Me.Show()
-        Me.Refresh()
+        ' Mono's HTTP client can deadlock a blocking call made under the UI thread's synchronization
+        ' context; the next control created installs it again.
+        System.Threading.SynchronizationContext.SetSynchronizationContext(Nothing)
         ' Hostname is joined directly to the service name, so the ini value must already end with
         ' the separator the address needs.
         serviceClient = New jalvinex.DWServiceClient("BasicHttpBinding_IDWService", Hostname + "DWService")
@@ -165,6 +168,7 @@ Public Class frmDocuwareTransfer
         ProgressBar1.Enabled = True
         ' The folder is read again here, so the count may differ from the one shown at load.
         MyFiles = My.Computer.FileSystem.GetFiles(ImgFolder)
+        MyFiles = New Global.System.Collections.ObjectModel.ReadOnlyCollection(Of String)(MyFiles.OrderBy(Function(f) f, StringComparer.OrdinalIgnoreCase).ToList())
 
         i = MyFiles.Count()
         ProgressBar1.Maximum = i
@@ -181,8 +185,8 @@ Public Class frmDocuwareTransfer
             ProgressBar1.Refresh()
             Fileinfo.Refresh()
             sPath = MyFiles(j)
-            ' j becomes the file's position inside the document, so pages follow the order
-            ' GetFiles returns.
+            ' j becomes the file's position inside the document, so pages follow the order of
+            ' their file names.
             fileSession = documentClient.UploadFile(documentSession, j, Path.GetExtension(sPath))
             UploadFile(fileSession, sPath)
         Next
