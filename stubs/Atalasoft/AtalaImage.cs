@@ -1,6 +1,9 @@
 // Stand-in for Atalasoft.Imaging.AtalaImage and its companions (Atalasoft DotImage SDK): an image
-// held as a 24-bit System.Drawing bitmap that remembers its own colour depth (1, 8 or 24 bits),
-// decoded from TIFF (through the TIFF container code), JPEG, PNG or BMP.
+// held as a 24-bit System.Drawing bitmap (32-bit with alpha for Pixel32bppBgra) that remembers its
+// own colour depth (1, 8, 24 or 32 bits), decoded from TIFF (through the TIFF container code), JPEG,
+// PNG or BMP. Canvas, AtalaPen and SolidFill draw on it (kept in this namespace: an
+// Atalasoft.Imaging.Drawing namespace would hide System.Drawing from code that imports
+// Atalasoft.Imaging and writes Drawing.Point).
 using System;
 using System.Collections;
 using System.Collections.Generic;
@@ -18,7 +21,8 @@ namespace Atalasoft.Imaging
     {
         Pixel1bppIndexed = 196865,
         Pixel8bppIndexed = 198659,
-        Pixel24bppBgr = 137224
+        Pixel24bppBgr = 137224,
+        Pixel32bppBgra = 2498570
     }
 
     public struct Dpi
@@ -56,17 +60,21 @@ namespace Atalasoft.Imaging
         public AtalaImage(Stream stream, int frame, ProgressEventHandler progress) : this(ReadAll(stream), frame) { }
 
         /// <summary>A new image of the size, black, at 96 dpi.</summary>
-        public AtalaImage(int width, int height, PixelFormat pixelFormat)
+        public AtalaImage(int width, int height, PixelFormat pixelFormat) : this(width, height, pixelFormat, Color.Black) { }
+
+        /// <summary>A new image of the size filled with the colour, at 96 dpi; only a 32-bit image keeps its alpha.</summary>
+        public AtalaImage(int width, int height, PixelFormat pixelFormat, Color fill)
         {
-            bitmap = new Bitmap(width, height, SD.PixelFormat.Format24bppRgb);
-            using (var g = Graphics.FromImage(bitmap)) g.Clear(Color.Black);
+            bitmap = new Bitmap(width, height, Storage(pixelFormat));
+            using (var g = Graphics.FromImage(bitmap)) g.Clear(pixelFormat == PixelFormat.Pixel32bppBgra ? fill : Color.FromArgb(255, fill));
             bitmap.SetResolution(96, 96);
             PixelFormat = pixelFormat;
+            Background = fill;
         }
 
         internal AtalaImage(Bitmap source, PixelFormat pixelFormat, Dpi resolution)
         {
-            bitmap = To24(source, resolution);
+            bitmap = Copy(source, resolution, pixelFormat);
             PixelFormat = pixelFormat;
         }
 
@@ -75,11 +83,14 @@ namespace Atalasoft.Imaging
             Dpi dpi;
             PixelFormat format;
             using (var decoded = Decode(data, frame, out format, out dpi))
-                bitmap = To24(decoded, dpi);
+                bitmap = Copy(decoded, dpi, PixelFormat.Pixel24bppBgr);
             PixelFormat = format;
         }
 
         public PixelFormat PixelFormat { get; private set; }
+
+        /// <summary>The colour the image was created with, if it was made blank; DropShadowCommand treats it as see-through.</summary>
+        internal Color? Background { get; set; }
         public int Width { get { return bitmap.Width; } }
         public int Height { get { return bitmap.Height; } }
         public Size Size { get { return bitmap.Size; } }
@@ -92,17 +103,41 @@ namespace Atalasoft.Imaging
 
         public int ColorDepth
         {
-            get { return PixelFormat == PixelFormat.Pixel1bppIndexed ? 1 : PixelFormat == PixelFormat.Pixel8bppIndexed ? 8 : 24; }
+            get
+            {
+                switch (PixelFormat)
+                {
+                    case PixelFormat.Pixel1bppIndexed: return 1;
+                    case PixelFormat.Pixel8bppIndexed: return 8;
+                    case PixelFormat.Pixel32bppBgra: return 32;
+                    default: return 24;
+                }
+            }
         }
 
-        /// <summary>The 24-bit pixels this image holds (shared, not a copy).</summary>
+        /// <summary>The pixels this image holds (shared, not a copy): 24-bit RGB, or 32-bit ARGB for Pixel32bppBgra.</summary>
         internal Bitmap Bitmap { get { return bitmap; } }
+
+        /// <summary>Bytes a pixel takes in Bitmap (blue, green, red[, alpha]).</summary>
+        internal int BytesPerPixel { get { return bitmap.PixelFormat == SD.PixelFormat.Format32bppArgb ? 4 : 3; } }
 
         public static AtalaImage FromByteArray(byte[] data, ProgressEventHandler progress) { return new AtalaImage(data, 0); }
 
-        public Bitmap ToBitmap() { return To24(bitmap, Resolution); }
+        /// <summary>A copy of the bitmap: a 32-bit ARGB bitmap keeps its alpha, other formats become 24-bit.</summary>
+        public static AtalaImage FromBitmap(Bitmap bitmap)
+        {
+            var format = bitmap.PixelFormat == SD.PixelFormat.Format1bppIndexed ? PixelFormat.Pixel1bppIndexed
+                       : bitmap.PixelFormat == SD.PixelFormat.Format8bppIndexed && IsGrey(bitmap.Palette) ? PixelFormat.Pixel8bppIndexed
+                       : bitmap.PixelFormat == SD.PixelFormat.Format32bppArgb ? PixelFormat.Pixel32bppBgra : PixelFormat.Pixel24bppBgr;
+            return new AtalaImage(bitmap, format, new Dpi(bitmap.HorizontalResolution, bitmap.VerticalResolution));
+        }
 
-        public AtalaImage Clone() { return new AtalaImage(bitmap, PixelFormat, Resolution); }
+        /// <summary>The copy is always taken, so the image never shares the caller's bitmap.</summary>
+        public static AtalaImage FromBitmap(Bitmap bitmap, bool shareBitmap) { return FromBitmap(bitmap); }
+
+        public Bitmap ToBitmap() { return Copy(bitmap, Resolution, PixelFormat); }
+
+        public AtalaImage Clone() { return new AtalaImage(bitmap, PixelFormat, Resolution) { Background = Background }; }
 
         /// <summary>A copy at another depth: 8 bits become grey, 1 bit black and white.</summary>
         public AtalaImage GetChangedPixelFormat(PixelFormat pixelFormat)
@@ -145,15 +180,16 @@ namespace Atalasoft.Imaging
         /// <summary>Rows of the image reduced to grey (or 1-bit black and white) values 0..255.</summary>
         internal byte[][] GreyRows()
         {
-            var data = bitmap.LockBits(new Rectangle(Point.Empty, bitmap.Size), ImageLockMode.ReadOnly, SD.PixelFormat.Format24bppRgb);
+            var data = bitmap.LockBits(new Rectangle(Point.Empty, bitmap.Size), ImageLockMode.ReadOnly, bitmap.PixelFormat);
             var rows = new byte[Height][];
             var line = new byte[data.Stride];
+            int n = BytesPerPixel;
             for (int y = 0; y < Height; y++)
             {
                 System.Runtime.InteropServices.Marshal.Copy(data.Scan0 + y * data.Stride, line, 0, data.Stride);
                 rows[y] = new byte[Width];
                 for (int x = 0; x < Width; x++)
-                    rows[y][x] = (byte)((line[3 * x] * 29 + line[3 * x + 1] * 150 + line[3 * x + 2] * 77) >> 8);
+                    rows[y][x] = (byte)((line[n * x] * 29 + line[n * x + 1] * 150 + line[n * x + 2] * 77) >> 8);
             }
             bitmap.UnlockBits(data);
             return rows;
@@ -219,13 +255,19 @@ namespace Atalasoft.Imaging
             return true;
         }
 
-        private static Bitmap To24(Image source, Dpi dpi)
+        private static SD.PixelFormat Storage(PixelFormat format)
         {
-            var copy = new Bitmap(source.Width, source.Height, SD.PixelFormat.Format24bppRgb);
+            return format == PixelFormat.Pixel32bppBgra ? SD.PixelFormat.Format32bppArgb : SD.PixelFormat.Format24bppRgb;
+        }
+
+        /// <summary>A copy in the storage of the format: 32-bit ARGB keeps alpha, 24-bit is drawn over white.</summary>
+        internal static Bitmap Copy(Image source, Dpi dpi, PixelFormat format)
+        {
+            var copy = new Bitmap(source.Width, source.Height, Storage(format));
             copy.SetResolution(dpi.X > 0 ? (float)dpi.X : 96f, dpi.Y > 0 ? (float)dpi.Y : 96f);
             using (var g = Graphics.FromImage(copy))
             {
-                g.Clear(Color.White);
+                g.Clear(format == PixelFormat.Pixel32bppBgra ? Color.Transparent : Color.White);
                 g.DrawImage(source, new Rectangle(0, 0, source.Width, source.Height), 0, 0, source.Width, source.Height, GraphicsUnit.Pixel);
             }
             return copy;

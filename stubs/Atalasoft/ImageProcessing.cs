@@ -6,7 +6,6 @@ using System.Drawing.Drawing2D;
 using System.Drawing.Imaging;
 using System.Runtime.InteropServices;
 using SDInterpolation = System.Drawing.Drawing2D.InterpolationMode;
-using SDPixelFormat = System.Drawing.Imaging.PixelFormat;
 
 namespace Atalasoft.Imaging.ImageProcessing
 {
@@ -52,14 +51,19 @@ namespace Atalasoft.Imaging.ImageProcessing
     {
         private readonly Rectangle? source;
         private readonly Size size;
-        private readonly int maxSize;
         private readonly ResampleMethod method;
+
+        /// <summary>Resamples so the longer side is MaxSize pixels, keeping the proportions.</summary>
+        public ResampleCommand() { }
 
         /// <summary>Resamples to the size.</summary>
         public ResampleCommand(Size size, ResampleMethod method) { this.size = size; this.method = method; }
 
         /// <summary>Resamples so the longer side is maxSize pixels, keeping the proportions.</summary>
-        public ResampleCommand(int maxSize, ResampleMethod method) { this.maxSize = maxSize; this.method = method; }
+        public ResampleCommand(int maxSize, ResampleMethod method) { MaxSize = maxSize; this.method = method; }
+
+        /// <summary>When above 0, the longer side of the result; the size given is then not used.</summary>
+        public int MaxSize { get; set; }
 
         /// <summary>Resamples the part of the image in the rectangle to the size.</summary>
         public ResampleCommand(Rectangle source, Size size, ResampleMethod method) { this.source = source; this.size = size; this.method = method; }
@@ -67,9 +71,9 @@ namespace Atalasoft.Imaging.ImageProcessing
         protected override AtalaImage Run(AtalaImage image)
         {
             Size target = size;
-            if (maxSize > 0)
+            if (MaxSize > 0)
             {
-                double f = (double)maxSize / Math.Max(image.Width, image.Height);
+                double f = (double)MaxSize / Math.Max(image.Width, image.Height);
                 target = new Size((int)Math.Round(image.Width * f), (int)Math.Round(image.Height * f));
             }
             var from = source ?? new Rectangle(Point.Empty, image.Size);
@@ -118,6 +122,8 @@ namespace Atalasoft.Imaging.ImageProcessing.Transforms
 
         public RotateCommand(double angle) : this(angle, InterpolationMode.BiLinear, Color.White) { }
 
+        public RotateCommand(double angle, InterpolationMode interpolation) : this(angle, interpolation, Color.White) { }
+
         public RotateCommand(double angle, InterpolationMode interpolation, Color fillColor)
         {
             this.angle = angle; this.interpolation = interpolation; fill = fillColor;
@@ -149,21 +155,23 @@ namespace Atalasoft.Imaging.ImageProcessing.Transforms
         {
             int w = image.Width, h = image.Height;
             bool swap = turns % 2 == 1;
-            var src = image.Bitmap.LockBits(new Rectangle(0, 0, w, h), ImageLockMode.ReadOnly, SDPixelFormat.Format24bppRgb);
+            var format = image.Bitmap.PixelFormat;
+            int n = image.BytesPerPixel;
+            var src = image.Bitmap.LockBits(new Rectangle(0, 0, w, h), ImageLockMode.ReadOnly, format);
             var from = new byte[src.Stride * h];
             Marshal.Copy(src.Scan0, from, 0, from.Length);
             int srcStride = src.Stride;
             image.Bitmap.UnlockBits(src);
-            using (var target = new Bitmap(swap ? h : w, swap ? w : h, SDPixelFormat.Format24bppRgb))
+            using (var target = new Bitmap(swap ? h : w, swap ? w : h, format))
             {
-                var dst = target.LockBits(new Rectangle(Point.Empty, target.Size), ImageLockMode.WriteOnly, SDPixelFormat.Format24bppRgb);
+                var dst = target.LockBits(new Rectangle(Point.Empty, target.Size), ImageLockMode.WriteOnly, format);
                 var to = new byte[dst.Stride * target.Height];
                 for (int y = 0; y < h; y++)
                     for (int x = 0; x < w; x++)
                     {
                         int tx = turns == 1 ? h - 1 - y : turns == 2 ? w - 1 - x : turns == 3 ? y : x;
                         int ty = turns == 1 ? x : turns == 2 ? h - 1 - y : turns == 3 ? w - 1 - x : y;
-                        Array.Copy(from, y * srcStride + 3 * x, to, ty * dst.Stride + 3 * tx, 3);
+                        Array.Copy(from, y * srcStride + n * x, to, ty * dst.Stride + n * tx, n);
                     }
                 Marshal.Copy(to, 0, dst.Scan0, to.Length);
                 target.UnlockBits(dst);

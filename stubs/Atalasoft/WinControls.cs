@@ -1,7 +1,8 @@
-// Stand-in for Atalasoft.Imaging.WinControls (Atalasoft DotImage SDK): the WorkspaceViewer control
-// that shows an image at a zoom, lets the user draw a selection or look through a magnifier, and
-// keeps an undo list of the commands applied; and ImagePrintDocument, which prints the images its
-// GetImage handler supplies.
+// Stand-in for Atalasoft.Imaging.WinControls (Atalasoft DotImage SDK): the viewers (BitmapViewer for
+// a System.Drawing bitmap, ImageViewer for an AtalaImage, WorkspaceViewer that also applies commands
+// with an undo list) that show an image at a zoom and scroll position, let the user draw a selection
+// or look through a magnifier; and ImagePrintDocument, which prints the images its GetImage handler
+// supplies, placed as its ScaleMode says.
 using System;
 using System.Collections.Generic;
 using System.Drawing;
@@ -12,15 +13,20 @@ using Atalasoft.Imaging.ImageProcessing;
 
 namespace Atalasoft.Imaging.WinControls
 {
-    public enum AutoZoomMode { None = 0, BestFit = 1 }
+    public enum AutoZoomMode { None = 0, BestFit = 1, BestFitShrinkOnly = 2, FitToWidth = 3, FitToHeight = 4 }
 
     public enum ScrollBarVisibility { Disabled = 1, Both = 2 }
 
     public enum MouseToolType { None = 0, Selection = 1, Magnifier = 2 }
 
-    public enum AntialiasDisplayMode { ReductionOnly = 1 }
+    public enum AntialiasDisplayMode { Default = 0, ReductionOnly = 1, AlwaysOn = 2 }
 
-    public enum PrintScaleMode { FitToMargins = 1 }
+    /// <summary>
+    /// None: printed at its size in inches at the top left of the margins; FitToMargins: fitted into the
+    /// margins; StretchToFit: stretched over the margins in both directions; Shrink: its size, made smaller
+    /// to fit the margins if need be; FillPage: fitted into the whole page.
+    /// </summary>
+    public enum PrintScaleMode { None = 0, FitToMargins = 1, StretchToFit = 2, Shrink = 3, FillPage = 4 }
 
     public class Magnifier
     {
@@ -66,38 +72,59 @@ namespace Atalasoft.Imaging.WinControls
         }
     }
 
-    public class WorkspaceViewer : Control
+    /// <summary>The viewer's scroll position after a change.</summary>
+    public class ScrollEventArgs : EventArgs
+    {
+        public ScrollEventArgs(Point scrollPosition) { ScrollPosition = scrollPosition; }
+
+        public Point ScrollPosition { get; }
+    }
+
+    /// <summary>Shows a System.Drawing bitmap at a zoom and scroll position, with the selection and magnifier tools.</summary>
+    public class BitmapViewer : Control
     {
         private double zoom = 1;
+        private Point scrollPosition;
         private AutoZoomMode autoZoom;
         private MouseToolType mouseTool;
         private RubberbandSelection selection;
         private Point? dragStart;
         private Point? magnifierAt;
+        private Bitmap bitmap;
 
-        public WorkspaceViewer()
+        public BitmapViewer()
         {
             SetStyle(ControlStyles.AllPaintingInWmPaint | ControlStyles.OptimizedDoubleBuffer | ControlStyles.UserPaint
                 | ControlStyles.ResizeRedraw | ControlStyles.Selectable, true);
-            Images.Changed += (s, e) => { if (autoZoom == AutoZoomMode.BestFit) FitZoom(); Invalidate(); };
-            Undos = new UndoCollection(this);
             Selection = new RubberbandSelection();
         }
 
         public event EventHandler MouseToolChanged;
 
-        public ImageCollection Images { get; } = new ImageCollection();
-        public UndoCollection Undos { get; }
+        /// <summary>Raised when ScrollPosition changes.</summary>
+        public event EventHandler<ScrollEventArgs> ScrollChanged;
+
         public Magnifier Magnifier { get; } = new Magnifier();
+        /// <summary>Display hint; the image is always drawn smoothed.</summary>
         public AntialiasDisplayMode AntialiasDisplay { get; set; }
         public object DisplayProfile { get; set; }
         public object OutputProfile { get; set; }
         public ScrollBarVisibility ScrollBarStyle { get; set; }
 
-        /// <summary>Where the image's top-left corner is drawn, in control pixels.</summary>
-        public Point ScrollPosition { get; set; }
+        public Bitmap Image { get { return bitmap; } set { bitmap = value; SourceChanged(); } }
 
-        public AtalaImage Image { get { return Images.Current; } set { Images.Current = value; } }
+        /// <summary>Where the image's top-left corner is drawn, in control pixels.</summary>
+        public Point ScrollPosition
+        {
+            get { return scrollPosition; }
+            set
+            {
+                if (scrollPosition == value) return;
+                scrollPosition = value;
+                Invalidate();
+                ScrollChanged?.Invoke(this, new ScrollEventArgs(value));
+            }
+        }
 
         public double Zoom
         {
@@ -105,12 +132,15 @@ namespace Atalasoft.Imaging.WinControls
             set { zoom = value > 0 ? value : zoom; Invalidate(); }
         }
 
-        /// <summary>BestFit fits the whole image into the control, now and after each change.</summary>
+        /// <summary>A fitting mode fits the image into the control now and after each change; None keeps the zoom.</summary>
         public AutoZoomMode AutoZoom
         {
             get { return autoZoom; }
-            set { autoZoom = value; if (value == AutoZoomMode.BestFit) FitZoom(); }
+            set { autoZoom = value; FitZoom(); }
         }
+
+        /// <summary>Sets AutoZoom: the image is fitted at once in the mode.</summary>
+        public void SetZoomMode(AutoZoomMode mode) { AutoZoom = mode; }
 
         public MouseToolType MouseTool
         {
@@ -129,29 +159,34 @@ namespace Atalasoft.Imaging.WinControls
             set { selection = value; if (value != null) value.Owner = this; Invalidate(); }
         }
 
-        /// <summary>Applies the command to the image; the image before it goes to the undo list.</summary>
-        public void ApplyCommand(ImageCommand command) { ApplyCommand(command, ""); }
+        internal virtual Size SourceSize { get { return bitmap?.Size ?? Size.Empty; } }
 
-        public void ApplyCommand(ImageCommand command, string undoName)
+        internal virtual void DrawSource(Graphics g, Rectangle dest, RectangleF from)
         {
-            if (Image == null) return;
-            var before = Image;
-            Image = command.Apply(before).Image;
-            Undos.Push(before);
+            g.DrawImage(bitmap, dest, from, GraphicsUnit.Pixel);
+        }
+
+        internal void SourceChanged()
+        {
+            FitZoom();
+            Invalidate();
         }
 
         private void FitZoom()
         {
-            if (Image == null || ClientSize.Width <= 0 || ClientSize.Height <= 0) return;
-            zoom = Math.Min((double)ClientSize.Width / Image.Width, (double)ClientSize.Height / Image.Height);
-            ScrollPosition = new Point((int)((ClientSize.Width - Image.Width * zoom) / 2), (int)((ClientSize.Height - Image.Height * zoom) / 2));
+            var size = SourceSize;
+            if (autoZoom == AutoZoomMode.None || size.IsEmpty || ClientSize.Width <= 0 || ClientSize.Height <= 0) return;
+            double fx = (double)ClientSize.Width / size.Width, fy = (double)ClientSize.Height / size.Height;
+            zoom = autoZoom == AutoZoomMode.FitToWidth ? fx : autoZoom == AutoZoomMode.FitToHeight ? fy : Math.Min(fx, fy);
+            if (autoZoom == AutoZoomMode.BestFitShrinkOnly) zoom = Math.Min(1, zoom);
+            ScrollPosition = new Point((int)Math.Max(0, (ClientSize.Width - size.Width * zoom) / 2), (int)Math.Max(0, (ClientSize.Height - size.Height * zoom) / 2));
             Invalidate();
         }
 
         protected override void OnResize(EventArgs e)
         {
             base.OnResize(e);
-            if (autoZoom == AutoZoomMode.BestFit) FitZoom();
+            FitZoom();
         }
 
         private Point ToImage(Point p)
@@ -167,7 +202,7 @@ namespace Atalasoft.Imaging.WinControls
 
         protected override void OnMouseDown(MouseEventArgs e)
         {
-            if (e.Button == MouseButtons.Left && Image != null)
+            if (e.Button == MouseButtons.Left && !SourceSize.IsEmpty)
             {
                 if (mouseTool == MouseToolType.Selection) { dragStart = ToImage(e.Location); if (Selection == null) Selection = new RubberbandSelection(); }
                 if (mouseTool == MouseToolType.Magnifier) { magnifierAt = e.Location; Invalidate(); }
@@ -182,7 +217,7 @@ namespace Atalasoft.Imaging.WinControls
                 var p = ToImage(e.Location);
                 var r = Rectangle.FromLTRB(Math.Min(p.X, dragStart.Value.X), Math.Min(p.Y, dragStart.Value.Y),
                     Math.Max(p.X, dragStart.Value.X), Math.Max(p.Y, dragStart.Value.Y));
-                Selection.Bounds = Rectangle.Intersect(r, new Rectangle(Point.Empty, Image.Size));
+                Selection.Bounds = Rectangle.Intersect(r, new Rectangle(Point.Empty, SourceSize));
             }
             if (magnifierAt.HasValue) { magnifierAt = e.Location; Invalidate(); }
             base.OnMouseMove(e);
@@ -198,10 +233,10 @@ namespace Atalasoft.Imaging.WinControls
         protected override void OnPaint(PaintEventArgs e)
         {
             e.Graphics.Clear(BackColor);
-            var image = Image;
-            if (image == null) return;
+            var size = SourceSize;
+            if (size.IsEmpty) return;
             e.Graphics.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.HighQualityBilinear;
-            image.Draw(e.Graphics, ToScreen(new Rectangle(Point.Empty, image.Size)));
+            DrawSource(e.Graphics, ToScreen(new Rectangle(Point.Empty, size)), new RectangleF(PointF.Empty, size));
             if (Selection != null && Selection.Visible)
                 using (var pen = new Pen(Color.Blue) { DashStyle = DashStyle.Dash })
                     e.Graphics.DrawRectangle(pen, ToScreen(Selection.Bounds));
@@ -214,9 +249,51 @@ namespace Atalasoft.Imaging.WinControls
                 var from = new RectangleF((float)(centre.X - lens.Width / scale / 2), (float)(centre.Y - lens.Height / scale / 2),
                     (float)(lens.Width / scale), (float)(lens.Height / scale));
                 using (var back = new SolidBrush(Magnifier.BackColor)) e.Graphics.FillRectangle(back, lens);
-                e.Graphics.DrawImage(image.Bitmap, lens, from, GraphicsUnit.Pixel);
+                DrawSource(e.Graphics, lens, from);
                 using (var border = new Pen(Magnifier.BorderColor)) e.Graphics.DrawRectangle(border, lens);
             }
+        }
+    }
+
+    /// <summary>Shows the current AtalaImage of its image collection.</summary>
+    public class ImageViewer : BitmapViewer
+    {
+        public ImageViewer()
+        {
+            Images.Changed += (s, e) => SourceChanged();
+        }
+
+        public ImageCollection Images { get; } = new ImageCollection();
+
+        public new AtalaImage Image { get { return Images.Current; } set { Images.Current = value; } }
+
+        internal override Size SourceSize { get { return Images.Current?.Size ?? Size.Empty; } }
+
+        internal override void DrawSource(Graphics g, Rectangle dest, RectangleF from)
+        {
+            g.DrawImage(Images.Current.Bitmap, dest, from, GraphicsUnit.Pixel);
+        }
+    }
+
+    /// <summary>An image viewer that applies commands to its image and keeps an undo list of them.</summary>
+    public class WorkspaceViewer : ImageViewer
+    {
+        public WorkspaceViewer()
+        {
+            Undos = new UndoCollection(this);
+        }
+
+        public UndoCollection Undos { get; }
+
+        /// <summary>Applies the command to the image; the image before it goes to the undo list.</summary>
+        public void ApplyCommand(ImageCommand command) { ApplyCommand(command, ""); }
+
+        public void ApplyCommand(ImageCommand command, string undoName)
+        {
+            if (Image == null) return;
+            var before = Image;
+            Image = command.Apply(before).Image;
+            Undos.Push(before);
         }
     }
 
@@ -257,13 +334,22 @@ namespace Atalasoft.Imaging.WinControls
             GetImage?.Invoke(this, args);
             e.HasMorePages = args.HasMorePages;
             if (args.Image == null) return;
-            var m = args.PageSettings.Margins;
-            var page = args.PageSettings.Bounds;
-            var area = Rectangle.FromLTRB(page.Left + m.Left, page.Top + m.Top, page.Right - m.Right, page.Bottom - m.Bottom);
-            // page units are 1/100 inch
-            double w = args.Image.Width * 100.0 / args.Image.Resolution.X, h = args.Image.Height * 100.0 / args.Image.Resolution.Y;
+            args.Image.Draw(e.Graphics, Placement(args.Image, args.PageSettings, ScaleMode));
+        }
+
+        /// <summary>Where the image goes on the page for the scale mode, in hundredths of an inch.</summary>
+        internal static Rectangle Placement(AtalaImage image, PageSettings settings, PrintScaleMode mode)
+        {
+            var m = settings.Margins;
+            var page = settings.Bounds;
+            var area = mode == PrintScaleMode.FillPage ? page
+                : Rectangle.FromLTRB(page.Left + m.Left, page.Top + m.Top, page.Right - m.Right, page.Bottom - m.Bottom);
+            double w = image.Width * 100.0 / image.Resolution.X, h = image.Height * 100.0 / image.Resolution.Y;
+            if (mode == PrintScaleMode.StretchToFit) return area;
+            if (mode == PrintScaleMode.None) return new Rectangle(area.X, area.Y, (int)w, (int)h);
             double f = Math.Min(area.Width / w, area.Height / h);
-            args.Image.Draw(e.Graphics, new Rectangle((int)(area.X + (area.Width - w * f) / 2), (int)(area.Y + (area.Height - h * f) / 2), (int)(w * f), (int)(h * f)));
+            if (mode == PrintScaleMode.Shrink) f = Math.Min(1, f);
+            return new Rectangle((int)(area.X + (area.Width - w * f) / 2), (int)(area.Y + (area.Height - h * f) / 2), (int)(w * f), (int)(h * f));
         }
     }
 }

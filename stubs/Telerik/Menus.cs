@@ -1,5 +1,6 @@
 // Stand-in for Telerik.WinControls.UI's RadContextMenu, RadMenuItem and RadMenuSeparatorItem
-// (Telerik WinForms UI suite): the menu is shown as a WinForms ContextMenuStrip.
+// (Telerik WinForms UI suite): menus are shown as WinForms ContextMenuStrips.
+using System.Collections.Generic;
 using System.ComponentModel;
 using System.Drawing;
 using System.Windows.Forms;
@@ -13,6 +14,8 @@ namespace Telerik.WinControls.UI
         public RadMenuItem(string text) { Text = text; }
 
         public Image Image { get; set; }
+        public bool ShowArrow { get; set; } = true;
+        public TextImageRelation TextImageRelation { get; set; } = TextImageRelation.ImageBeforeText;
     }
 
     public class RadMenuSeparatorItem : RadItem
@@ -34,17 +37,28 @@ namespace Telerik.WinControls.UI
         public void Show(Control control, Point point)
         {
             DropDown?.Dispose();
-            DropDown = new ContextMenuStrip();
-            foreach (RadItem item in Items)
+            DropDown = MenuStrips.Build(Items.Items);
+            DropDown.Show(control, point);
+        }
+    }
+
+    internal static class MenuStrips
+    {
+        /// <summary>A menu of the visible items: separators stay separators, the others raise their Click.</summary>
+        internal static ContextMenuStrip Build(IEnumerable<RadItem> items)
+        {
+            var menu = new ContextMenuStrip();
+            foreach (RadItem item in items)
             {
                 if (item.Visibility != ElementVisibility.Visible) continue;
-                if (item is RadMenuSeparatorItem) { DropDown.Items.Add(new ToolStripSeparator()); continue; }
+                if (item is RadMenuSeparatorItem) { menu.Items.Add(new ToolStripSeparator()); continue; }
                 RadItem source = item;
-                var menuItem = new ToolStripMenuItem(item.Text, (item as RadMenuItem)?.Image) { Enabled = item.Enabled };
+                var image = (item as RadMenuItem)?.Image ?? (item as RadButtonItem)?.Image;
+                var menuItem = new ToolStripMenuItem(item.Text, image) { Enabled = item.IsEnabled, ToolTipText = item.ToolTipText };
                 menuItem.Click += (s, e) => source.PerformClick();
-                DropDown.Items.Add(menuItem);
+                menu.Items.Add(menuItem);
             }
-            DropDown.Show(control, point);
+            return menu;
         }
     }
 }

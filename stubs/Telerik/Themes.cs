@@ -1,11 +1,13 @@
 // Stand-in for Telerik.WinControls' RadThemeManager and ThemeSource (Telerik WinForms UI suite):
-// it records the theme files it is given; the stand-in controls draw in one fixed style.
+// it keeps the theme sources it is given (their files are not read); the stand-in controls draw in
+// one fixed style.
 using System.Collections.Generic;
 using System.ComponentModel;
 
 namespace Telerik.WinControls
 {
-    public enum ThemeStorageType { File = 0, Resource = 1 }
+    /// <summary>File and FileSystem both name a theme file on disk.</summary>
+    public enum ThemeStorageType { File = 0, FileSystem = 0, Resource = 1 }
 
     public class ThemeSource
     {
