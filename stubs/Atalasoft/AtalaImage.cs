@@ -60,7 +60,7 @@ namespace Atalasoft.Imaging
         public AtalaImage(Stream stream, int frame, ProgressEventHandler progress) : this(ReadAll(stream), frame) { }
 
         /// <summary>A new image of the size, black, at 96 dpi.</summary>
-        public AtalaImage(int width, int height, PixelFormat pixelFormat) : this(width, height, pixelFormat, Color.Black) { }
+        public AtalaImage(int width, int height, PixelFormat pixelFormat) : this(width, height, pixelFormat, Color.Black) { Background = null; }
 
         /// <summary>A new image of the size filled with the colour, at 96 dpi; only a 32-bit image keeps its alpha.</summary>
         public AtalaImage(int width, int height, PixelFormat pixelFormat, Color fill)

@@ -25,6 +25,7 @@ namespace Telerik.WinControls.UI
         private readonly List<RadElement> hits = new List<RadElement>();
         private readonly Dictionary<RadGalleryElement, GalleryArrow> arrows = new Dictionary<RadGalleryElement, GalleryArrow>();
         private readonly ToolTip tip = new ToolTip();
+        private readonly Timer tipDelay = new Timer { Interval = 500 };
         private readonly RadButtonElement startButton;
         private bool layoutDirty = true, expanded = true, popped;
         private int quickAccessHeight = 20;
@@ -37,6 +38,8 @@ namespace Telerik.WinControls.UI
         {
             SetStyle(ControlStyles.AllPaintingInWmPaint | ControlStyles.OptimizedDoubleBuffer | ControlStyles.UserPaint
                 | ControlStyles.ResizeRedraw, true);
+            SetStyle(ControlStyles.Selectable, false); // keys stay with the form's controls
+            TabStop = false;
             CommandTabs = new RadItemCollection { Owner = this };
             StartMenuItems = new RadItemCollection { Owner = this };
             QuickAccessToolBarItems = new RadItemCollection { Owner = this };
@@ -44,6 +47,7 @@ namespace Telerik.WinControls.UI
             OptionsButton = new RadButtonElement("Options") { Owner = this };
             RootElement = new RadElement { Owner = this };
             startButton = new RadButtonElement { Owner = this };
+            tipDelay.Tick += (s, e) => ShowTip();
         }
 
         /// <summary>Raised when another command tab is selected, by a click or by code once the bar is shown.</summary>
@@ -94,6 +98,8 @@ namespace Telerik.WinControls.UI
         private int DesiredHeight { get { return CaptionHeight + TabHeight + (expanded || popped ? ContentHeight : 0); } }
 
         protected override Size DefaultSize { get { return new Size(400, DesiredHeight); } }
+
+        public override Size GetPreferredSize(Size proposedSize) { return new Size(Width, DesiredHeight); }
 
         /// <summary>The bar decides its own height.</summary>
         protected override void SetBoundsCore(int x, int y, int width, int height, BoundsSpecified specified)
@@ -557,9 +563,19 @@ namespace Telerik.WinControls.UI
             (hover as RadItem)?.RaiseMouseLeave();
             hover = element;
             (hover as RadItem)?.RaiseMouseEnter();
-            string text = hover?.ToolTipText;
-            tip.SetToolTip(this, string.IsNullOrEmpty(text) ? null : text);
+            tip.Hide(this);
+            tipDelay.Stop();
+            if (!string.IsNullOrEmpty(hover?.ToolTipText)) tipDelay.Start();
             Invalidate();
+        }
+
+        /// <summary>Shows the hovered element's tool tip under the mouse, once the mouse rested on it.</summary>
+        private void ShowTip()
+        {
+            tipDelay.Stop();
+            if (hover == null || string.IsNullOrEmpty(hover.ToolTipText) || pressed != null) return;
+            var at = PointToClient(Cursor.Position);
+            tip.Show(hover.ToolTipText, this, at.X, at.Y + 20, 5000);
         }
 
         protected override void OnMouseLeave(EventArgs e)
@@ -573,6 +589,7 @@ namespace Telerik.WinControls.UI
         {
             var hit = HitTest(e.Location);
             pressed = hit;
+            tip.Hide(this);
             (hit as RadItem)?.RaiseMouseDown(e);
             if (e.Button == MouseButtons.Left && hit != null && hit.IsEnabled)
             {
@@ -669,7 +686,7 @@ namespace Telerik.WinControls.UI
 
         protected override void Dispose(bool disposing)
         {
-            if (disposing) { tip.Dispose(); openMenu?.Dispose(); }
+            if (disposing) { tipDelay.Dispose(); tip.Dispose(); openMenu?.Dispose(); }
             base.Dispose(disposing);
         }
 
