@@ -179,9 +179,11 @@ namespace Atalasoft.Imaging.WinControls
             get
             {
                 return new Size(thumbnailSize.Width + margins.Left + margins.Right,
-                    thumbnailSize.Height + margins.Top + margins.Bottom + Math.Max(0, captionLines) * Font.Height);
+                    thumbnailSize.Height + margins.Top + margins.Bottom + CaptionHeight);
             }
         }
+
+        private int CaptionHeight { get { return captionLines > 0 ? captionLines * Font.Height + 3 : 0; } }
 
         private int Columns { get { return Math.Max(1, (ClientSize.Width - thumbnailOffset.X - spacing) / (Cell.Width + spacing)); } }
 
@@ -272,7 +274,7 @@ namespace Atalasoft.Imaging.WinControls
             var g = e.Graphics;
             g.Clear(BackColor);
             g.InterpolationMode = InterpolationMode.HighQualityBilinear;
-            int captionHeight = Math.Max(0, captionLines) * Font.Height;
+            int captionHeight = CaptionHeight;
             for (int i = 0; i < Items.Count; i++)
             {
                 var cell = CellRect(i);
@@ -291,7 +293,7 @@ namespace Atalasoft.Imaging.WinControls
                 }
                 else TextRenderer.DrawText(g, LoadErrorMessage, Font, picture, ForeColor, TextFormatFlags.WordBreak | TextFormatFlags.HorizontalCenter | TextFormatFlags.VerticalCenter);
                 if (captionHeight > 0 && !string.IsNullOrEmpty(thumb.Text))
-                    TextRenderer.DrawText(g, thumb.Text, Font, new Rectangle(cell.X, cell.Bottom - captionHeight - margins.Bottom / 2, cell.Width, captionHeight),
+                    TextRenderer.DrawText(g, thumb.Text, Font, new Rectangle(cell.X, cell.Bottom - captionHeight, cell.Width, captionHeight),
                         thumb.Selected ? HighlightTextColor : ForeColor, TextFormatFlags.HorizontalCenter | TextFormatFlags.EndEllipsis | TextFormatFlags.WordBreak);
             }
         }

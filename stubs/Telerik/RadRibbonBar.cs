@@ -209,10 +209,10 @@ namespace Telerik.WinControls.UI
             foreach (RadItem group in tab.Items)
             {
                 if (group.Visibility == ElementVisibility.Collapsed) continue;
-                int right = group is RadRibbonBarGroup ? gx + 4 : gx;
+                if (!(group is RadRibbonBarGroup)) { gx = Place(group, gx, gy + 3, innerH, false) + 4; continue; }
+                int right = gx + 4;
                 foreach (RadItem child in ChildrenOf(group))
                     if (child.Visibility != ElementVisibility.Collapsed) right = Place(child, right, gy + 3, innerH, false) + 2;
-                if (!(group is RadRibbonBarGroup)) { gx = Place(group, gx, gy + 3, innerH, false) + 4; continue; }
                 int w = Math.Max(right - gx + 2, TextRenderer.MeasureText(group.Text, group.EffectiveFont).Width + 12);
                 w = Math.Max(w, group.MinSize.Width);
                 group.Bounds = new Rectangle(gx, gy, w, gh);
