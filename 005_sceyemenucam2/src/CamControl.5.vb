@@ -710,7 +710,7 @@ Partial Public Class CamControl
 
                     If m_bDisableTimerOnExitControl = False Then
 
-                        If (Tmp_Cam_colormode_value <> -1) Or (Tmp_Cam_resolution_value <> -2) Or (Tmp_Cam_filter_value <> -1) Or (Tmp_Cam_brightness_value <> -1) Or (Tmp_Cam_laser_value <> -1) Or (Tmp_Cam_light_value <> -1) Or (Cam_AutoCropValue <> -1) Or (Cam_WhiteBalance_Value <> -1) Then
+                        If (Tmp_Cam_colormode_value <> -1) Or (Tmp_Cam_resolution_value <> -1) Or (Tmp_Cam_filter_value <> -1) Or (Tmp_Cam_brightness_value <> -1) Or (Tmp_Cam_laser_value <> -1) Or (Tmp_Cam_light_value <> -1) Or (Cam_AutoCropValue <> -1) Or (Cam_WhiteBalance_Value <> -1) Then
                             SyncLock m_objSyncLockOCXCall
                                 AxSC_MVCam11.SetInternalState(0, (Tmp_Cam_colormode_value), (Tmp_Cam_resolution_value), (Tmp_Cam_filter_value), (Tmp_Cam_brightness_value), (Tmp_Cam_laser_value), (Tmp_Cam_light_value), (Cam_AutoCropValue), (Cam_WhiteBalance_Value), Tmp_Strrr, Tmp_Strhhh)
                             End SyncLock

@@ -142,7 +142,7 @@ Partial Public Class CamControl
 
     Private Sub MusikEinausToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MusikEinausToolStripMenuItem.Click
         WriteLog(System.Reflection.MethodBase.GetCurrentMethod().Name)
-        SyncLock (m_CamMenuUserSettings)
+        SyncLock (m_objSyncLockCamMenuUserSettings)
             ' Any sound code other than 1 toggles to 1.
             If (m_CamMenuUserSettings.Sound = 1) Then
                 m_CamMenuUserSettings.Sound = 0

@@ -324,6 +324,7 @@ Partial Class CamControl
         'ImageList1
         '
         Me.ImageList1.ImageStream = CType(resources.GetObject("ImageList1.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        If Me.ImageList1.Images.Count = 0 Then For i As Integer = 0 To 32 : Me.ImageList1.Images.Add(CType(resources.GetObject("ImageList1.Image" & i), System.Drawing.Image)) : Next ' without a stream (none can be made off Windows) the pictures come one by one
         Me.ImageList1.TransparentColor = System.Drawing.Color.Transparent
         Me.ImageList1.Images.SetKeyName(0, "apps_48x48.png")
         Me.ImageList1.Images.SetKeyName(1, "docs_48x48.png")

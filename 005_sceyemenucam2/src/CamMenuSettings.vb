@@ -61,6 +61,67 @@ Friend Class CamMenuSettings
         Bookmode_Region = 15
     End Enum
 
+    'The menu states, with the values that go to the camera and into the registry
+    Public Enum COLORMODE_STATES
+        COLORMODE_COLOR = 1
+        COLORMODE_GREYSCALE = 2
+        COLORMODE_BLACKWHITE = 3
+    End Enum
+
+    Public Enum RESOLUTION_STATES
+        DPI100 = 1
+        DPI200 = 2
+        DPI300 = 3
+        DPI400 = 4
+    End Enum
+
+    Public Enum FILTER_STATES
+        FILTER_OFF = 0
+        FILTER_ON = 2
+    End Enum
+
+    Public Enum AUTOCROP_STATES
+        AUTOCROP_OFF = 0
+        AUTOCROP_ON_ROUND_CORNERS = 1
+        AUTOCROP_ON_RECTANGLES = 2
+        AUTOCROP_ON_INTELLIGENT = 3
+    End Enum
+
+    Public Enum LASER_STATES
+        LASER_OFF = 0
+        LASER_ON = 1
+    End Enum
+
+    Public Enum LIGHT_STATES
+        LIGHT_OFF = 0
+        LIGHT_ON = 1
+    End Enum
+
+    Public Enum BRIGHTNESS_STATES
+        BRIGHTNESS_AUTO = 65536
+    End Enum
+
+    Public Enum ORIENTATION_STATES
+        PORTRAIT = 0
+        ROTATE90 = 1
+        ROTATE270 = 3
+    End Enum
+
+    Public Enum BOOKMODE_STATES
+        BOOKMODE_OFF = 0
+        BOOKMODE_ON = 1
+    End Enum
+
+    Public Enum SOUND_STATES
+        SOUND_OFF = 0
+        SOUND_ON = 1
+    End Enum
+
+    Public Enum WHITEBALANCE_STATES
+        WHITEBALANCE_OFF = 0
+        WHITEBALANCE_ON_HISO = 2
+    End Enum
+
 
     ''' <summary>
     ''' A duplicate call is a no-op, so callers may mark the same setting again without checking.
@@ -630,30 +691,30 @@ Friend Class CamMenuSettings
             SetRegPath()
         End If
 
-        m_RegAccess.SetValue("Colormode", Me.Colormode, RegistryValueKind.String)
-        m_RegAccess.SetValue("Resolution", Me.Resolution, RegistryValueKind.String)
-        m_RegAccess.SetValue("Filter", Me.Filter, RegistryValueKind.String)
-        m_RegAccess.SetValue("Laser", Me.Laser, RegistryValueKind.String)
-        m_RegAccess.SetValue("Light", Me.Light, RegistryValueKind.String)
+        m_RegAccess.SetValue("Colormode", CStr(Me.Colormode), RegistryValueKind.String)
+        m_RegAccess.SetValue("Resolution", CStr(Me.Resolution), RegistryValueKind.String)
+        m_RegAccess.SetValue("Filter", CStr(Me.Filter), RegistryValueKind.String)
+        m_RegAccess.SetValue("Laser", CStr(Me.Laser), RegistryValueKind.String)
+        m_RegAccess.SetValue("Light", CStr(Me.Light), RegistryValueKind.String)
         ' Any positive AutoCrop collapses to "1". For example, 3 is saved as "1".
         If Me.AutoCrop > 0 Then
             m_RegAccess.SetValue("Autocrop", "1", RegistryValueKind.String)
         Else
             m_RegAccess.SetValue("Autocrop", "0", RegistryValueKind.String)
         End If
-        m_RegAccess.SetValue("Brightness", Me.Brightness, RegistryValueKind.String)
-        m_RegAccess.SetValue("Contrast", Me.Contrast, RegistryValueKind.String)
-        m_RegAccess.SetValue("Orientation", Me.Orientation, RegistryValueKind.String)
-        m_RegAccess.SetValue("Sound", Me.Sound, RegistryValueKind.String)
-        m_RegAccess.SetValue("Compression", Me.Compression, RegistryValueKind.String)
-        m_RegAccess.SetValue("Bookmode_CutOff", Me.Bookmode_Cutoff, RegistryValueKind.String)
+        m_RegAccess.SetValue("Brightness", CStr(Me.Brightness), RegistryValueKind.String)
+        m_RegAccess.SetValue("Contrast", CStr(Me.Contrast), RegistryValueKind.String)
+        m_RegAccess.SetValue("Orientation", CStr(Me.Orientation), RegistryValueKind.String)
+        m_RegAccess.SetValue("Sound", CStr(Me.Sound), RegistryValueKind.String)
+        m_RegAccess.SetValue("Compression", CStr(Me.Compression), RegistryValueKind.String)
+        m_RegAccess.SetValue("Bookmode_CutOff", CStr(Me.Bookmode_Cutoff), RegistryValueKind.String)
 
-        m_RegAccess.SetValue("Bookmode_left", Me.m_iBookmode_Left, RegistryValueKind.String)
-        m_RegAccess.SetValue("Bookmode_top", Me.m_iBookmode_Top, RegistryValueKind.String)
-        m_RegAccess.SetValue("Bookmode_width", Me.m_iBookmode_Width, RegistryValueKind.String)
-        m_RegAccess.SetValue("Bookmode_height", Me.m_iBookmode_Height, RegistryValueKind.String)
+        m_RegAccess.SetValue("Bookmode_left", CStr(Me.m_iBookmode_Left), RegistryValueKind.String)
+        m_RegAccess.SetValue("Bookmode_top", CStr(Me.m_iBookmode_Top), RegistryValueKind.String)
+        m_RegAccess.SetValue("Bookmode_width", CStr(Me.m_iBookmode_Width), RegistryValueKind.String)
+        m_RegAccess.SetValue("Bookmode_height", CStr(Me.m_iBookmode_Height), RegistryValueKind.String)
 
-        m_RegAccess.SetValue("WhiteBalance", Me.m_iWhiteBalance, RegistryValueKind.String)
+        m_RegAccess.SetValue("WhiteBalance", CStr(Me.m_iWhiteBalance), RegistryValueKind.String)
 
         bRes = True
         SaveToReg = bRes

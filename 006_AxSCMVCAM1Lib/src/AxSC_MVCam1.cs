@@ -56,7 +56,62 @@ namespace AxSC_MVCAM1Lib
         /// class attribute.
         /// </summary>
         public AxSC_MVCam1() : base("c237bbc6-2fb2-445e-a9db-b40d2bcad38a")
-        {}
+        {
+            if (noActiveXHosting) AttachStandIn();
+        }
+
+        /// <summary>
+        /// Mono has no ActiveX hosting. There the camera stand-in (stubs/SC_MVCam1), found by its type name, is the
+        /// control: it becomes ocx and this control's child window, and gets the event multicaster as the sink of its
+        /// connection point (an AxHost.ConnectionPointCookie can't be made there). Window creation and messages go to
+        /// Control's own methods, past AxHost's, which need the hosting.
+        /// </summary>
+        private static readonly bool noActiveXHosting = Type.GetType("Mono.Runtime") != null;
+        private delegate void WndProcCall(Control control, ref Message m);
+        private static readonly Action<Control> controlCreateHandle = noActiveXHosting ? ControlMethod<Action<Control>>("CreateHandle") : null;
+        private static readonly WndProcCall controlWndProc = noActiveXHosting ? ControlMethod<WndProcCall>("WndProc", typeof(Message).MakeByRefType()) : null;
+        private static readonly Action<Control, EventArgs> controlOnHandleCreated = noActiveXHosting ? ControlMethod<Action<Control, EventArgs>>("OnHandleCreated", typeof(EventArgs)) : null;
+
+        private static T ControlMethod<T>(string name, params Type[] parameters) where T : class
+        {
+            Type[] all = new Type[parameters.Length + 1];
+            all[0] = typeof(Control);
+            parameters.CopyTo(all, 1);
+            System.Reflection.Emit.DynamicMethod m = new System.Reflection.Emit.DynamicMethod(name, null, all, typeof(Control), true);
+            System.Reflection.Emit.ILGenerator il = m.GetILGenerator();
+            for (short i = 0; i < all.Length; i++) il.Emit(System.Reflection.Emit.OpCodes.Ldarg, i);
+            il.Emit(System.Reflection.Emit.OpCodes.Call, typeof(Control).GetMethod(name, System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic, null, parameters, null));
+            il.Emit(System.Reflection.Emit.OpCodes.Ret);
+            return m.CreateDelegate(typeof(T)) as T;
+        }
+
+        private void AttachStandIn()
+        {
+            this.ocx = (SC_MVCAM1Lib._DSC_MVCam1)Activator.CreateInstance(Type.GetType("SC_MVCAM1Lib.SC_MVCam1, SC_MVCam1", true));
+            this.eventMulticaster = new AxSC_MVCam1EventMulticaster(this);
+            Guid events = typeof(SC_MVCAM1Lib._DSC_MVCam1Events).GUID;
+            System.Runtime.InteropServices.ComTypes.IConnectionPoint point;
+            int sinkCookie;
+            ((System.Runtime.InteropServices.ComTypes.IConnectionPointContainer)this.ocx).FindConnectionPoint(ref events, out point);
+            point.Advise(this.eventMulticaster, out sinkCookie);
+            this.Controls.Add((Control)this.ocx);
+        }
+
+        protected override void CreateHandle()
+        {
+            if (noActiveXHosting) controlCreateHandle(this); else base.CreateHandle();
+        }
+
+        protected override void WndProc(ref Message m)
+        {
+            if (noActiveXHosting) controlWndProc(this, ref m); else base.WndProc(ref m);
+        }
+
+        protected override void OnHandleCreated(EventArgs e)
+        {
+            if (noActiveXHosting) controlOnHandleCreated(this, e); else base.OnHandleCreated(e);
+        }
+
         #region Event Hooking
 
         /// <summary>
