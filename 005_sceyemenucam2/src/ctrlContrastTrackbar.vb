@@ -2,8 +2,8 @@ Namespace Global.ContrastTrackbar
 
     ''' <summary>
     ''' Slider between two pictures (minus on the left, plus on the right; a click on one steps the value by one), as
-    ''' the camera menu uses it for contrast and brightness. Value stays within Minimum..Maxmimun, and ValueChanged
-    ''' reports every change of the value, also one made in code.
+    ''' the camera menu uses it for contrast and brightness. Value stays within Minimum..Maxmimun. ValueChanged
+    ''' reports a change made by the user or through Value, not the one a new Minimum or Maxmimun forces.
     ''' </summary>
     Public Class ctrlContrastTrackbar
         Inherits UserControl
@@ -13,6 +13,7 @@ Namespace Global.ContrastTrackbar
         Private WithEvents m_TrackBar As New TrackBar
         Private WithEvents m_picMinus As New PictureBox
         Private WithEvents m_picPlus As New PictureBox
+        Private m_iReported As Integer
 
         Public Sub New()
             m_TrackBar.AutoSize = False
@@ -33,6 +34,7 @@ Namespace Global.ContrastTrackbar
             End Get
             Set(ByVal value As Integer)
                 m_TrackBar.Minimum = value
+                KeepInRange()
             End Set
         End Property
 
@@ -42,6 +44,7 @@ Namespace Global.ContrastTrackbar
             End Get
             Set(ByVal value As Integer)
                 m_TrackBar.Maximum = value
+                KeepInRange()
             End Set
         End Property
 
@@ -51,6 +54,7 @@ Namespace Global.ContrastTrackbar
             End Get
             Set(ByVal value As Integer)
                 m_TrackBar.Value = Math.Max(m_TrackBar.Minimum, Math.Min(m_TrackBar.Maximum, value))
+                Report()
             End Set
         End Property
 
@@ -64,8 +68,17 @@ Namespace Global.ContrastTrackbar
             m_TrackBar.BackgroundImage = Nothing
         End Sub
 
-        Private Sub m_TrackBar_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles m_TrackBar.ValueChanged
-            RaiseEvent ValueChanged(m_TrackBar.Value)
+        ' A new range moves the value without a report (Mono's TrackBar would move it only when it shows).
+        Private Sub KeepInRange()
+            m_TrackBar.Value = Math.Max(m_TrackBar.Minimum, Math.Min(m_TrackBar.Maximum, m_TrackBar.Value))
+            m_iReported = m_TrackBar.Value
+        End Sub
+
+        ' Mono's TrackBar also raises Scroll when it first shows, so only a value not yet reported counts.
+        Private Sub Report() Handles m_TrackBar.Scroll
+            If m_TrackBar.Value = m_iReported Then Return
+            m_iReported = m_TrackBar.Value
+            RaiseEvent ValueChanged(m_iReported)
         End Sub
 
         Private Sub m_picMinus_Click(ByVal sender As Object, ByVal e As EventArgs) Handles m_picMinus.Click

@@ -10,6 +10,10 @@ using System.Drawing.Drawing2D;
 using System.Drawing.Imaging;
 using System.IO;
 using System.Runtime.InteropServices;
+using SixLabors.ImageSharp.Formats;
+using SixLabors.ImageSharp.Formats.Jpeg;
+using SixLabors.ImageSharp.Metadata;
+using SixLabors.ImageSharp.PixelFormats;
 
 namespace SC_MVCAM1Lib
 {
@@ -70,6 +74,7 @@ namespace SC_MVCAM1Lib
         void DrawScene(Graphics g, RectangleF area, float ppi)
         {
             g.InterpolationMode = InterpolationMode.HighQualityBilinear;
+            Matrix turn = g.Transform;
             g.ScaleTransform(ppi, ppi);
             g.TranslateTransform(-area.X, -area.Y);
             if (document != null) { g.DrawImage(document, new RectangleF(PointF.Empty, SceneInches())); return; }
@@ -79,7 +84,7 @@ namespace SC_MVCAM1Lib
             Brush[] colours = { Brushes.Red, Brushes.Green, Brushes.Blue };
             for (int i = 0; i < 3; i++) g.FillRectangle(colours[i], page.X + 0.5f + i * 1.0f, page.Y + 1.7f, 0.8f, 0.8f);
             for (int i = 0; i < 12; i++) g.FillRectangle(Brushes.Gray, page.X + 0.5f, page.Y + 3f + i * 0.4f, i % 4 == 3 ? 2.5f : 4.8f, 0.12f);
-            g.ResetTransform();   // text is drawn in pixels: fonts of a fraction of a unit come out wrong
+            g.Transform = turn;   // text is drawn in pixels: fonts of a fraction of a unit come out wrong
             float x = (page.X + 0.5f - area.X) * ppi, y = (page.Y + 0.5f - area.Y) * ppi;
             using (Font big = new Font(FontFamily.GenericSansSerif, Math.Max(1f, 0.4f * ppi), FontStyle.Bold, GraphicsUnit.Pixel))
             using (Font small = new Font(FontFamily.GenericSansSerif, Math.Max(1f, 0.25f * ppi), GraphicsUnit.Pixel))
@@ -89,16 +94,21 @@ namespace SC_MVCAM1Lib
             }
         }
 
-        /// <summary>The part `area` (inches) of the scene at ppi, in the colour mode (2 grey, 3 black and white) and
-        /// turned by the orientation (1 = 90° right, 3 = 90° left).</summary>
+        /// <summary>The part `area` (inches) of the scene at ppi, turned by the orientation (1 = 90° right, 3 = 90° left;
+        /// drawn turned, as libgdiplus's RotateFlip corrupts memory) and in the colour mode (2 grey, 3 black and white).</summary>
         Bitmap Render(RectangleF area, float ppi)
         {
-            Bitmap bmp = new Bitmap(Math.Max(1, (int)Math.Round(area.Width * ppi)), Math.Max(1, (int)Math.Round(area.Height * ppi)), PixelFormat.Format24bppRgb);
+            int w = Math.Max(1, (int)Math.Round(area.Width * ppi)), h = Math.Max(1, (int)Math.Round(area.Height * ppi)), turn = orientation;
+            bool turned = turn == 1 || turn == 3;
+            Bitmap bmp = new Bitmap(turned ? h : w, turned ? w : h, PixelFormat.Format24bppRgb);
             lock (gate)
-                using (Graphics g = Graphics.FromImage(bmp)) DrawScene(g, area, ppi);
+                using (Graphics g = Graphics.FromImage(bmp))
+                {
+                    if (turn == 1) { g.TranslateTransform(h, 0); g.RotateTransform(90); }
+                    else if (turn == 3) { g.TranslateTransform(0, w); g.RotateTransform(270); }
+                    DrawScene(g, area, ppi);
+                }
             if (colorMode == 2 || colorMode == 3) ToGrey(bmp, colorMode == 3);
-            if (orientation == 1) bmp.RotateFlip(RotateFlipType.Rotate90FlipNone);
-            else if (orientation == 3) bmp.RotateFlip(RotateFlipType.Rotate270FlipNone);
             return bmp;
         }
 
@@ -195,18 +205,22 @@ namespace SC_MVCAM1Lib
             }
         }
 
+        /// <summary>Writes bmp in the format of the file's extension, with the save DPI (libgdiplus writes none, so the
+        /// encoding goes to ImageSharp) and, for JPEG, the quality of the compression.</summary>
         void Save(Bitmap bmp, string file)
         {
-            bmp.SetResolution(dpi, dpi);
-            string ext = Path.GetExtension(file).ToLowerInvariant();
-            ImageFormat format = ext == ".png" ? ImageFormat.Png : ext == ".bmp" ? ImageFormat.Bmp : ext == ".gif" ? ImageFormat.Gif
-                : ext == ".tif" || ext == ".tiff" ? ImageFormat.Tiff : ImageFormat.Jpeg;
+            BitmapData d = bmp.LockBits(new Rectangle(Point.Empty, bmp.Size), ImageLockMode.ReadOnly, PixelFormat.Format24bppRgb);
+            byte[] pixels = new byte[d.Width * 3 * d.Height];
+            for (int y = 0; y < d.Height; y++) Marshal.Copy(d.Scan0 + y * d.Stride, pixels, y * d.Width * 3, d.Width * 3);
+            bmp.UnlockBits(d);
+            using (SixLabors.ImageSharp.Image<Bgr24> img = SixLabors.ImageSharp.Image.LoadPixelData<Bgr24>(pixels, d.Width, d.Height))
             using (FileStream s = new FileStream(file, FileMode.Create))
             {
-                if (!format.Equals(ImageFormat.Jpeg)) { bmp.Save(s, format); return; }
-                EncoderParameters quality = new EncoderParameters(1);
-                quality.Param[0] = new EncoderParameter(Encoder.Quality, 100L - 5 * compression);
-                bmp.Save(s, Array.Find(ImageCodecInfo.GetImageEncoders(), c => c.FormatID == ImageFormat.Jpeg.Guid), quality);
+                img.Metadata.ResolutionUnits = PixelResolutionUnit.PixelsPerInch;
+                img.Metadata.HorizontalResolution = img.Metadata.VerticalResolution = dpi;
+                IImageFormat format = SixLabors.ImageSharp.Configuration.Default.ImageFormatsManager.FindFormatByFileExtension(Path.GetExtension(file).TrimStart('.')) ?? JpegFormat.Instance;
+                IImageEncoder encoder = format == JpegFormat.Instance ? new JpegEncoder { Quality = 100 - 5 * compression } : SixLabors.ImageSharp.Configuration.Default.ImageFormatsManager.FindEncoder(format);
+                img.Save(s, encoder);
             }
         }
     }

@@ -22,7 +22,13 @@ namespace SC_MVCAM1Lib
         public const int P_ID = 7750;
         public const int Firmware = 1203;
         public const int SerialNumber = 10042317;
-        public const string SerialString = "SC_50C_1004_2317";
+
+        /// <summary>The serial string. SC_CAMERA_SERIAL, when set, names another model: CheckCamLimitations reads the
+        /// model from it (e.g. SC_51G.. mono, SC_51S.. 5 MP, digits 9-10 "70".."72" A3, the only one that turns).</summary>
+        public static string SerialString
+        {
+            get { return Environment.GetEnvironmentVariable("SC_CAMERA_SERIAL") ?? "SC_50C_1004_2317"; }
+        }
 
         const int ConnectDelayMs = 800;   // like a USB camera, it connects a while after InitCameraExt
         static SC_MVCam1 active;
@@ -36,8 +42,9 @@ namespace SC_MVCAM1Lib
         DateTime initTime;
         bool initialized, live, paused;
         int connection, frames, objects, lastSerial, lastFirmware;
-        string lastSerialString = "";
-        int colorMode = 1, dpi = 300, filter, brightness = 65536, contrast = 20, laser = 1, led = 1, autoCrop, whiteBalance = 2;
+        string serialString = "", lastSerialString = "";
+        static int laser = 1, led = 1;   // the device's laser and lamp stay as they are for the next program that opens it
+        int colorMode = 1, dpi = 300, filter, brightness = 65536, contrast = 20, autoCrop, whiteBalance = 2;
         int orientation, compression = 7, bookmode, cutoff = 50, shutter = 100, sensibility = 5, animationTime, animationDirection;
         int[] pauseObject = new int[3];
         Rectangle region = Rectangle.FromLTRB(50, 50, 950, 950), selection;
@@ -63,15 +70,23 @@ namespace SC_MVCAM1Lib
             ui.Post(delegate { foreach (_DSC_MVCam1Events s in sinks.ToArray()) if (s != null) call(s); }, null);
         }
 
-        void Tick()
+        /// <summary>The camera connects a while after InitCameraExt, on its own time like a device (a caller that
+        /// polls sees it without pumping messages); the events about it come through the UI thread.</summary>
+        bool Connected()
         {
-            if (connection != 3 && (DateTime.Now - initTime).TotalMilliseconds >= ConnectDelayMs)
+            if (connection != 3 && initialized && (DateTime.Now - initTime).TotalMilliseconds >= ConnectDelayMs)
             {
                 int old = connection;
-                connection = 3; lastSerial = SerialNumber; lastFirmware = Firmware; lastSerialString = SerialString;
+                connection = 3; lastSerial = SerialNumber; lastFirmware = Firmware; lastSerialString = serialString = SerialString;
                 Raise(s => s.CamOpen());
                 Raise(s => s.ConnectionStatusChanged(old, 3));
             }
+            return connection == 3;
+        }
+
+        void Tick()
+        {
+            Connected();
             if (LookForDocument())
             {
                 int n = ++objects;
@@ -144,22 +159,22 @@ namespace SC_MVCAM1Lib
         #endregion
 
         #region identity and status
-        public int GetConnectionStatus() { return connection; }
-        public int GetStatus() { return connection; }
-        public int GetAutoBrightnessSteadyState() { return connection == 3 ? 1 : 0; }
+        public int GetConnectionStatus() { Connected(); return connection; }
+        public int GetStatus() { return GetConnectionStatus(); }
+        public int GetAutoBrightnessSteadyState() { return Connected() ? 1 : 0; }
         public int RegisterUserLicence(ref string UserLicence) { return -1; }   // a user licence is never valid here
 
         public void GetCameraDetails(ref int P_ID, ref int Firmware, ref int Serialnumber)
         {
-            bool on = connection == 3;
+            bool on = Connected();
             P_ID = on ? SC_MVCam1.P_ID : 0;
             Firmware = on ? SC_MVCam1.Firmware : 0;
             Serialnumber = on ? SerialNumber : 0;
         }
 
         public int GetSerialNumberString(ref object pvSerialNumberString) { pvSerialNumberString = GetSerialNumber(); return 0; }
-        public string GetSerialNumber() { return connection == 3 ? SerialString : ""; }
-        public int GetSerialNum() { return connection == 3 ? SerialNumber : 0; }
+        public string GetSerialNumber() { return Connected() ? serialString : ""; }
+        public int GetSerialNum() { return Connected() ? SerialNumber : 0; }
         public int GetLastConnectedSerialNumber() { return lastSerial; }
         public int GetLastConnectedFirmware() { return lastFirmware; }
         public string GetLastConnectedSerialNumberString() { return lastSerialString; }
@@ -167,7 +182,7 @@ namespace SC_MVCAM1Lib
 
         public void GetServiceStatus(ref int nInstances, ref int ConnectionStatus, ref int ButtonStatus, ref int StreamRunning, ref int FrameCounter, ref int BadFrameCounter)
         {
-            nInstances = initialized ? 1 : 0; ConnectionStatus = connection; ButtonStatus = 0;
+            nInstances = initialized ? 1 : 0; ConnectionStatus = GetConnectionStatus(); ButtonStatus = 0;
             StreamRunning = live && !paused ? 1 : 0; FrameCounter = frames; BadFrameCounter = 0;
         }
         #endregion
@@ -251,7 +266,7 @@ namespace SC_MVCAM1Lib
             else if (iQueryType == 4) { Size s = CaptureSize(); v = new[] { s.Width, s.Height, dpi, colorMode, orientation, compression, autoCrop, bookmode }; }
             else return;
             iRetVal1 = v[0]; iRetVal2 = v[1]; iRetVal3 = v[2]; iRetVal4 = v[3]; iRetVal5 = v[4]; iRetVal6 = v[5]; iRetVal7 = v[6]; iRetVal8 = v[7];
-            strRetVal1 = GetSerialNumber(); strRetVal2 = connection == 3 ? Firmware.ToString() : "";
+            strRetVal1 = GetSerialNumber(); strRetVal2 = Connected() ? Firmware.ToString() : "";
             dRetVal1 = GetBrightness(); dRetVal2 = contrast;
         }
 
@@ -260,7 +275,7 @@ namespace SC_MVCAM1Lib
             RectangleF c = ContentInches();
             float k = LivePpi();
             Rectangle r = Rectangle.Round(new RectangleF(c.X * k, c.Y * k, c.Width * k, c.Height * k));
-            status = connection == 3 ? 1 : 0; Angle = 0;
+            status = Connected() ? 1 : 0; Angle = 0;
             p1x = r.Left; p1y = r.Top; p2x = r.Right; p2y = r.Top; p3x = r.Right; p3y = r.Bottom; p4x = r.Left; p4y = r.Bottom;
         }
 
@@ -286,7 +301,7 @@ namespace SC_MVCAM1Lib
         /// 3/4 with sound) all write before returning; there is no sound here.</summary>
         public int GetLastFrameExt2(string strFilename, int AddParam)
         {
-            if (connection != 3) return -1;   // no camera connected
+            if (!Connected()) return -1;   // no camera connected
             int pages = bookmode == 1 ? 2 : 1;
             try { WritePicture(strFilename); }
             catch (Exception) { return -2; }  // the file could not be written
