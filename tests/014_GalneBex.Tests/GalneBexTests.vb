@@ -75,6 +75,17 @@ Public Class GalneBexPartsTests
     End Sub
 
     <Fact>
+    Public Sub CameraService_GivesTheDetailsOfTheConnectedCamera_OnlyAfterInit()
+        Dim aService As New GalneBex.clsSceyeService()
+        Dim pid, firmware, serialnumber As UInteger
+        Assert.False(aService.GetCameraDetails(pid, firmware, serialnumber))
+
+        Assert.True(aService.Init())
+        Assert.True(aService.GetCameraDetails(pid, firmware, serialnumber))
+        Assert.Equal(New UInteger() {SC_MVCAM1Lib.SC_MVCam1.P_ID, SC_MVCAM1Lib.SC_MVCam1.Firmware, SC_MVCAM1Lib.SC_MVCam1.SerialNumber}, {pid, firmware, serialnumber})
+    End Sub
+
+    <Fact>
     Public Sub AboutBox_Opens()
         Using f As New GalneBex.AboutBox1()
             f.m_strSerialNumberString = "SC"
