@@ -248,11 +248,11 @@ Public Partial Class Cam
 	End Sub
 
 	Public Function GetFrameAsync(ByVal strFilename As String) As Integer
-		CamControl1.GetFrameAsync(strFilename)
+		Return CamControl1.GetFrameAsync(strFilename)
 	End Function
 
 	Public Function GetFrameSync(ByVal strFilename As String) As Long
-		CamControl1.GetFrameSync(strFilename)
+		Return CamControl1.GetFrameSync(strFilename)
 	End Function
 
 	Public Function GetBrightness() As Integer
@@ -312,7 +312,7 @@ Public Partial Class Cam
 	End Sub
 
 	Public Function RegisterUserLicence(ByVal strUserLicence As String) As Integer
-		CamControl1.RegisterUserLicence(strUserLicence)
+		Return CamControl1.RegisterUserLicence(strUserLicence)
 	End Function
 
 	Public Sub SetAnimation(ByVal AnimationTime As Integer, ByVal AnimationDirection As Integer)
@@ -355,15 +355,15 @@ Public Partial Class Cam
 	End Sub
 
 	Public Function SetSaveAddParam(ByVal iSetSaveAddParam As Integer) As Integer
-		CamControl1.SetSaveAddParam(iSetSaveAddParam)
+		Return CamControl1.SetSaveAddParam(iSetSaveAddParam)
 	End Function
 
 	Public Function SetSaveColorMode(ByVal iSaveColorMode As Integer) As Integer
-		CamControl1.SetSaveColorMode(iSaveColorMode)
+		Return CamControl1.SetSaveColorMode(iSaveColorMode)
 	End Function
 
 	Public Function SetSaveDPI(ByVal iSaveDPI As Integer) As Integer
-		CamControl1.SetSaveDPI(iSaveDPI)
+		Return CamControl1.SetSaveDPI(iSaveDPI)
 	End Function
 
 	Public Sub SetSpecialFeatures(ByVal index As Long, ByVal Value As Long)
@@ -383,7 +383,7 @@ Public Partial Class Cam
 	End Sub
 
 	Public Function SetSelection(ByVal left As Short, ByVal right As Short, ByVal top As Short, ByVal bottom As Short) As Integer
-		CamControl1.SetSelection(left, right, top, bottom)
+		Return CamControl1.SetSelection(left, right, top, bottom)
 	End Function
 
 	Public Sub SetShutterWidth(ByVal iValue As Short)
