@@ -78,7 +78,7 @@ Partial Friend Class Dialog_USBunplug
     End Function
 
 	Private Sub Timer1_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Timer1.Tick
-		If Form1.StillConnected() = 0 Then
+		If sceyeform.StillConnected() = 0 Then
 			' Stop the timer first so no further tick runs while the form closes.
 			Me.Timer1.Enabled = False
 			Me.Close()

@@ -1,7 +1,6 @@
 Option Strict Off
 Option Explicit On
 Imports Microsoft.win32
-Imports Microsoft.VisualBasic.Compatibility
 Module SC_Registry
 
     ' Allow registry keys to be created or deleted.
@@ -146,7 +145,7 @@ Module SC_Registry
         RetVal = RegOpenKeyEx(HKEY_CURRENT_USER, StartFolder, 0, 8, hkey)
 
         If RetVal Then
-            Get_SubFolders = VB6.CopyArray(retArray)
+            Get_SubFolders = retArray.Clone()
             Exit Function
         End If
 
@@ -173,7 +172,7 @@ Module SC_Registry
         'close the key
         Call RegCloseKey(hkey)
 
-        Get_SubFolders = VB6.CopyArray(retArray)
+        Get_SubFolders = retArray.Clone()
 
     End Function
 
@@ -193,7 +192,7 @@ Module SC_Registry
         RetVal = RegOpenKeyEx(HKEY_CURRENT_USER, StartFolder, 0, KEY_QUERY_VALUE, hkey)
 
         If RetVal <> 0 Then
-            Get_KeyValues = VB6.CopyArray(retArray)
+            Get_KeyValues = retArray.Clone()
             Exit Function
         End If
 
@@ -219,7 +218,7 @@ Module SC_Registry
         'close the key
         Call RegCloseKey(hkey)
 
-        Get_KeyValues = VB6.CopyArray(retArray)
+        Get_KeyValues = retArray.Clone()
 
     End Function
     'UPGRADE_NOTE: Default wurde hochgestuft in Default_Renamed. Klicken Sie hier, um weitere Informationen zu erhalten.

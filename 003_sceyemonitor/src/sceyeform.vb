@@ -40,12 +40,13 @@ Partial Friend Class sceyeform
 
         ' The settings below are applied after InitCameraExt on every start.
         ocx.InitCameraExt(produkt, lizenz_produkt)
-        ocx.ShowMenu(True)
+        ocx.ShowMenu(True, "")
         ocx.SetColorMode(1)
         ocx.SetBrightness(65536)
         ocx.LaserSwitch(1)
         ocx.SetAutoDetection(0)
         ocx.SetContrast(0)
+        Play()
     End Sub
 
     Private Sub sceyeform_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles MyBase.FormClosing
@@ -61,4 +62,9 @@ Partial Friend Class sceyeform
     Public Sub Pause()
         ocx.StopLive()
     End Sub
+
+    ''' <summary>1 while the camera is connected, else 0 (Dialog_USBunplug waits for 0).</summary>
+    Public Function StillConnected() As Integer
+        Return If(ocx.GetConnectionStatus() = 3, 1, 0)
+    End Function
 End Class

@@ -337,16 +337,16 @@ Friend Class CamMenuSettings
 
     Public Sub New()
         'initialise defaults to -1
-        Colormode = -1
-        Resolution = -1
-        Light = -1
-        Laser = -1
+        m_iColormode = -1
+        m_iResolution = -1
+        m_iLight = -1
+        m_iLaser = -1
         Filter = -1
         Brightness = -1
         Orientation = -1
-        AutoCrop = -1
+        m_iAutocrop = -1
         WhiteBalance = -1
-        Contrast = -1
+        m_iContrast = -1
         Sound = -1
         Compression = -1
         Bookmode_Cutoff = 50 '  define a reasonable default
