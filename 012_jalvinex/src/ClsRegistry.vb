@@ -230,7 +230,11 @@ Public Class ClsRegistry
 
     Public Event Info(ByVal InfoText As String)
 
+#If ALRIRIO Then
+    Dim SceyeDefaultPath As String = "Software\Telratro\sceye5\AlriRio"
+#Else
     Dim SceyeDefaultPath As String = "Software\Telratro\sceye5\Sceye-Presenter"
+#End If
     Const LOGSTYLENOTHING As Integer = -1 ' Logging style
     Const LOGSTYLEEVENT As Integer = 0 ' Logging style
     Dim m_LogStyle As Integer = LOGSTYLENOTHING
@@ -274,6 +278,37 @@ Public Class ClsRegistry
         Loop
         Return profileIndex + 1
     End Function
+
+    ''' <summary>
+    ''' Gives a key below the default path a new name: its values and subkeys are copied to
+    ''' NewSubKey, then SubKey is deleted. A missing SubKey changes nothing.
+    ''' </summary>
+    Public Sub RenameSubKey(ByVal SubKey As String, ByVal NewSubKey As String)
+        Dim reg As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(SceyeDefaultPath & "\" & SubKey.TrimStart("\"c))
+        If reg Is Nothing Then
+            Log("Key not found: " & SceyeDefaultPath & "\" & SubKey, 1)
+            Exit Sub
+        End If
+        Dim newReg As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(SceyeDefaultPath & "\" & NewSubKey.TrimStart("\"c))
+        CopyKey(reg, newReg)
+        newReg.Close()
+        reg.Close()
+        DeleteRegistryFolder(SubKey)
+        Log("Key renamed  : " & SubKey & " -> " & NewSubKey)
+    End Sub
+
+    Private Shared Sub CopyKey(ByVal reg As Microsoft.Win32.RegistryKey, ByVal newReg As Microsoft.Win32.RegistryKey)
+        For Each ValueName As String In reg.GetValueNames()
+            newReg.SetValue(ValueName, reg.GetValue(ValueName), reg.GetValueKind(ValueName))
+        Next
+        For Each KeyName As String In reg.GetSubKeyNames()
+            Dim subReg As Microsoft.Win32.RegistryKey = reg.OpenSubKey(KeyName)
+            Dim newSubReg As Microsoft.Win32.RegistryKey = newReg.CreateSubKey(KeyName)
+            CopyKey(subReg, newSubReg)
+            newSubReg.Close()
+            subReg.Close()
+        Next
+    End Sub
 
     Public Sub SetLogStyle(ByVal LogStyle As Integer)
         m_LogStyle = LogStyle
