@@ -112,6 +112,13 @@ namespace AxSC_MVCAM1Lib
             if (noActiveXHosting) controlOnHandleCreated(this, e); else base.OnHandleCreated(e);
         }
 
+        /// <summary>Without the hosting the control has no mnemonics (Control's own answer); AxHost's would throw on
+        /// every character typed in the hosting form.</summary>
+        protected override bool ProcessMnemonic(char charCode)
+        {
+            return noActiveXHosting ? false : base.ProcessMnemonic(charCode);
+        }
+
         #region Event Hooking
 
         /// <summary>
