@@ -1229,8 +1229,8 @@ Partial Public Class Form2
         'VelmeVia1
         '
         Me.VelmeVia1.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.VelmeVia1.FileSaveCompression = VelmeVia.VelmeVia.SaveCompression.LZW
-        Me.VelmeVia1.FileSaveFormat = VelmeVia.VelmeVia.SaveFormat.Tiff
+        Me.VelmeVia1.FileSaveCompression = VelmeVia.VelmeVia.SaveCompression.quality_normal
+        Me.VelmeVia1.FileSaveFormat = VelmeVia.VelmeVia.SaveFormat.LZW
         Me.VelmeVia1.Location = New System.Drawing.Point(0, 0)
         Me.VelmeVia1.Name = "VelmeVia1"
         Me.VelmeVia1.ScanButtonEnabled = True

@@ -129,7 +129,7 @@ Partial Public Class Form2
 
     End Sub
 
-    Private Sub Form2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub Form2_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown, CamControl1.KeyDown
         ' The key counts as handled only when HandleKeyEvent returns True.
         If HandleKeyEvent(e, False, e.KeyCode, e.Shift, e.Alt, e.Control) Then
             e.Handled = True

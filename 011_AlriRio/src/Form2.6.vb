@@ -429,7 +429,7 @@ Partial Public Class Form2
 
 
     Private Sub PrintDocument()
-        VelmeVia1.ShowMenu(VelmeVia.VelmeVia.ShowCommand.MenuPrint, "", "", "")
+        VelmeVia1.ShowMenu(VelmeVia.VelmeVia.ShowCommand.PrintDialog, "", "", "")
         Show()
     End Sub
 
@@ -496,7 +496,7 @@ Partial Public Class Form2
             strNextFilename = ""
 
             strNextFilename = GenerateAutoSaveFilename(False) & AlternativeFileExtension(".tiff")
-            ReturnOK = VelmeVia1.ShowMenu(VelmeVia.VelmeVia.ShowCommand.MenuFileSave, strNextFilename, strArchiveFolder, strNewFilename)
+            ReturnOK = VelmeVia1.ShowMenu(VelmeVia.VelmeVia.ShowCommand.SaveAsFileDialog, strNextFilename, strArchiveFolder, strNewFilename)
 
         Else
             ReturnOK = VelmeVia1.SaveFile(strFilename)
@@ -570,6 +570,17 @@ Partial Public Class Form2
 
     End Sub
 
+    ''' <summary>
+    ''' Saves under the document's file name; a document without one goes through the save dialog.
+    ''' </summary>
+    Private Sub UserActionSave()
+        SaveFile(g_strFilename)
+    End Sub
+
+    Private Sub UserActionPrint()
+        PrintDocument()
+    End Sub
+
     Private Sub UserActionAutoSave()
         ' With an empty viewer, a snapshot from the live stream is saved and then discarded with
         ' NewFile(True). Without a live stream or with a failed snapshot (-1) nothing is saved.
@@ -638,9 +649,8 @@ Partial Public Class Form2
     Private Sub SetArchiveFolder(ByVal FolderPath As String, Optional ByVal bChangeSettings As Boolean = False)
         Dim FolderExists As Boolean = False
 
-        ' A path counts only if it is longer than 3 characters and is either UNC or has a drive
-        ' colon, so "C:\" alone is rejected and the settings folder is used instead.
-        If FolderPath.Trim.Length > 3 AndAlso (FolderPath.StartsWith("\\") Or FolderPath.Substring(1, 1) = ":") Then
+        ' "C:\" alone is rejected and the settings folder is used instead.
+        If IsArchiveFolderPath(FolderPath) Then
             FolderExists = True
         End If
 
@@ -672,6 +682,14 @@ Partial Public Class Form2
         End If
 
     End Sub
+
+    ''' <summary>
+    ''' A path counts only if it is longer than 3 characters and is UNC, has a drive colon or starts
+    ''' at the root of this machine's file system ("/").
+    ''' </summary>
+    Private Function IsArchiveFolderPath(ByVal FolderPath As String) As Boolean
+        Return FolderPath.Trim.Length > 3 AndAlso (FolderPath.StartsWith("\\") Or FolderPath.Substring(1, 1) = ":" Or FolderPath.StartsWith("/"))
+    End Function
 
     Private Function WriteLogFile(ByVal MsgText As String) As Integer
         'Also WriteLogFile as Info-function
@@ -777,11 +795,11 @@ Partial Public Class Form2
             PageCaptured = DoSnapshot(-1)
             If PageCaptured = -1 Then Exit Sub
             JPGFilename = GenerateAutoSaveFilename(False) & ".jpg"
-            VelmeVia1.ShowMenu(VelmeVia.VelmeVia.ShowCommand.MenuFileSaveAsJPG, JPGFilename, strArchiveFolder, sTmp)
+            VelmeVia1.ShowMenu(VelmeVia.VelmeVia.ShowCommand.ExportToJPG, JPGFilename, strArchiveFolder, sTmp)
         Else
 
             JPGFilename = GenerateAutoSaveFilename(False) & ".jpg"
-            VelmeVia1.ShowMenu(VelmeVia.VelmeVia.ShowCommand.MenuFileSaveAsJPG, JPGFilename, strArchiveFolder, sTmp)
+            VelmeVia1.ShowMenu(VelmeVia.VelmeVia.ShowCommand.ExportToJPG, JPGFilename, strArchiveFolder, sTmp)
         End If
         FileAndFolderRefresh(False)
     End Sub
@@ -802,10 +820,10 @@ Partial Public Class Form2
                 Dim OCRLang As String
                 OCRLang = Reg.GetStrValue("OCRLanguage", "Value", "de", False).ToLower
                 VelmeVia1.SetOCRLanguage(OCRLang)
-                VelmeVia1.ShowMenu(VelmeVia.VelmeVia.ShowCommand.MenuFileSaveAsPDFPlus, strFilename, strArchiveFolder, sTmp)
+                VelmeVia1.ShowMenu(VelmeVia.VelmeVia.ShowCommand.ExportToPDFPlus, strFilename, strArchiveFolder, sTmp)
                 NewFile(True)
             Else
-                VelmeVia1.ShowMenu(VelmeVia.VelmeVia.ShowCommand.MenuFileSaveAsPDFSmall, strFilename, strArchiveFolder, sTmp)
+                VelmeVia1.ShowMenu(VelmeVia.VelmeVia.ShowCommand.ExportToPDF, strFilename, strArchiveFolder, sTmp)
                 NewFile(True)
             End If
 
@@ -818,10 +836,10 @@ Partial Public Class Form2
                 Dim OCRLang As String
                 OCRLang = Reg.GetStrValue("OCRLanguage", "Value", "de", False).ToLower
                 VelmeVia1.SetOCRLanguage(OCRLang)
-                VelmeVia1.ShowMenu(VelmeVia.VelmeVia.ShowCommand.MenuFileSaveAsPDFPlus, strFilename, strArchiveFolder, sTmp)
+                VelmeVia1.ShowMenu(VelmeVia.VelmeVia.ShowCommand.ExportToPDFPlus, strFilename, strArchiveFolder, sTmp)
 
             Else
-                VelmeVia1.ShowMenu(VelmeVia.VelmeVia.ShowCommand.MenuFileSaveAsPDFSmall, strFilename, strArchiveFolder, sTmp)
+                VelmeVia1.ShowMenu(VelmeVia.VelmeVia.ShowCommand.ExportToPDF, strFilename, strArchiveFolder, sTmp)
             End If
             ' An existing document is cleared after PDF export only with AutoCloseAfterPDF; a
             ' snapshot taken for the export is always cleared.

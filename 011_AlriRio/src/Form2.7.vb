@@ -296,6 +296,22 @@ Partial Public Class Form2
         Cursor = Cursors.Default
     End Sub
 
+    ''' <summary>
+    ''' Stores the text of a language token as a message of the camera menu (value strKey under
+    ''' sceye_messages). An empty translation leaves the stored value in place.
+    ''' </summary>
+    Private Sub SetRegMessage(ByVal strLngToken As String, ByVal strKey As String)
+        Dim strMsg As String = gLanguage.GetText(strLngToken, "")
+        If strMsg.Length <> 0 Then
+            Dim oRegistry As New ClsRegistry
+            oRegistry.WriteStrValue("HKCU\Software\Telratro\sceye5\sceye_messages", strKey, strMsg, True)
+        End If
+    End Sub
+
+    Private Sub SetRegMessage(ByVal strLngToken As String)
+        SetRegMessage(strLngToken, strLngToken)
+    End Sub
+
     Private Sub ShowTutorialAndTipps()
     End Sub
 

@@ -135,10 +135,9 @@ Partial Public Class Form2
                         End If
                     Catch ex As Exception
                     End Try
-                    ' The path must be longer than 3 characters and be either a UNC path or start
-                    ' with a drive letter. For example "C:\" is rejected and "C:\Scans" is
-                    ' accepted. The length test runs first, so Substring(1, 1) cannot throw.
-                    If Not dir Is Nothing AndAlso strAdditionalParameter.Trim.Length > 3 AndAlso (strAdditionalParameter.StartsWith("\\") Or strAdditionalParameter.Substring(1, 1) = ":") Then
+                    ' The path must pass the archive folder check. For example "C:\" is rejected and
+                    ' "C:\Scans" is accepted.
+                    If Not dir Is Nothing AndAlso IsArchiveFolderPath(strAdditionalParameter) Then
                         SetArchiveFolder(strAdditionalParameter, False)
                         Dim bOK As Boolean = False
                         Try
@@ -365,7 +364,7 @@ Partial Public Class Form2
         If Me.WindowState = FormWindowState.Minimized Then
             Try : CamControl1.StopLive() : Catch : End Try
         Else
-            If Me.bLandatorInitialized Then
+            If Me.bSceyeInitialized Then
                 Try : CamControl1.StartLive() : Catch ex As Exception : End Try
             End If
         End If
@@ -385,7 +384,7 @@ Partial Public Class Form2
         If bChecked Then
             Dim firstregistry As New ClsRegistry
             If strDialog = "HinweisDialog_AutoCrop" Then
-                firstregistry.WriteStrValue("AddDialogs", "Auto-Crop", "0", False)
+                firstregistry.WriteStrValue("AddDialogs", "auto-crop", "0", False)
             ElseIf strDialog = "HinweisDialog_Startup" Then
                 firstregistry.WriteStrValue("AddDialogs", "Startup", "0", False)
             ElseIf strDialog = "HinweisDialog_JPGExport" Then

@@ -504,6 +504,33 @@ Partial Public Class Form2
 
     End Sub
 
+    ''' <summary>
+    ''' The camera's state: the snapshot needs a running live stream and an open (connected) camera.
+    ''' The scan buttons come on 2 s after the stream starts and go off (with the time scan) when it
+    ''' stops.
+    ''' </summary>
+    Private Sub CamControl1_Initialized() Handles CamControl1.Initialized
+        bSceyeInitialized = True
+    End Sub
+
+    Private Sub CamControl1_LiveStreamOn() Handles CamControl1.LiveStreamOn
+        gbLiveStreamOn = True
+        RibbonAction(20)
+    End Sub
+
+    Private Sub CamControl1_LiveStreamOff() Handles CamControl1.LiveStreamOff
+        gbLiveStreamOn = False
+        RibbonAction(19)
+    End Sub
+
+    Private Sub CamControl1_CamOpen() Handles CamControl1.CamOpen
+        gCameraArmOpen = True
+    End Sub
+
+    Private Sub CamControl1_CamClosed() Handles CamControl1.CamClosed
+        gCameraArmOpen = False
+    End Sub
+
     ''' --------------------------------------------------------------------------------------------------------------------------------
     ''' <summary>
     ''' Event Handler für die Cam-Control-Events "SettingsSelected"

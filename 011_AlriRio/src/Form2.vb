@@ -199,6 +199,9 @@ Partial Public Class Form2
     ''' </summary>
     Dim g_FileInfoMousePosition As Point
 
+    'Set while FileView1_MouseLeave closes the preview
+    Private g As Boolean
+
     'Sidebar menu state
     Private m_bMenuVisible As Boolean
 

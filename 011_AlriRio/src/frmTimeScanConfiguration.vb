@@ -30,7 +30,7 @@ Public Class frmTimeScanConfiguration
 
     End Sub
 
-    Private Function ConvertTrackBarValueToSeconds(ByVal iValue As Integer) As Integer
+    Friend Shared Function ConvertTrackBarValueToSeconds(ByVal iValue As Integer) As Integer
 
         Dim iTimeSeconds As Integer = 5
 

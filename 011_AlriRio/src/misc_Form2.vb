@@ -157,11 +157,18 @@ Public Module Win32Api
 
     ''' <summary>
     ''' Gets the screen's logical DPI, for example 96 at 100% scaling. Returns False if no device
-    ''' context is available, a value is not positive, or ReleaseDC fails. x and y may still be set
-    ''' when it returns False.
+    ''' context is available (also where user32 is missing or lacks GetDC, as on Mono off Windows), a value is not
+    ''' positive, or ReleaseDC fails. x and y may still be set when it returns False.
     ''' </summary>
     Public Function GetScreenResolution(ByRef x As Integer, ByRef y As Integer) As Boolean
-        Dim hDC As IntPtr = GetDC(IntPtr.Zero)
+        Dim hDC As IntPtr
+        Try
+            hDC = GetDC(IntPtr.Zero)
+        Catch ex As DllNotFoundException
+            Return False
+        Catch ex As EntryPointNotFoundException
+            Return False
+        End Try
         If Not hDC.Equals(IntPtr.Zero) Then
             x = GetDeviceCaps(hDC, LOGPIXELSX)
             y = GetDeviceCaps(hDC, LOGPIXELSY)
