@@ -234,7 +234,8 @@ Partial Public Class Multipage_Viewer
         DC_ReleasePages()
         m_strLoadedFilename = ""
         m_strLoadedPageFilename = ""
-        CleanupFolders()
+        ' A viewer that never held a page has no temp folder yet, so there is nothing to clean.
+        If m_strTempPath.Length > 0 Then CleanupFolders()
         m_bDirty = False
         Label1.Visible = False
         Application.DoEvents()
