@@ -1,0 +1,218 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Threading
+Imports Microsoft.Win32
+
+' One program at a time: the tests share the display, the registry and the camera's device state.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Starts 011's Form2 as its start command does, on settings of the test's own: the keys it writes are put
+''' back as they were on Dispose, the archive folder is a new temp folder and the camera stand-in sees the
+''' document file Document (SC_CAMERA_IMAGE).
+''' </summary>
+Friend Class Host
+    Implements IDisposable
+
+    Public Const AppKey As String = "Software\Telratro\Sceye5\AlriRio"
+    Public ReadOnly Archive As String = TempDir()
+    Public ReadOnly Document As String = Path.Combine(TempDir(), "page.png")
+    Public Form As AlriRio.Form2
+    ''' <summary>The keys the program writes: its settings, its camera menu's, the language for TWAIN, the camera
+    ''' menu's messages and the power frequency.</summary>
+    Private ReadOnly m_Saved As RegistryCopy() = Array.ConvertAll({AppKey, "Software\Telratro\Sceye5\sceye_menu\AlriRio", "Software\Telratro\Sceye5\sceye_menu2\AlriRio", "Software\Telratro\sceye5\Twain\Language", "Software\Telratro\sceye5\sceye_messages", "Software\Telratro\sceye5\sceye_service\PowerFrequency"}, Function(p) New RegistryCopy(Registry.CurrentUser, p))
+    Private ReadOnly m_bTempFolder As Boolean = Directory.Exists(Path.Combine(Path.GetTempPath(), "AlriRio"))
+
+    ''' <summary>Seeds the settings (archive folder, this version already started) and calls seed with the settings
+    ''' key before the form is made; with bStart the form is shown and the camera's scan buttons are awaited.</summary>
+    Public Sub New(Optional ByVal seed As Action(Of RegistryKey) = Nothing, Optional ByVal bStart As Boolean = True)
+        Registry.CurrentUser.DeleteSubKeyTree(AppKey, False)
+        Using k As RegistryKey = Registry.CurrentUser.CreateSubKey(AppKey)
+            k.SetValue("CurrentVersion", GetType(AlriRio.Form2).Assembly.GetName().Version.ToString())
+            k.CreateSubKey("ArchiveFolder").SetValue("Value", Archive)
+            k.CreateSubKey("ArchiveFolder_Default").SetValue("Value", Archive)
+            If seed IsNot Nothing Then seed(k)
+        End Using
+        PutDocument(Color.White)
+        Environment.SetEnvironmentVariable("SC_CAMERA_IMAGE", Document)
+        If Not bStart Then Exit Sub
+        Form = New AlriRio.Form2()
+        Form.Show()
+        WaitFor(Function() Part(Of Telerik.WinControls.UI.RadButtonElement)("RB_Snapshot").Enabled AndAlso SC_MVCAM1Lib.SC_MVCam1.CurrentPicture() IsNot Nothing, 15000)
+    End Sub
+
+    ''' <summary>Lays a new document under the camera: a 4 x 5.5 inch page of the colour.</summary>
+    Public Sub PutDocument(ByVal colour As Color)
+        Using bmp As New Bitmap(400, 550)
+            bmp.SetResolution(100, 100)
+            Using g As Graphics = Graphics.FromImage(bmp)
+                g.Clear(colour)
+                g.FillRectangle(Brushes.Black, 40, 40, 320, 30)
+            End Using
+            bmp.Save(Document, Imaging.ImageFormat.Png)
+        End Using
+    End Sub
+
+    Public ReadOnly Property Viewer() As VelmeVia.VelmeVia
+        Get
+            Return Part(Of VelmeVia.VelmeVia)("VelmeVia1")
+        End Get
+    End Property
+
+    Public ReadOnly Property Cam() As sceye_menucam2.CamControl
+        Get
+            Return Part(Of sceye_menucam2.CamControl)("CamControl1")
+        End Get
+    End Property
+
+    ''' <summary>A control, ribbon element or field of Form2, by its name in the code.</summary>
+    Public Function Part(Of T)(ByVal strName As String) As T
+        Dim f As FieldInfo = GetType(AlriRio.Form2).GetField("_" & strName, BindingFlags.Instance Or BindingFlags.NonPublic)
+        If f Is Nothing Then f = GetType(AlriRio.Form2).GetField(strName, BindingFlags.Instance Or BindingFlags.NonPublic)
+        Return CType(f.GetValue(Form), T)
+    End Function
+
+    ''' <summary>Calls a method of Form2 as its own code does.</summary>
+    Public Function [Call](ByVal strName As String, ByVal ParamArray args() As Object) As Object
+        Dim m As MethodInfo = GetType(AlriRio.Form2).GetMethods(BindingFlags.Instance Or BindingFlags.NonPublic).First(Function(x) x.Name = strName AndAlso x.GetParameters().Length = args.Length)
+        Try
+            Return m.Invoke(Form, args)
+        Catch ex As TargetInvocationException
+            Throw ex.InnerException
+        End Try
+    End Function
+
+    ''' <summary>A key pressed while the live picture has the focus: the camera control's KeyDown.</summary>
+    Public Sub Press(ByVal keyData As Keys)
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Cam, New Object() {New KeyEventArgs(keyData)})
+        Pump(100)
+    End Sub
+
+    ''' <summary>The camera's own state: GetInternalState(iType) ints.</summary>
+    Public Function CameraState(ByVal iType As Integer) As Integer()
+        Dim v(7) As Integer, s1 As String = "", s2 As String = "", d1 As Double, d2 As Double
+        Cam.GetInternalState(iType, v(0), v(1), v(2), v(3), v(4), v(5), v(6), v(7), s1, s2, d1, d2)
+        Return v
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Form IsNot Nothing Then
+            [Call]("NewFile", True)
+            Form.Close()
+            Form.Dispose()
+            Pump(300)
+        End If
+        Environment.SetEnvironmentVariable("SC_CAMERA_IMAGE", Nothing)
+        For Each copy As RegistryCopy In m_Saved
+            copy.Restore()
+        Next
+        If Not m_bTempFolder Then Directory.Delete(Path.Combine(Path.GetTempPath(), "AlriRio"), True)
+        Directory.Delete(Archive, True)
+        Directory.Delete(Path.GetDirectoryName(Document), True)
+    End Sub
+
+    Public Shared Function TempDir() As String
+        Dim d As String = Path.Combine(Path.GetTempPath(), "alririo_test_" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(d)
+        Return d
+    End Function
+
+    Public Shared Sub Pump(ByVal ms As Integer)
+        Dim until As DateTime = DateTime.Now.AddMilliseconds(ms)
+        While DateTime.Now < until
+            Application.DoEvents()
+            Thread.Sleep(10)
+        End While
+    End Sub
+
+    Public Shared Sub WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal ms As Integer = 10000)
+        Dim until As DateTime = DateTime.Now.AddMilliseconds(ms)
+        While Not condition() AndAlso DateTime.Now < until
+            Application.DoEvents()
+            Thread.Sleep(10)
+        End While
+        Assert.True(condition(), "timed out")
+    End Sub
+
+    ''' <summary>Once a form with the title appears (a modal dialog), acts on it as the user would.</summary>
+    Public Shared Sub Answer(ByVal strTitle As String, ByVal act As Action(Of Form))
+        Answer(Function(f) f.Text = strTitle, act)
+    End Sub
+
+    ''' <summary>Once a form the predicate picks appears, acts on it as the user would.</summary>
+    Public Shared Sub Answer(ByVal pick As Func(Of Form, Boolean), ByVal act As Action(Of Form))
+        Dim t As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms
+                                   If pick(f) AndAlso f.Visible Then
+                                       t.Stop()
+                                       t.Dispose()
+                                       act(f)
+                                       Exit For
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+    End Sub
+
+    ''' <summary>Clicks the dialog's button with the text (mnemonic marks aside).</summary>
+    Public Shared Sub Click(ByVal dialog As Form, ByVal strText As String)
+        Find(Of Button)(dialog, Function(b) b.Text.Replace("&", "").Replace("_", "") = strText).PerformClick()
+    End Sub
+
+    Public Shared Function Find(Of T As Control)(ByVal parent As Control, ByVal predicate As Func(Of T, Boolean)) As T
+        For Each c As Control In parent.Controls
+            If TypeOf c Is T AndAlso predicate(DirectCast(c, T)) Then Return DirectCast(c, T)
+            Dim inner As T = Find(c, predicate)
+            If inner IsNot Nothing Then Return inner
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>The number of pages of a TIFF file.</summary>
+    Public Shared Function TiffPages(ByVal strFile As String) As Integer
+        Using img As Image = Image.FromFile(strFile)
+            Return img.GetFrameCount(Imaging.FrameDimension.Page)
+        End Using
+    End Function
+End Class
+
+''' <summary>A registry subtree as it was when made; Restore puts it back so (deletes what came since).</summary>
+Friend Class RegistryCopy
+    Private ReadOnly m_Root As RegistryKey
+    Private ReadOnly m_Path As String
+    Private ReadOnly m_Values As New List(Of Tuple(Of String, String, Object, RegistryValueKind))
+    Private ReadOnly m_Keys As New List(Of String)
+
+    Public Sub New(ByVal root As RegistryKey, ByVal strPath As String)
+        m_Root = root
+        m_Path = strPath
+        Read(strPath)
+    End Sub
+
+    Private Sub Read(ByVal strPath As String)
+        Using k As RegistryKey = m_Root.OpenSubKey(strPath)
+            If k Is Nothing Then Exit Sub
+            m_Keys.Add(strPath)
+            For Each n As String In k.GetValueNames()
+                m_Values.Add(Tuple.Create(strPath, n, k.GetValue(n), k.GetValueKind(n)))
+            Next
+            For Each s As String In k.GetSubKeyNames()
+                Read(strPath & "\" & s)
+            Next
+        End Using
+    End Sub
+
+    Public Sub Restore()
+        m_Root.DeleteSubKeyTree(m_Path, False)
+        If m_Keys.Count = 0 Then Exit Sub
+        For Each p As String In m_Keys
+            m_Root.CreateSubKey(p).Close()
+        Next
+        For Each v In m_Values
+            Using k As RegistryKey = m_Root.OpenSubKey(v.Item1, True)
+                k.SetValue(v.Item2, v.Item3, v.Item4)
+            End Using
+        Next
+    End Sub
+End Class
