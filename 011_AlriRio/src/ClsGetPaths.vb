@@ -7,7 +7,7 @@ Public Class ClsGetPaths
 
     Public ReadOnly Property ProgramStartupPath() As String
         Get
-            Return Application.StartupPath
+            Return My.Application.Info.DirectoryPath
         End Get
     End Property
 
