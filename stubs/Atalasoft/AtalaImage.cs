@@ -147,7 +147,21 @@ namespace Atalasoft.Imaging
             return copy;
         }
 
-        public Graphics GetGraphics() { return Graphics.FromImage(bitmap); }
+        // The image owns the Graphics it hands out (callers draw with it and don't dispose it). It goes with the
+        // image, before the bitmap: a Graphics finalized after its bitmap crashes libgdiplus, so the image releases both.
+        private Graphics graphics;
+        public Graphics GetGraphics()
+        {
+            if (graphics == null)
+            {
+                graphics = Graphics.FromImage(bitmap);
+                GC.SuppressFinalize(graphics);
+                GC.SuppressFinalize(bitmap);
+            }
+            return graphics;
+        }
+
+        ~AtalaImage() { if (graphics != null) Dispose(); }
 
         public void FillRectangle(Rectangle rect, Color color)
         {
@@ -175,7 +189,7 @@ namespace Atalasoft.Imaging
             return ms.ToArray();
         }
 
-        public void Dispose() { bitmap?.Dispose(); }
+        public void Dispose() { graphics?.Dispose(); graphics = null; bitmap?.Dispose(); }
 
         /// <summary>Rows of the image reduced to grey (or 1-bit black and white) values 0..255.</summary>
         internal byte[][] GreyRows()
