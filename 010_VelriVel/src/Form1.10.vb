@@ -141,7 +141,13 @@ Public Module Win32Api
         Public Function GetScreenResolution(ByRef x As Integer, ByRef y As Integer) As Boolean
             ' A null window handle gives the DC of the whole screen. ReleaseDC therefore also gets
             ' a null window.
-            Dim hDC As IntPtr = GetDC(IntPtr.Zero)
+            Dim hDC As IntPtr
+            Try
+                hDC = GetDC(IntPtr.Zero)
+            Catch ex As TypeLoadException
+                ' No user32 GetDC here (Mono off Windows): no resolution is known, the font stays.
+                Return False
+            End Try
             If hDC.Equals(IntPtr.Zero) = False Then
                 x = GetDeviceCaps(hDC, LOGPIXELSX)
                 y = GetDeviceCaps(hDC, LOGPIXELSY)

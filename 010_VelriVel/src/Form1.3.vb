@@ -81,10 +81,10 @@ Partial Public Class Form1
         If strUseSceyeViewer = "0" Or strUseSceyeViewer = "1" Then
             If strUseSceyeViewer = "0" Then
                 m_bUseSceyeViewer = False
-                RTButton_UseSceyeViewer.ToggleState = Telerik.WinControls.Enumerations.ToggleState.Off
+                RTButton_UseLandatorViewer.ToggleState = Telerik.WinControls.Enumerations.ToggleState.Off
             Else
                 m_bUseSceyeViewer = True
-                RTButton_UseSceyeViewer.ToggleState = Telerik.WinControls.Enumerations.ToggleState.On
+                RTButton_UseLandatorViewer.ToggleState = Telerik.WinControls.Enumerations.ToggleState.On
             End If
         End If
 

@@ -375,7 +375,7 @@ Partial Public Class Form1
 
         ' look for last backslash
         For iFrom = strFilename.Length - 1 To 0 Step -1
-            If strFilename.Substring(iFrom, 1) = "\" Then
+            If strFilename.Substring(iFrom, 1) = "\" Or strFilename.Substring(iFrom, 1) = "/" Then
                 Exit For
             End If
         Next iFrom
@@ -811,16 +811,16 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Here On stores "0" and clears the flag, while Off stores "1" and sets it. Code that reads
-    ''' this setting must follow the same mapping.
+    ''' The click has already toggled the button: On stores "1" and sets the flag, Off stores "0"
+    ''' and clears it, the mapping ReadRegistryAndInitValues reads back at the next start.
     ''' </summary>
     Private Sub RTB_UseLandatorViewer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RTButton_UseLandatorViewer.Click
         If RTButton_UseLandatorViewer.ToggleState = Telerik.WinControls.Enumerations.ToggleState.On Then
-            m_clsRegistry.WriteStrValue("", "UseLandatorViewer", "0", False)
-            m_bUseLandatorViewer = False
+            m_clsRegistry.WriteStrValue("", "UseSceyeViewer", "1", False)
+            m_bUseSceyeViewer = True
         ElseIf RTButton_UseLandatorViewer.ToggleState = Telerik.WinControls.Enumerations.ToggleState.Off Then
-            m_clsRegistry.WriteStrValue("", "UseLandatorViewer", "1", False)
-            m_bUseLandatorViewer = True
+            m_clsRegistry.WriteStrValue("", "UseSceyeViewer", "0", False)
+            m_bUseSceyeViewer = False
         End If
     End Sub
 

@@ -222,6 +222,8 @@ Partial Public Class Form1
       Else
          PageBufferThumb.ThumbnailOffset = New Point(15, 0)
       End If
+      ' Each page that arrives starts the wait for the next one anew.
+      RestartPageTimeout()
 
       If bWithRefreshTimer = True Then
          m_tmrRefreshTimer.Enabled = True
@@ -271,7 +273,7 @@ Partial Public Class Form1
          SetLanguageTextAndToolTipText(RTButton_InsertBarcodeSeparatorPage, "SBE_TButton_InsertBarcodeSeparatorPage")
          SetLanguageTextAndToolTipText(RTButton_Preview, "SBE_TButton_Preview")
          SetLanguageTextAndToolTipText(RTButton_Sound, "SBE_TButton_Sound")
-         SetLanguageTextAndToolTipText(RTButton_UseSceyeViewer, "SBE_TButton_UseSceyeViewer")
+         SetLanguageTextAndToolTipText(RTButton_UseLandatorViewer, "SBE_TButton_UseSceyeViewer")
 
          SetLanguageTextAndToolTipText(RB_AdjustTimeSettings, "Ribbonbar_Button_SoftwareSettings")
          SetLanguageTextAndToolTipText(Group_Settings_TimeSettings, "Ribbonbar_Settings")

@@ -1003,7 +1003,7 @@ Partial Public Class Form1
         Using oTempImage As New AtalaImage(strFilename)
 
             ' The thumbnail fits within 320 x 320 and is saved as JPEG at quality 30.
-            Dim oThumbCreator As New Thumbnail(New Size(320, 320))
+            Dim oThumbCreator As New Atalasoft.Imaging.ImageProcessing.Thumbnail(New Size(320, 320))
             Dim oThumbnail As Atalasoft.Imaging.AtalaImage
             Dim strThumbname As String
 

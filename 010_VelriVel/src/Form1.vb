@@ -102,7 +102,7 @@ Partial Public Class Form1
     Friend WithEvents ToolStripProgressBar1 As System.Windows.Forms.ToolStripProgressBar
     Friend WithEvents ToolStripStatusLabel3 As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents CtxMenu_RenameFile As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents CamControl1 As landator_menucam2.CamControl
+    Friend WithEvents CamControl1 As sceye_menucam2.CamControl
     Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
     ''' <summary>
     ''' ProgressData is a type nested in Form1. The field holds the progress state that the progress
@@ -209,8 +209,8 @@ Partial Public Class Form1
     '                  mytf_tif = tiff 1 seite tif
     Private m_iPageTimeoutCount As Integer
 
-    Private mytf_jpg As TiffEncoder
-    Private mytf_tif As TiffEncoder
+    Private mytf_jpg As New TiffEncoder
+    Private mytf_tif As New TiffEncoder
 
     'Variables for Timer 
 
@@ -240,7 +240,7 @@ Partial Public Class Form1
     ''' before any code locks on them. Each one serialises only the code that locks on that same
     ''' object.
     ''' </summary>
-    Private m_objDoRefresh1Lock As Object
-    Private m_objDoRefresh2Lock As Object
+    Private m_objDoRefresh1Lock As New Object
+    Private m_objDoRefresh2Lock As New Object
 
 End Class

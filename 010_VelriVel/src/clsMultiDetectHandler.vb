@@ -186,8 +186,8 @@ Public Class clsMultiDetectHandler
         strExtension = ""
         SplitBasePathAndFilenameAndExtension(strInputFilename, strBasePath, strFilename, strExtension)
         ' The left page is always index 0 and the right page index 1.
-        strOutputFilenameLeft = strBasePath & strFilename & "_left"
-        strOutputFilenameRight = strBasePath & strFilename & "_right"
+        strOutputFilenameLeft = strBasePath & "\" & strFilename & "_left"
+        strOutputFilenameRight = strBasePath & "\" & strFilename & "_right"
 
         If strOutputFilenameLeft.Trim.Length > 0 Then
             If (iAlternativeExtension = 0) Then
