@@ -112,6 +112,13 @@ namespace AxSC_MVCAM1Lib
             if (noActiveXHosting) controlOnHandleCreated(this, e); else base.OnHandleCreated(e);
         }
 
+        /// <summary>The host form asks every control for mnemonics on each typed character (Space, Enter); without
+        /// the hosting the camera has none, as Control answers, where AxHost's would throw.</summary>
+        protected override bool ProcessMnemonic(char charCode)
+        {
+            return noActiveXHosting ? false : base.ProcessMnemonic(charCode);
+        }
+
         #region Event Hooking
 
         /// <summary>

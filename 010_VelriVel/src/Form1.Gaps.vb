@@ -59,6 +59,14 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
+    ''' The camera connects on its own time after InitCam (and may go away): capture is offered while
+    ''' it is connected (status 3), as the Load sets it from the status it finds.
+    ''' </summary>
+    Private Sub CamControl1_ConnectionStatusChanged(ByVal OldStatus As Long, ByVal NewStatus As Long) Handles CamControl1.ConnectionStatusChanged
+        SetButtonsActive(NewStatus = 3)
+    End Sub
+
+    ''' <summary>
     ''' After the pause: with auto-capture on, the new document is captured as the Scan button
     ''' does it, unless a dialog holds snapshots back.
     ''' </summary>
