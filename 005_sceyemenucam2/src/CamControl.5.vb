@@ -96,11 +96,12 @@ Partial Public Class CamControl
             Me.CtrlContrastTrackbar1.Value = m_iContrastWish
 
             ' Laser and light are read back so that both the stored settings and the button images
-            ' match the camera.
+            ' match the camera; a host's switch given before the connection and not yet written
+            ' stays and goes to the camera instead.
             SyncLock m_objSyncLockCamMenuUserSettings
 
                 ' set laser state
-                If AxSC_MVCam11.GetLaserStatus() = 1 Then
+                If If(m_CamMenuUserSettings.IsSettingDirty_Laser, m_CamMenuUserSettings.Laser, AxSC_MVCam11.GetLaserStatus()) = 1 Then
                     m_CamMenuUserSettings.Laser = 1
                     Me.MainMenuButton_Laser.Image = ImageList1.Images("Laser-on.png")
                 Else
@@ -109,7 +110,7 @@ Partial Public Class CamControl
                 End If
 
                 ' set led state
-                If AxSC_MVCam11.GetLEDStatus() = 1 Then
+                If If(m_CamMenuUserSettings.IsSettingDirty_Light, m_CamMenuUserSettings.Light, AxSC_MVCam11.GetLEDStatus()) = 1 Then
                     m_CamMenuUserSettings.Light = 1
                     Me.MainMenuButton_Light.Image = ImageList1.Images("Light-on.png")
                 Else
