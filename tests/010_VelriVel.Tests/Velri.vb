@@ -18,8 +18,13 @@ Friend Class Velri
 
     Public Shared ReadOnly WorkFolder As String = Path.Combine(Path.GetTempPath(), "sceye-belegerfassung")
     Private Shared ReadOnly Folders As String() = {WorkFolder, Path.Combine(Path.GetTempPath(), "sceye-OCR")}
-    Private Const RegRoot As String = "Software\Telratro"
-    Private Const AppKey As String = RegRoot & "\sceye5\velrivel"
+    Private Const RegRoot As String = "Software\Telratro\sceye5"
+    Private Const AppKey As String = RegRoot & "\velrivel"
+    ''' <summary>The keys the program writes (its own, the camera menu's profile of it, the messages for the camera control,
+    ''' the TWAIN hand-over) and the language the tests choose; other programs' keys stay untouched.</summary>
+    Private Shared ReadOnly GuardedKeys As String() = {AppKey, RegRoot & "\sceye_menu\VelriVel", RegRoot & "\sceye_menu2\VelriVel",
+                                                RegRoot & "\sceye_messages", RegRoot & "\Twain\AutoFeed", RegRoot & "\alririo\Language"}
+    Private ReadOnly m_Existing As New List(Of String)
 
     Public Form As VelriVel.Form1
     Public ReadOnly Document As String
@@ -30,8 +35,15 @@ Friend Class Velri
     ''' <summary>Guards registry and folders, seeds what a returning user has (the intro seen, the language, values
     ''' given as "name=value"), then Start unless bStart is False.</summary>
     Public Sub New(Optional ByVal values As String() = Nothing, Optional ByVal bStart As Boolean = True)
-        SaveRegistry(RegRoot)
-        Registry.CurrentUser.DeleteSubKeyTree(RegRoot, False)
+        For Each strKey As String In GuardedKeys
+            For Each strAncestor As String In Ancestors(strKey)
+                Using k As RegistryKey = Registry.CurrentUser.OpenSubKey(strAncestor)
+                    If k IsNot Nothing AndAlso Not m_Existing.Contains(strAncestor) Then m_Existing.Add(strAncestor)
+                End Using
+            Next
+            SaveRegistry(strKey)
+            Registry.CurrentUser.DeleteSubKeyTree(strKey, False)
+        Next
         For Each strFolder As String In Folders
             If Directory.Exists(strFolder) Then Directory.Move(strFolder, strFolder & m_strSaved)
         Next
@@ -43,7 +55,7 @@ Friend Class Velri
                 k.SetValue(strValue.Split("="c)(0), strValue.Split("="c)(1))
             Next
         End Using
-        Using k As RegistryKey = Registry.CurrentUser.CreateSubKey(RegRoot & "\sceye5\alririo\Language")
+        Using k As RegistryKey = Registry.CurrentUser.CreateSubKey(RegRoot & "\alririo\Language")
             k.SetValue("Value", "English")
         End Using
         Document = Path.Combine(WorkFolder & m_strSaved & "_doc", "document.png")
@@ -205,11 +217,28 @@ Friend Class Velri
             If Directory.Exists(strFolder) Then Directory.Delete(strFolder, True)
             If Directory.Exists(strFolder & m_strSaved) Then Directory.Move(strFolder & m_strSaved, strFolder)
         Next
-        Registry.CurrentUser.DeleteSubKeyTree(RegRoot, False)
+        For Each strKey As String In GuardedKeys
+            Registry.CurrentUser.DeleteSubKeyTree(strKey, False)
+        Next
         For Each v In m_Registry
             Using k As RegistryKey = Registry.CurrentUser.CreateSubKey(v.Item1)
                 If v.Item2 IsNot Nothing Then k.SetValue(v.Item2, v.Item3, v.Item4)
             End Using
         Next
+        For Each strKey As String In GuardedKeys
+            For Each strAncestor As String In Ancestors(strKey).Reverse()
+                If m_Existing.Contains(strAncestor) Then Continue For
+                Using k As RegistryKey = Registry.CurrentUser.OpenSubKey(strAncestor)
+                    If k Is Nothing OrElse k.SubKeyCount > 0 OrElse k.ValueCount > 0 Then Continue For
+                End Using
+                Registry.CurrentUser.DeleteSubKey(strAncestor, False)
+            Next
+        Next
     End Sub
+
+    ''' <summary>The key's parents from Software\Telratro down (the key itself left out).</summary>
+    Private Shared Function Ancestors(ByVal strKey As String) As String()
+        Dim parts As String() = strKey.Split("\"c)
+        Return Enumerable.Range(2, parts.Length - 2).Select(Function(n) String.Join("\", parts.Take(n))).ToArray()
+    End Function
 End Class
