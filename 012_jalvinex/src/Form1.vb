@@ -37,8 +37,8 @@ Public Class Form1
     Private Sub Form1_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         ' Set first so that Resize events raised while closing return early.
         m_bExit = True
-        ScrCtrl.m_bExitcontrol = True
         ScrCtrl.DisableLargePreview()
+        ScrCtrl.m_bExitcontrol = True
         ScrCtrl.Hide()
         ' Closing ScrCtrl raises ScrCtrl_FormClosing, which stops the live feed. ScrCtrl is only
         ' created in Form1_Load.

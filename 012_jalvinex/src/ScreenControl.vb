@@ -107,8 +107,8 @@ Public Class ScreenControl
 
     Private Sub ScreenControl_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Errors while shutting down the intro control are ignored so closing always proceeds.
-        m_IntroHelp.Parent = Nothing
         If Not m_IntroHelp Is Nothing Then
+            m_IntroHelp.Parent = Nothing
             Try
                 m_IntroHelp.ExitControl()
             Catch ex As Exception
@@ -371,10 +371,10 @@ Public Class ScreenControl
         ' Presses within the one-second TimerVolumeCtrl interval are summed and applied in one
         ' SetVolume call.
         If e.KeyCode = Keys.VolumeUp Or e.KeyCode = Keys.VolumeDown Then
-            ' VolumeUp lowers the counter and VolumeDown raises it, and the tick adds the counter
+            ' VolumeUp raises the counter and VolumeDown lowers it, and the tick adds the counter
             ' to the current volume.
-            If e.KeyCode = Keys.VolumeUp Then g_VolumeClickCounter -= 1
-            If e.KeyCode = Keys.VolumeDown Then g_VolumeClickCounter += 1
+            If e.KeyCode = Keys.VolumeUp Then g_VolumeClickCounter += 1
+            If e.KeyCode = Keys.VolumeDown Then g_VolumeClickCounter -= 1
             TimerVolumeCtrl.Enabled = True
         End If
     End Sub
@@ -406,7 +406,7 @@ Public Class ScreenControl
 
         iVolume = MyAudioMixerHelper.GetVolume()
         ' Each queued click moves the volume by 2621.4 units, rounded when stored. Example: two
-        ' VolumeDown presses give a counter of +2, so the volume rises by 5242.8, stored as 5243.
+        ' VolumeUp presses give a counter of +2, so the volume rises by 5242.8, stored as 5243.
         ' 25 clicks span 65535.
         iVolume = iVolume + g_VolumeClickCounter * 2621.4
         MyAudioMixerHelper.SetVolume(iVolume)
@@ -472,8 +472,6 @@ Public Class ScreenControl
                     m_BitmapWidth = 1372
                     m_BitmapHeight = 1832
                 End If
-            ElseIf camID = 7040 Then
-
             Else
                 m_BitmapWidth = 1536
                 m_BitmapHeight = 2048
@@ -786,14 +784,8 @@ Public Class ScreenControl
         '
         ' Init path.
         '
-        m_strTempFolder = System.IO.Path.GetTempPath
-        ' GetTempPath normally ends in a backslash. Either way m_strTempFolder ends in one, which
-        ' the page and zip file names rely on.
-        If m_strTempFolder.EndsWith("\") Then
-            m_strTempFolder = m_strTempFolder & "sceye-presenter\"
-        Else
-            m_strTempFolder = m_strTempFolder & "\sceye-presenter\"
-        End If
+        ' m_strTempFolder ends in a separator, which the page and zip file names rely on.
+        m_strTempFolder = System.IO.Path.Combine(System.IO.Path.GetTempPath, "sceye-presenter") & System.IO.Path.DirectorySeparatorChar
         If System.IO.Directory.Exists(m_strTempFolder) = False Then
             Try
                 System.IO.Directory.CreateDirectory(m_strTempFolder)
@@ -1227,7 +1219,7 @@ Public Class ScreenControl
                 Dim data(fs.Length - 1) As Byte
                 fs.Read(data, 0, data.Length)
                 ' Only the file name is stored in the archive, without folders.
-                Dim ze As New ICSharpCode.SharpZipLib.Zip.ZipEntry(FilePath.Split(New Char() {"\"c})(FilePath.Split(New Char() {"\"c}).Length - 1))
+                Dim ze As New ICSharpCode.SharpZipLib.Zip.ZipEntry(System.IO.Path.GetFileName(FilePath))
                 ze.DateTime = DateTime.Now
                 ze.Size = fs.Length
                 ZipStream.PutNextEntry(ze)
@@ -1384,9 +1376,8 @@ Public Class ScreenControl
                     m_BitmapWidth = 1374
                     m_BitmapHeight = 1832
                 End If
-            ElseIf camID = 7040 Then
-                ' Wenncam
             Else
+                ' Wenncam (7040) and the others
                 m_BitmapWidth = 1536
                 m_BitmapHeight = 2048
             End If
@@ -1729,7 +1720,6 @@ Public Class ScreenControl
     End Sub
 
     Private Sub ScreenControl_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
-        MsgBox("keydown")
     End Sub
 
     Private Sub RB_PrintScreen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RB_PrintScreen.Click
