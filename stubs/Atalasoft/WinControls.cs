@@ -334,7 +334,10 @@ namespace Atalasoft.Imaging.WinControls
             GetImage?.Invoke(this, args);
             e.HasMorePages = args.HasMorePages;
             if (args.Image == null) return;
-            args.Image.Draw(e.Graphics, Placement(args.Image, args.PageSettings, ScaleMode));
+            // Placed in points: Mono's printer graphics draws images 100/72 too large in its default unit (1/100 inch).
+            var at = Placement(args.Image, args.PageSettings, ScaleMode);
+            e.Graphics.PageUnit = GraphicsUnit.Point;
+            args.Image.Draw(e.Graphics, Rectangle.Round(new RectangleF(at.X * 0.72f, at.Y * 0.72f, at.Width * 0.72f, at.Height * 0.72f)));
         }
 
         /// <summary>Where the image goes on the page for the scale mode, in hundredths of an inch.</summary>
