@@ -17,6 +17,7 @@ Friend Module Presenter
     Private UiThread As Thread
     Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic
     Public Const PresenterKey As String = "Software\Telratro\Sceye5\sceye-presenter"
+    Private Const InstallKey As String = "Software\Telratro\sceye5"
     Private ReadOnly DotNet30 As String = "Software\Microsoft\NET Framework Setup\NDP\v3.0\Setup"
     Public ReadOnly PageFolder As String = Path.Combine(Path.GetTempPath(), "sceye-presenter")
     Public ReadOnly Docs As String = Path.Combine(Path.GetTempPath(), "jalvinex_test_" & Guid.NewGuid().ToString("N"))
@@ -36,13 +37,17 @@ Friend Module Presenter
         End If
         Work.Add(Sub()
                      Dim user = KeepKeys(Registry.CurrentUser, PresenterKey, "Software\Telratro\Sceye5\sceye_service\controlling", "Software\Telratro\Sceye5\sceye_menu2")
-                     Dim machine = KeepKeys(Registry.LocalMachine, DotNet30)
+                     Dim machine = KeepKeys(Registry.LocalMachine, DotNet30, InstallKey)
                      Dim pagesAside = PageFolder & ".aside-" & Guid.NewGuid().ToString("N")
                      Dim camera = Environment.GetEnvironmentVariable("SC_CAMERA_IMAGE")
                      Try
                          If Directory.Exists(PageFolder) Then Directory.Move(PageFolder, pagesAside)
                          ' A Windows machine with .NET 3.0 holds this value; the start reads it (presenter.ini is present).
                          Registry.LocalMachine.CreateSubKey(DotNet30).SetValue("InstallSuccess", 1, RegistryValueKind.DWord)
+                         ' No installed registration program: the start's licence reminder finds none to run (and wait for).
+                         Using k = Registry.LocalMachine.OpenSubKey(InstallKey, True)
+                             If k IsNot Nothing Then k.DeleteValue("InstPath", False)
+                         End Using
                          ' A user of this version with the picture upright: no intro covers the view.
                          Using k = Registry.CurrentUser.CreateSubKey(PresenterKey)
                              k.SetValue("CurrentVersion", AppInfo("Version").ToString())
@@ -62,7 +67,7 @@ Friend Module Presenter
                      End Try
                      done.Set()
                  End Sub)
-        done.Wait()
+        Assert.True(done.Wait(TimeSpan.FromMinutes(3)), "the program stopped answering (a dialog or a blocking call)")
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
     End Sub
 
