@@ -563,7 +563,7 @@ Public Class ClsSettings
 
         ' The default of -1 means a missing value keeps the current SelectionType. The
         ' profile's selection rectangle is not read here.
-        strReg = Registry.GetStrValue(strProfile, "AutoCrop", "-1", False)
+        strReg = Registry.GetStrValue(strProfile, "SelectionType", "-1", False)
         iTemp = CInt(CLng(strReg))
         If iTemp >= 0 Then
             Me.SelectionType = iTemp

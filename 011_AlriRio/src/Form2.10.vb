@@ -327,8 +327,9 @@ Partial Public Class Form2
 
 #Region " Shortcuts "
     ''' <summary>
-    ''' The resolution is scaled by 100, so 3 becomes 300. Any nonzero laser or light value means
-    ''' on. White balance 0 runs a manual calibration: SetSpecialFeatures runs after the first
+    ''' The resolution is scaled by 100, so 3 becomes 300. -1 is a value the menu did not change:
+    ''' the setting keeps its value (the other setters ignore it). Any other nonzero laser or light
+    ''' value means on. White balance 0 runs a manual calibration: SetSpecialFeatures runs after the first
     ''' message box is closed, and the second message box follows it.
     ''' </summary>
     Private Sub CamControl1_SettingsSelected2(ByVal iColormode As Integer, ByVal iResolution As Integer, ByVal iFilter As Integer, ByVal iLaser As Integer, ByVal iLight As Integer, ByVal iAutoCrop As Integer, ByVal iOrientation As Integer, ByVal iWhiteBalance As Integer, ByVal iContrast As Integer, ByVal iBrightness As Integer, ByVal iPlaySnapshotWav As Integer, ByVal iCompression As Integer) Handles CamControl1.SettingsSelected2
@@ -336,11 +337,11 @@ Partial Public Class Form2
         gSettings.SnapshotColormode = iColormode
         gSettings.SnapshotResolution = iResolution * 100
         gSettings.SnapshotFilter = iFilter
-        gSettings.LaserSwitch = iLaser <> 0
-        gSettings.LEDSwitch = iLight <> 0
+        If iLaser <> -1 Then gSettings.LaserSwitch = iLaser <> 0
+        If iLight <> -1 Then gSettings.LEDSwitch = iLight <> 0
 
         gSettings.Contrast = iContrast
-        gSettings.Brightness = iBrightness
+        If iBrightness <> -1 Then gSettings.Brightness = iBrightness
 
         If iWhiteBalance = 0 Then
             gbAutoWhiteBalance = False

@@ -40,8 +40,6 @@ Partial Public Class Form2
         m_tmrSnapshotTasks.Enabled = False
         Threading.Thread.Sleep(100)
 
-        Timer_SetFormMaxSize = Nothing
-
         'Se contains saving dialog
         Dim result As DialogResult
 
@@ -52,7 +50,8 @@ Partial Public Class Form2
         Dim y2 As Integer
 
         ' Cancel or Abort on the save dialog stops the close and returns early, so the settings
-        ' are not saved and the camera keeps running. No closes without saving.
+        ' are not saved and the camera and the timers stopped above keep running. No closes
+        ' without saving.
         If VelmeVia1.IsDocumentDirty Then
             result = NewFileSecurityDialog()
             Me.Show()
@@ -63,9 +62,13 @@ Partial Public Class Form2
                 Case DialogResult.No
                 Case DialogResult.Cancel, DialogResult.Abort
                     e.Cancel = True
+                    m_tmrSnapshotTasks.Enabled = True
+                    If Not Timer_SetFormMaxSize Is Nothing Then Timer_SetFormMaxSize.Enabled = True
                     Exit Sub
             End Select
         End If
+
+        Timer_SetFormMaxSize = Nothing
 
         ' The selection has to be read while the camera is still running, before StopLive and
         ' ExitControl below. If GetSelection throws, the stored selection stays unchanged.

@@ -524,12 +524,13 @@ Partial Public Class Form2
 
     ''' <summary>
     ''' The static flag stops a second call from running while one is already in progress.
-    ''' m_IntroHelp must be assigned before this is called, because the constructor leaves it as
-    ''' Nothing.
+    ''' The start-up tick makes m_IntroHelp (the constructor leaves it as Nothing); until then
+    ''' there is no help to show.
     ''' </summary>
     Private Sub ShowHelp()
         Static bLock As Boolean
 
+        If m_IntroHelp Is Nothing Then Exit Sub
         If bLock = True Then Exit Sub
         bLock = True
 
@@ -649,13 +650,13 @@ Partial Public Class Form2
 
         Dim myFiles As System.IO.FileInfo()
 
-        myFiles = myDir.GetFiles(AlternativeFileExtension("sceye*.tiff"))
+        myFiles = myDir.GetFiles("sceye_*.jpg")
         Dim i As Int32 = myFiles.GetLength(0)
 
         If i > 0 Then
             Dim strTempName As String = myFiles(i - 1).Name
-            strTempName = strTempName.Substring(0, strTempName.Length - 5)
-            strTempName = strTempName.Substring(5)
+            strTempName = strTempName.Substring(0, strTempName.Length - 4)
+            strTempName = strTempName.Substring(6)
             Dim mytemp As Int64
             Dim newval As Int32
             Try
@@ -667,11 +668,11 @@ Partial Public Class Form2
             End Try
 
 
-            ' From the last listed file, this strips a five-character extension and the
-            ' five-letter prefix, so "sceye0012.tiff" gives 13. If the name is not numeric, i
-            ' stays at the file count. The loop then moves on until the four-digit name is unused.
-            ' An empty folder returns 0.
-            Do Until System.IO.File.Exists(AlternativeFileExtension(strTempPath & "\sceye" & i.ToString("0000") & ".tiff")) = False
+            ' From the last listed snapshot, this strips the extension ".jpg" and the prefix
+            ' "sceye_", so "sceye_0012.jpg" gives 13. If the name is not numeric, i stays at the
+            ' file count. The loop then moves on until the four-digit name is unused. An empty
+            ' folder returns 0.
+            Do Until System.IO.File.Exists(strTempPath & "\sceye_" & i.ToString("0000") & ".jpg") = False
                 i = i + 1
             Loop
         End If

@@ -4,14 +4,6 @@ Imports Telerik.WinControls.UI
 
 Public Class DocumentTests
 
-    Private Shared Sub Scan(ByVal h As Host, ByVal iPages As Integer)
-        For i As Integer = 1 To iPages
-            Dim n As Integer = h.Viewer.PageCount
-            h.Part(Of RadButtonElement)("RB_Snapshot").PerformClick()
-            Host.WaitFor(Function() h.Viewer.PageCount = n + 1)
-        Next
-    End Sub
-
     <Fact>
     Public Sub AutoCropCompactModeAndKeys_ReachTheCamera()
         Using h As New Host()
@@ -45,16 +37,16 @@ Public Class DocumentTests
     <Fact>
     Public Sub SaveAndAutosave_WriteTheDocumentAsMultiPageTiffInTheArchive()
         Using h As New Host()
-            Scan(h, 2)
+            Host.Scan(h, 2)
             ' a new document: the save dialog proposes a date name in the archive folder
-            Host.Answer(Function(f) f.GetType().Name = "DialogForm", Sub(f) Host.Click(f, "Save"))
+            Host.Answer(AddressOf Host.IsSaveDialog, Sub(f) Host.Click(f, "Save"))
             h.Press(Keys.Control Or Keys.S)
             Dim saved As String = Directory.GetFiles(h.Archive).Single()
             Assert.Equal(2, Host.TiffPages(saved))
             Assert.False(h.Viewer.IsDocumentDirty)
 
             ' the next save writes the same file without asking
-            Scan(h, 1)
+            Host.Scan(h, 1)
             h.Press(Keys.Control Or Keys.S)
             Assert.Equal(3, Host.TiffPages(Directory.GetFiles(h.Archive).Single()))
 
@@ -68,9 +60,63 @@ Public Class DocumentTests
     End Sub
 
     <Fact>
+    Public Sub CutCopyAndSaveAs_WorkOnTheSelectionAndWriteANewFile()
+        Using h As New Host()
+            Host.Scan(h, 1)
+            Dim page As New Rectangle(Point.Empty, PageSize(h))
+            Dim top As New Rectangle(0, 0, page.Width, page.Height \ 3)   ' holds the document's black bar
+            Assert.True(Darkest(h, top) < 100)
+
+            ' cut: the selection is taken out of the page (left white)
+            h.Viewer.SendKeyCommand(VelmeVia.VelmeVia.KeyCommand.key_ViewerZoomIn)
+            Dim workspace As Atalasoft.Imaging.WinControls.WorkspaceViewer = Host.Find(Of Atalasoft.Imaging.WinControls.WorkspaceViewer)(h.Viewer, Function(w) True)
+            Host.WaitFor(Function() workspace.Visible AndAlso workspace.Image IsNot Nothing)
+            workspace.Selection.Bounds = top
+            h.Part(Of RadButtonElement)("RB_Cut").PerformClick()
+            Assert.True(Darkest(h, top) > 200)
+            Assert.Equal(page.Size, PageSize(h))
+
+            ' copy: the page goes to the clipboard
+            Clipboard.Clear()
+            h.Part(Of RadButtonElement)("RB_Copy").PerformClick()
+            Assert.True(Clipboard.ContainsImage())
+
+            ' save as: a new file in the archive folder, with the cut page
+            Host.Answer(AddressOf Host.IsSaveDialog, Sub(f) Host.Click(f, "Save"))
+            h.Part(Of RadButtonElement)("RB_Saveas").PerformClick()
+            Dim saved As String = Directory.GetFiles(h.Archive).Single()
+            Assert.Equal(1, Host.TiffPages(saved))
+            Assert.False(h.Viewer.IsDocumentDirty)
+        End Using
+    End Sub
+
+    Private Shared Function PageSize(ByVal h As Host) As Size
+        Using img As New Atalasoft.Imaging.AtalaImage(PageFile(h))
+            Return img.Size
+        End Using
+    End Function
+
+    ''' <summary>The darkest grey value inside the rectangle of the first page.</summary>
+    Private Shared Function Darkest(ByVal h As Host, ByVal r As Rectangle) As Integer
+        Using img As New Atalasoft.Imaging.AtalaImage(PageFile(h)), bmp As Bitmap = img.ToBitmap()
+            Dim least As Integer = 255
+            For y As Integer = r.Top To r.Bottom - 1 Step 3
+                For x As Integer = r.Left To r.Right - 1 Step 3
+                    least = Math.Min(least, CInt(bmp.GetPixel(x, y).GetBrightness() * 255))
+                Next
+            Next
+            Return least
+        End Using
+    End Function
+
+    Private Shared Function PageFile(ByVal h As Host) As String
+        Return DirectCast(h.Viewer.Controls(0), VelmeVia.Multipage_Viewer).DC_GetPageFilename(0)
+    End Function
+
+    <Fact>
     Public Sub CloseDocument_AsksFirstWhenTheDocumentChanged()
         Using h As New Host()
-            Scan(h, 1)
+            Host.Scan(h, 1)
             Dim language As Object = h.Part(Of Object)("gLanguage")
             Dim title As String = CStr(language.GetType().GetMethod("GetText").Invoke(language, {"NewFile_AktuellesDokumentSpeichern_Hinweis_Text", ""}))
             Dim closeDoc As RadButtonElement = h.Part(Of RadButtonElement)("RB_CloseDoc")

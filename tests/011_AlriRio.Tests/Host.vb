@@ -1,5 +1,6 @@
 Imports System.IO
 Imports System.Reflection
+Imports System.Text.RegularExpressions
 Imports System.Threading
 Imports Microsoft.Win32
 
@@ -23,15 +24,15 @@ Friend Class Host
     Private ReadOnly m_Saved As RegistryCopy() = Array.ConvertAll({AppKey, "Software\Telratro\Sceye5\sceye_menu\AlriRio", "Software\Telratro\Sceye5\sceye_menu2\AlriRio", "Software\Telratro\sceye5\Twain\Language", "Software\Telratro\sceye5\sceye_messages", "Software\Telratro\sceye5\sceye_service\PowerFrequency"}, Function(p) New RegistryCopy(Registry.CurrentUser, p))
     Private ReadOnly m_bTempFolder As Boolean = Directory.Exists(Path.Combine(Path.GetTempPath(), "AlriRio"))
 
-    ''' <summary>Seeds the settings (archive folder, this version already started) and calls seed with the settings
-    ''' key before the form is made; with bStart the form is shown and the camera's scan buttons are awaited.</summary>
+    ''' <summary>Seeds the settings (this version already started), calls seed with the settings key and seeds
+    ''' the archive folder before the form is made; with bStart the form is shown and the camera's scan buttons are awaited.</summary>
     Public Sub New(Optional ByVal seed As Action(Of RegistryKey) = Nothing, Optional ByVal bStart As Boolean = True)
         Registry.CurrentUser.DeleteSubKeyTree(AppKey, False)
         Using k As RegistryKey = Registry.CurrentUser.CreateSubKey(AppKey)
             k.SetValue("CurrentVersion", GetType(AlriRio.Form2).Assembly.GetName().Version.ToString())
+            If seed IsNot Nothing Then seed(k)
             k.CreateSubKey("ArchiveFolder").SetValue("Value", Archive)
             k.CreateSubKey("ArchiveFolder_Default").SetValue("Value", Archive)
-            If seed IsNot Nothing Then seed(k)
         End Using
         PutDocument(Color.White)
         Environment.SetEnvironmentVariable("SC_CAMERA_IMAGE", Document)
@@ -167,6 +168,67 @@ Friend Class Host
             If inner IsNot Nothing Then Return inner
         Next
         Return Nothing
+    End Function
+
+    ''' <summary>Takes pages with the ribbon's scan button until the viewer holds iPages more.</summary>
+    Public Shared Sub Scan(ByVal h As Host, ByVal iPages As Integer)
+        For i As Integer = 1 To iPages
+            Dim n As Integer = h.Viewer.PageCount
+            h.Part(Of Telerik.WinControls.UI.RadButtonElement)("RB_Snapshot").PerformClick()
+            WaitFor(Function() h.Viewer.PageCount = n + 1)
+        Next
+    End Sub
+
+    ''' <summary>An entry of the camera's menu (its ToolStrip1), by its name in 005.</summary>
+    Public Function CamMenuItem(ByVal strName As String) As ToolStripItem
+        Dim menu As ToolStrip = DirectCast(Cam.Controls.Find("ToolStrip1", True)(0), ToolStrip)
+        Dim items As IEnumerable(Of ToolStripItem) = menu.Items.Cast(Of ToolStripItem)()
+        Do
+            Dim found As ToolStripItem = items.FirstOrDefault(Function(it) it.Name = strName)
+            If found IsNot Nothing Then Return found
+            items = items.OfType(Of ToolStripDropDownItem)().SelectMany(Function(it) it.DropDownItems.Cast(Of ToolStripItem)()).ToList()
+        Loop While items.Any()
+        Return Nothing
+    End Function
+
+    ''' <summary>A message box (MsgBox, MessageBox.Show): Mono's MessageBoxForm.</summary>
+    Public Shared Function IsMessageBox(ByVal f As Form) As Boolean
+        Return f.GetType().Name = "MessageBoxForm"
+    End Function
+
+    ''' <summary>The message a message box shows.</summary>
+    Public Shared Function MessageText(ByVal f As Form) As String
+        Return CStr(f.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(f))
+    End Function
+
+    ''' <summary>Mono's save dialog: a form of type DialogForm with a "Save" button.</summary>
+    Public Shared Function IsSaveDialog(ByVal f As Form) As Boolean
+        Return f.GetType().Name = "DialogForm" AndAlso Find(Of Button)(f, Function(b) b.Text.Replace("&", "") = "Save") IsNot Nothing
+    End Function
+
+    ''' <summary>The number of pages of a PDF file (pdfinfo), 0 if it is none (yet).</summary>
+    Public Shared Function PdfPages(ByVal strFile As String) As Integer
+        Dim m As Match = Regex.Match(Tool("pdfinfo", """" & strFile & """"), "Pages:\s+(\d+)")
+        Return If(m.Success, CInt(m.Groups(1).Value), 0)
+    End Function
+
+    ''' <summary>Runs a program and returns what it printed.</summary>
+    Public Shared Function Tool(ByVal strFile As String, ByVal strArgs As String) As String
+        Dim psi As New ProcessStartInfo(strFile, strArgs) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
+        Using p As Process = Process.Start(psi)
+            Dim strText As String = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            Return strText
+        End Using
+    End Function
+
+    ''' <summary>A file of the repository, found upwards from the test's folder.</summary>
+    Public Shared Function Repo(ByVal strRelative As String) As String
+        Dim d As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        Do Until File.Exists(Path.Combine(d.FullName, strRelative))
+            d = d.Parent
+        Loop
+        Return Path.Combine(d.FullName, strRelative)
     End Function
 
     ''' <summary>The number of pages of a TIFF file.</summary>
