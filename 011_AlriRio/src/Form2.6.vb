@@ -308,8 +308,9 @@ Partial Public Class Form2
 
     Private Function FolderFromFileName(ByVal FileFullPath As String) As String
         Dim i As Integer
-        ' The result keeps the trailing backslash; a path without any backslash gives "".
-        i = FileFullPath.LastIndexOfAny("\")
+        ' The result keeps the trailing separator ("\" or this machine's "/"); a path without any
+        ' gives "".
+        i = FileFullPath.LastIndexOfAny("\/")
         i += 1
         Return FileFullPath.Substring(0, i)
     End Function

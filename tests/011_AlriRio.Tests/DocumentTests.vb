@@ -90,6 +90,19 @@ Public Class DocumentTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub CloseProgram_CancelledAtTheSavePromptKeepsItWorking()
+        Using h As New Host()
+            Host.Scan(h, 1)
+            Host.Answer(AddressOf Host.IsMessageBox, Sub(f) Host.Click(f, "Cancel"))
+            h.Form.Close()
+            Assert.True(h.Form.Visible)
+            Assert.True(h.Part(Of Timer)("Timer_SetFormMaxSize").Enabled)
+            Host.Scan(h, 1)   ' the snapshot tasks run again
+            Assert.Equal(2, h.Viewer.PageCount)
+        End Using
+    End Sub
+
     Private Shared Function PageSize(ByVal h As Host) As Size
         Using img As New Atalasoft.Imaging.AtalaImage(PageFile(h))
             Return img.Size

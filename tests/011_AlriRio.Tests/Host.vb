@@ -97,7 +97,7 @@ Friend Class Host
     End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        If Form IsNot Nothing Then
+        If Form IsNot Nothing AndAlso Not Form.IsDisposed Then
             [Call]("NewFile", True)
             Form.Close()
             Form.Dispose()

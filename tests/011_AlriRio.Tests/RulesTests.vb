@@ -53,6 +53,7 @@ Public Class RulesTests
                              ' a new profile goes after the seven built-in ones
                              s.ProfileName = "mine"
                              s.SnapshotResolution = 400
+                             s.SelectionType = 1
                              s.SaveToProfile(-1)
                              Dim reg As New ClsRegistry()
                              Assert.Equal("mine", reg.GetProfileName(8))
@@ -62,8 +63,9 @@ Public Class RulesTests
                              Assert.Equal("normal profile - black&white", reg.GetProfileName(2))
                              Assert.Equal("mine", reg.GetProfileName(7))
                              Assert.Equal(8, reg.GetNextFreeProfileIndex())
+                             s.SelectionType = 0
                              s.LoadFromProfile(7)
-                             Assert.Equal(400, s.SnapshotResolution)
+                             Assert.Equal({400, 1}, {s.SnapshotResolution, s.SelectionType})
                          End Sub)
     End Sub
 

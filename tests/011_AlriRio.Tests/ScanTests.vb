@@ -20,6 +20,8 @@ Public Class ScanTests
     <Fact>
     Public Sub Scan_RibbonButtonViewerButtonAndSpace_EachMakeAPage()
         Using h As New Host()
+            Dim snapshots As Func(Of Integer) = Function() Directory.GetFiles(Path.Combine(Path.GetTempPath(), "AlriRio"), "sceye_????.jpg").Length
+            Dim iSnapshots As Integer = snapshots()
             h.Part(Of RadButtonElement)("RB_Snapshot").PerformClick()
             Host.WaitFor(Function() h.Viewer.PageCount = 1)
             Host.Find(Of Button)(h.Viewer, Function(b) b.Name = "Button1").PerformClick()
@@ -27,6 +29,7 @@ Public Class ScanTests
             h.Press(Keys.Space)
             Host.WaitFor(Function() h.Viewer.PageCount = 3)
             Assert.True(h.Viewer.IsDocumentDirty)
+            Assert.Equal(iSnapshots + 3, snapshots())   ' each snapshot under a number of its own
         End Using
     End Sub
 
