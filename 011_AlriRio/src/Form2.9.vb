@@ -137,8 +137,8 @@ Partial Public Class Form2
             .RadioButton1.Text = gLanguage.GetText("FrmSoftwareSettings_JPGCompression_Text")
             .RadioButton2.Text = gLanguage.GetText("FrmSoftwareSettings_LZWCompression_Text")
             .m_strFolderBrowserDescription_Text = gLanguage.GetText("FrmSoftwareSettings_FolderBrowser_Text")
-            .RB_FastMode_off.Text = gLanguage.GetText("FrmSoftwareSettings_FastModeOn_Text")
-            .RB_FastMode_on.Text = gLanguage.GetText("FrmSoftwareSettings_FastModeOff_Text")
+            .RB_FastMode_off.Text = gLanguage.GetText("FrmSoftwareSettings_FastModeOff_Text")
+            .RB_FastMode_on.Text = gLanguage.GetText("FrmSoftwareSettings_FastModeOn_Text")
             .GroupBox6.Text = gLanguage.GetText("FrmSoftwareSettings_FastModeGroup_Text")
 
             .m_strMinuteText = gLanguage.GetText("FrmSoftwareSettings_TimeInterval_Minute_Text", "Minute")

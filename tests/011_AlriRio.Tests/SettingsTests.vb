@@ -49,11 +49,12 @@ Public Class SettingsTests
                             shown.AddRange({Control(Of RadioButton)(f, "RadioButton4").Checked, Control(Of TextBox)(f, "TextBox1").Text,
                                             Control(Of CheckBox)(f, "CheckBox1").Checked, Control(Of CheckBox)(f, "CheckBox2").Checked,
                                             Control(Of RadioButton)(f, "RadioButton2").Checked, Control(Of RadioButton)(f, "RadioButton6").Checked,
-                                            Control(Of RadioButton)(f, "RB_FastMode_on").Checked, Control(Of TrackBar)(f, "TrackBar1").Value})
+                                            Control(Of RadioButton)(f, "RB_FastMode_on").Checked, Control(Of RadioButton)(f, "RB_FastMode_on").Text,
+                                            Control(Of TrackBar)(f, "TrackBar1").Value})
                             Control(Of Button)(f, "Button4").PerformClick()   ' cancel
                         End Sub)
             settings.PerformClick()
-            Assert.Equal(New Object() {True, other, True, True, True, True, True, 60}, shown)
+            Assert.Equal(New Object() {True, other, True, True, True, True, True, "an", 60}, shown)
 
             ' and the next start finds them
             h.Form.Close()
