@@ -329,8 +329,8 @@ Partial Public Class Form2
     ''' <summary>
     ''' The resolution is scaled by 100, so 3 becomes 300. -1 is a value the menu did not change:
     ''' the setting keeps its value (the other setters ignore it). Any other nonzero laser or light
-    ''' value means on. White balance 0 runs a manual calibration: SetSpecialFeatures runs after the first
-    ''' message box is closed, and the second message box follows it.
+    ''' value means on. White balance 0 runs a manual calibration: SetSpecialFeatures runs after
+    ''' the first message box is closed, and the second message box follows it.
     ''' </summary>
     Private Sub CamControl1_SettingsSelected2(ByVal iColormode As Integer, ByVal iResolution As Integer, ByVal iFilter As Integer, ByVal iLaser As Integer, ByVal iLight As Integer, ByVal iAutoCrop As Integer, ByVal iOrientation As Integer, ByVal iWhiteBalance As Integer, ByVal iContrast As Integer, ByVal iBrightness As Integer, ByVal iPlaySnapshotWav As Integer, ByVal iCompression As Integer) Handles CamControl1.SettingsSelected2
         gSettings.Colormode = iColormode
