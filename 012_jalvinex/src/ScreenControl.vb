@@ -1151,6 +1151,7 @@ Public Class ScreenControl
     ' 0: ok
     ' -1: error
     ' -2: other error
+    ' -3: the zip file is missing
     Private Function SendMail(ByVal ZipFilePath As String, ByRef strMessage As String) As Integer
         If m_bExitcontrol Then Return -1
 
@@ -1188,8 +1189,8 @@ Public Class ScreenControl
                 strMessage = ex.Message
                 retval = -2
             End Try
-            Return retval
         End If
+        Return retval
 
     End Function
 

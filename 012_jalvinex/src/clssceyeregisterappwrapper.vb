@@ -26,12 +26,12 @@ Public Class clsSceyeRegisterAppWrapper
 	End Function
 
 	''' <summary>
-	''' Both folders end in a backslash so the tool's file name can be appended directly.
+	''' Both folders end in a separator so the tool's file name can be appended directly.
 	''' </summary>
 	Public Sub New(ByVal strAppName As String)
 		Dim strPath As String = GetRegInstPath()
-		Me.m_strAppPath = strPath & "\components\"
-		Me.m_strSecondaryAppPath = strPath & "\RegisterApp\"
+		Me.m_strAppPath = Path.Combine(strPath, "components") & Path.DirectorySeparatorChar
+		Me.m_strSecondaryAppPath = Path.Combine(strPath, "RegisterApp") & Path.DirectorySeparatorChar
 		Me.m_strAppName = strAppName
 	End Sub
 
