@@ -1,4 +1,5 @@
 Imports System.IO
+Imports Telerik.WinControls
 Imports Telerik.WinControls.Enumerations
 Imports Telerik.WinControls.UI
 
@@ -186,25 +187,136 @@ Public Class JobTests
             End Sub)
     End Sub
 
-    ''' <summary>The camera stand-in that is running.</summary>
-    Private Function RunningCamera() As SC_MVCAM1Lib.SC_MVCam1
-        Return DirectCast(GetType(SC_MVCAM1Lib.SC_MVCam1).GetField("active", Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).GetValue(Nothing), SC_MVCAM1Lib.SC_MVCam1)
-    End Function
+    <Fact>
+    Public Sub Archive_StoresOneDocumentWithTheIndexAndEveryPage_AWrongPasswordStoresNothing()
+        Run(Sub(f)
+                Dim cc = f.ScrCtrl
+                ' presenter.ini and .NET 3.0 are there: the History tab offers the archive in place of e-mail.
+                Assert.Equal(ElementVisibility.Visible, Part(Of RadRibbonBarGroup)(cc, "RGroup_Docuware").Visibility)
+                Assert.Equal(ElementVisibility.Collapsed, Part(Of RadRibbonBarGroup)(cc, "RGroup_Email").Visibility)
+                Key(f, Keys.Return)
+                Key(f, Keys.OemPeriod)
+                Key(f, Keys.OemPeriod)
+                Dim pages = Directory.GetFiles(PageFolder).OrderBy(Function(p) p).Select(Function(p) File.ReadAllBytes(p)).ToArray()
+                Using server As New Archive()
+                    Dim wrong As String = Nothing, right As String = Nothing
+                    server.Transfer(cc, Part(Of jalvinex.clsDocuwareControl)(cc, "m_clsDocuwareControl"), PageFolder & Path.DirectorySeparatorChar,
+                                    Sub(d)
+                                        Assert.Equal({"Trainernummer:", "Kursnummer:", "Betreff:", "Notiz:"}, {"TextBox5", "TextBox6", "TextBox7", "TextBox8"}.Select(Function(n) Part(Of TextBox)(d, n).Text))
+                                        Assert.Equal("Dateianzahl: 2", Part(Of TextBox)(d, "Fileinfo").Text)
+                                        Part(Of TextBox)(d, "TBox_Trainernummer").Text = "T-17"
+                                        Part(Of TextBox)(d, "TBox_Kursnummer").Text = "K-2024"
+                                        Part(Of TextBox)(d, "TBox_Betreff").Text = "Optik"
+                                        Part(Of TextBox)(d, "TBox_Notiz").Text = "Tafelbilder"
+                                        wrong = Archive.Send(d, "trainer", "falsch")
+                                        Assert.Empty(server.Documents())
+                                        right = Archive.Send(d, "trainer", "schulung")
+                                        Assert.Equal("2 Dateien erfolgreich übertragen", Part(Of TextBox)(d, "Fileinfo").Text)
+                                    End Sub)
+                    Assert.Equal("Das Passwort ist falsch", wrong)
+                    Assert.Null(right)
+                    Dim doc = Assert.Single(server.Documents())
+                    Assert.Equal({"TRAINER_NO;T-17", "COURSE_NO;K-2024", "SUBJECT;Optik", "NOTE;Tafelbilder"}, File.ReadAllLines(Path.Combine(doc, "index.txt")))
+                    Assert.Equal(pages, {"0.jpg", "1.jpg"}.Select(Function(n) File.ReadAllBytes(Path.Combine(doc, n))))
+                    Assert.Empty(Directory.GetFiles(PageFolder))
+                End Using
+            End Sub)
+    End Sub
 
-    ''' <summary>A special feature the camera was given last (-1: never).</summary>
-    Private Function Feature(camera As SC_MVCAM1Lib.SC_MVCam1, index As Integer) As Integer
-        Dim features = Part(Of Dictionary(Of Integer, Integer))(camera, "features")
-        Return If(features.ContainsKey(index), features(index), -1)
-    End Function
+    <Fact>
+    Public Sub Email_SendsThePagesZippedThroughTheMailCompose_ThenDeletesThemIfAsked()
+        Dim outbox = Path.Combine(Docs, "outbox")
+        Dim before = Environment.GetEnvironmentVariable("MAPI_OUTBOX")
+        Environment.SetEnvironmentVariable("MAPI_OUTBOX", outbox)
+        Try
+            Run(Sub(f)
+                    ' Without .NET 3.0 the start says so and the History tab offers e-mail.
+                    [Stop]()
+                    Microsoft.Win32.Registry.LocalMachine.OpenSubKey(DotNet30, True).DeleteValue("InstallSuccess")
+                    Dim notice As String = Nothing
+                    Using Answer(AddressOf IsMessageBox, Sub(b) notice = Confirm(b))
+                        f = Start()
+                    End Using
+                    Dim cc = f.ScrCtrl
+                    Assert.StartsWith("Es muss mindestens Microsoft .Net Framework 3.0 installiert sein.", notice)
+                    Assert.Equal(ElementVisibility.Visible, Part(Of RadRibbonBarGroup)(cc, "RGroup_Email").Visibility)
+                    Assert.Equal(ElementVisibility.Collapsed, Part(Of RadRibbonBarGroup)(cc, "RGroup_Docuware").Visibility)
+                    Key(f, Keys.Return)
+                    Part(Of RadButtonElement)(cc, "RB_SaveScreen2").PerformClick()
+                    Part(Of RadButtonElement)(cc, "RB_SaveScreen2").PerformClick()
+                    Dim pages = Directory.GetFiles(PageFolder).ToDictionary(Function(p) Path.GetFileName(p), Function(p) File.ReadAllBytes(p))
+                    Part(Of RibbonTab)(cc, "RadRibbonBarCommandTab3").IsSelected = True
+                    Dim asked As New List(Of String)
+                    For Each reply In {"No", "Yes"}
+                        Using Answer(AddressOf IsMessageBox, Sub(b) asked.Add(Confirm(b, reply)))
+                            Part(Of RadButtonElement)(cc, "RB_Email").PerformClick()
+                        End Using
+                        ' The message's attachment is the zip of the pages; the zip itself goes.
+                        Dim mail = File.ReadAllText(Directory.GetFiles(outbox).OrderBy(Function(p) p).Last())
+                        Assert.Contains("To: Email_Empfaenger", mail)
+                        Dim zip = Convert.FromBase64String(Text.RegularExpressions.Regex.Match(mail, "filename=""Folien.zip""\r\n\r\n([^-]+)").Groups(1).Value)
+                        Using archive As New ICSharpCode.SharpZipLib.Zip.ZipFile(New MemoryStream(zip))
+                            Dim entries = archive.Cast(Of ICSharpCode.SharpZipLib.Zip.ZipEntry)().ToDictionary(Function(e) e.Name, Function(e) New BinaryReader(archive.GetInputStream(e)).ReadBytes(CInt(e.Size)))
+                            Assert.Equal(pages, entries)
+                        End Using
+                        Assert.False(File.Exists(Path.Combine(PageFolder, "Folien.zip")))
+                        Assert.Equal(If(reply = "No", pages.Count, 0), Directory.GetFiles(PageFolder).Length)
+                    Next
+                    Assert.Equal({"Sollen die vorhandenen Folien gelöscht werden?", "Sollen die vorhandenen Folien gelöscht werden?"}, asked)
+                    Assert.Equal(2, Directory.GetFiles(outbox).Length)
+                End Sub)
+        Finally
+            Environment.SetEnvironmentVariable("MAPI_OUTBOX", before)
+        End Try
+    End Sub
 
-    Private Function Tool(file As String, args As String) As String
-        Dim psi As New ProcessStartInfo(file, args) With {.UseShellExecute = False, .RedirectStandardOutput = True}
-        Using p = Process.Start(psi)
-            Dim text = p.StandardOutput.ReadToEnd()
-            p.WaitForExit()
-            Return text
-        End Using
-    End Function
+    <Fact>
+    Public Sub Licence_TheRegistrationProgramRunsAtTheStartAndFromTheButton_TheProgramStaysInDemoMode()
+        Run(Sub(f)
+                [Stop]()
+                Registration.Install()
+                Dim reminder = CloseWhenShown()
+                f = Start()
+                ' Mono runs the program from the installation's RegisterApp folder with the switch; its window showed.
+                Assert.Matches("^\S+ \S+/RegisterApp/SceyeRegisterApp\.exe /Presenter$", reminder.Result)
+                Dim button = CloseWhenShown()
+                Part(Of RadButtonElement)(f.ScrCtrl, "RB_Licence").PerformClick()
+                Assert.Matches("^\S+ \S+/RegisterApp/SceyeRegisterApp\.exe /Presenter$", button.Result)
+                Assert.True(Part(Of Label)(f, "Demolabel").Visible)
+                Assert.Null(Microsoft.Win32.Registry.CurrentUser.OpenSubKey(PresenterKey).GetValue("UserLic"))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Help_ButtonsAndF1ShowTheHelpPage_AFirstStartShowsTheIntro_WithTheQueryAppended()
+        Run(Sub(f)
+                Dim version = AppInfo("Version").ToString()
+                Dim query = "\?app=Presenter&lang=German&sversion=" & version.Replace(".", "") & "&firststart={0}&snr=[^&]*$"
+                For Each open As Action In {Sub() Part(Of RadButtonElement)(f.ScrCtrl, "RB_Help").PerformClick(),
+                                            Sub() Part(Of RadButtonElement)(f.ScrCtrl, "RB_Help2").PerformClick(),
+                                            Sub() Key(f, Keys.F1)}
+                    open()
+                    Dim help = f.ScrCtrl.m_IntroHelp
+                    Assert.True(help.Visible AndAlso help.m_bOpened)
+                    Assert.Matches("^intro/help\.html" & String.Format(query, 0), Part(Of TextBox)(help, "TextBox_Address").Text)
+                    Assert.StartsWith("Help", Part(Of TextBox)(help, "TextBox_Page").Text)
+                    ' Keys wait while the page is open; its Close link closes it.
+                    Key(f, Keys.F1)
+                    Assert.True(help.m_bOpened)
+                    Dim close = All(Of LinkLabel)(help).First(Function(l) l.Text = "Close")
+                    GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(close, {New LinkLabelLinkClickedEventArgs(close.Links(0))})
+                    Assert.False(help.Visible OrElse help.m_bOpened)
+                Next
+                ' The first start after an update shows the intro page by itself.
+                [Stop]()
+                Microsoft.Win32.Registry.CurrentUser.OpenSubKey(PresenterKey, True).SetValue("CurrentVersion", "0.9.0.0")
+                f = Start()
+                Assert.True(f.ScrCtrl.m_IntroHelp.Visible AndAlso f.ScrCtrl.m_IntroHelp.m_bOpened)
+                Assert.Matches("^intro/start\.html" & String.Format(query, 1), Part(Of TextBox)(f.ScrCtrl.m_IntroHelp, "TextBox_Address").Text)
+                Assert.StartsWith("Welcome", Part(Of TextBox)(f.ScrCtrl.m_IntroHelp, "TextBox_Page").Text)
+                Assert.Equal(version, Microsoft.Win32.Registry.CurrentUser.OpenSubKey(PresenterKey).GetValue("CurrentVersion"))
+            End Sub)
+    End Sub
 
     ''' <summary>A file of the repository, found upwards from the test's folder.</summary>
     Private Function Repo(relative As String) As String

@@ -17,13 +17,46 @@ Friend Module Presenter
     Private UiThread As Thread
     Private Const Flags As BindingFlags = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic
     Public Const PresenterKey As String = "Software\Telratro\Sceye5\sceye-presenter"
-    Private Const InstallKey As String = "Software\Telratro\sceye5"
-    Private ReadOnly DotNet30 As String = "Software\Microsoft\NET Framework Setup\NDP\v3.0\Setup"
+    Public Const InstallKey As String = "Software\Telratro\sceye5"
+    Public ReadOnly DotNet30 As String = "Software\Microsoft\NET Framework Setup\NDP\v3.0\Setup"
     Public ReadOnly PageFolder As String = Path.Combine(Path.GetTempPath(), "sceye-presenter")
     Public ReadOnly Docs As String = Path.Combine(Path.GetTempPath(), "jalvinex_test_" & Guid.NewGuid().ToString("N"))
 
     ''' <summary>Starts the program, runs the body with its Form1, closes it; rethrows what the body threw.</summary>
     Sub Run(body As Action(Of jalvinex.Form1))
+        OnUi(Sub()
+                 Dim user = KeepKeys(Registry.CurrentUser, PresenterKey, "Software\Telratro\Sceye5\sceye_service\controlling", "Software\Telratro\Sceye5\sceye_menu2")
+                 Dim machine = KeepKeys(Registry.LocalMachine, DotNet30, InstallKey)
+                 Dim pagesAside = PageFolder & ".aside-" & Guid.NewGuid().ToString("N")
+                 Dim camera = Environment.GetEnvironmentVariable("SC_CAMERA_IMAGE")
+                 Try
+                     If Directory.Exists(PageFolder) Then Directory.Move(PageFolder, pagesAside)
+                     ' A Windows machine with .NET 3.0 holds this value; the start reads it (presenter.ini is present).
+                     Registry.LocalMachine.CreateSubKey(DotNet30).SetValue("InstallSuccess", 1, RegistryValueKind.DWord)
+                     ' No installed registration program: the start's licence reminder finds none to run (and wait for).
+                     Using k = Registry.LocalMachine.OpenSubKey(InstallKey, True)
+                         If k IsNot Nothing Then k.DeleteValue("InstPath", False)
+                     End Using
+                     ' A user of this version with the picture upright: no intro covers the view.
+                     Using k = Registry.CurrentUser.CreateSubKey(PresenterKey)
+                         k.SetValue("CurrentVersion", AppInfo("Version").ToString())
+                         k.SetValue("Rotation", "0")
+                     End Using
+                     Environment.SetEnvironmentVariable("SC_CAMERA_IMAGE", MakeDocument("doc.png", New Rectangle(60, 80, 120, 160)))
+                     body(Start())
+                 Finally
+                     [Stop]()
+                     Environment.SetEnvironmentVariable("SC_CAMERA_IMAGE", camera)
+                     If Directory.Exists(PageFolder) Then Directory.Delete(PageFolder, True)
+                     If Directory.Exists(pagesAside) Then Directory.Move(pagesAside, PageFolder)
+                     user()
+                     machine()
+                 End Try
+             End Sub)
+    End Sub
+
+    ''' <summary>Runs the body on the tests' UI thread; rethrows what it threw.</summary>
+    Sub OnUi(body As Action)
         Dim failure As Exception = Nothing
         Dim done As New ManualResetEventSlim()
         If UiThread Is Nothing Then
@@ -36,34 +69,10 @@ Friend Module Presenter
             UiThread.Start()
         End If
         Work.Add(Sub()
-                     Dim user = KeepKeys(Registry.CurrentUser, PresenterKey, "Software\Telratro\Sceye5\sceye_service\controlling", "Software\Telratro\Sceye5\sceye_menu2")
-                     Dim machine = KeepKeys(Registry.LocalMachine, DotNet30, InstallKey)
-                     Dim pagesAside = PageFolder & ".aside-" & Guid.NewGuid().ToString("N")
-                     Dim camera = Environment.GetEnvironmentVariable("SC_CAMERA_IMAGE")
                      Try
-                         If Directory.Exists(PageFolder) Then Directory.Move(PageFolder, pagesAside)
-                         ' A Windows machine with .NET 3.0 holds this value; the start reads it (presenter.ini is present).
-                         Registry.LocalMachine.CreateSubKey(DotNet30).SetValue("InstallSuccess", 1, RegistryValueKind.DWord)
-                         ' No installed registration program: the start's licence reminder finds none to run (and wait for).
-                         Using k = Registry.LocalMachine.OpenSubKey(InstallKey, True)
-                             If k IsNot Nothing Then k.DeleteValue("InstPath", False)
-                         End Using
-                         ' A user of this version with the picture upright: no intro covers the view.
-                         Using k = Registry.CurrentUser.CreateSubKey(PresenterKey)
-                             k.SetValue("CurrentVersion", AppInfo("Version").ToString())
-                             k.SetValue("Rotation", "0")
-                         End Using
-                         Environment.SetEnvironmentVariable("SC_CAMERA_IMAGE", MakeDocument("doc.png", New Rectangle(60, 80, 120, 160)))
-                         body(Start())
+                         body()
                      Catch ex As Exception
                          failure = ex
-                     Finally
-                         [Stop]()
-                         Environment.SetEnvironmentVariable("SC_CAMERA_IMAGE", camera)
-                         If Directory.Exists(PageFolder) Then Directory.Delete(PageFolder, True)
-                         If Directory.Exists(pagesAside) Then Directory.Move(pagesAside, PageFolder)
-                         user()
-                         machine()
                      End Try
                      done.Set()
                  End Sub)
@@ -161,13 +170,34 @@ Friend Module Presenter
         Return f.GetType().Name.Contains("MessageBox")
     End Function
 
-    ''' <summary>The text of a message box, then presses its first button (OK).</summary>
-    Function Confirm(box As Form) As String
+    ''' <summary>The text of a message box, then presses its first button (OK) or the one named.</summary>
+    Function Confirm(box As Form, Optional button As String = Nothing) As String
         Dim shown = box.GetType().GetField("msgbox_text", Flags)
         Dim text = If(shown IsNot Nothing, CStr(shown.GetValue(box)), String.Join("|", All(Of Control)(box).Select(Function(c) c.Text)))
-        Dim ok = All(Of Button)(box).FirstOrDefault()
+        Dim ok = All(Of Button)(box).FirstOrDefault(Function(b) button Is Nothing OrElse b.Text.Replace("&", "") = button)
         If ok IsNot Nothing Then ok.PerformClick() Else box.Close()
         Return text
+    End Function
+
+    ''' <summary>The camera stand-in that is running.</summary>
+    Function RunningCamera() As SC_MVCAM1Lib.SC_MVCam1
+        Return DirectCast(GetType(SC_MVCAM1Lib.SC_MVCam1).GetField("active", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing), SC_MVCAM1Lib.SC_MVCam1)
+    End Function
+
+    ''' <summary>A special feature the camera was given last (-1: never).</summary>
+    Function Feature(camera As SC_MVCAM1Lib.SC_MVCam1, index As Integer) As Integer
+        Dim features = Part(Of Dictionary(Of Integer, Integer))(camera, "features")
+        Return If(features.ContainsKey(index), features(index), -1)
+    End Function
+
+    ''' <summary>What a tool writes to its output.</summary>
+    Function Tool(file As String, args As String) As String
+        Dim psi As New ProcessStartInfo(file, args) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Using p = Process.Start(psi)
+            Dim text = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            Return text
+        End Using
     End Function
 
     Function All(Of T As Control)(parent As Control) As IEnumerable(Of T)

@@ -2,7 +2,8 @@ Imports System.IO
 Imports Telerik.WinControls.UI
 
 ''' <summary>The rules the presenter's jobs rest on: zoom steps and where the picture is placed, the move button's
-''' zones, the rotation cycle and the numbering of the saved pages.</summary>
+''' zones, the rotation cycle and the numbering of the saved pages; the transfer's ini, login messages and block
+''' upload; the mail's missing pages and zip; the refused licence.</summary>
 Public Class RuleTests
     <Fact>
     Public Sub Zoom_LargerPictureStartsAtTheCorner_SmallerOneIsCentred()
@@ -75,6 +76,97 @@ Public Class RuleTests
                 File.WriteAllText(Path.Combine(PageFolder, "Page_005.jpg"), "")
                 Key(f, Keys.OemPeriod)
                 Assert.Equal({"Page_002.jpg", "Page_005.jpg", "Page_006.jpg"}, Directory.GetFiles(PageFolder).Select(Function(p) Path.GetFileName(p)).OrderBy(Function(n) n).ToArray())
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TransferIni_KeyAndValueLines_LabelsAndFieldNamesFromTheAttributes_MalformedLinesFail()
+        OnUi(Sub()
+                 Dim ini = Path.Combine(Docs, "rules.ini")
+                 Directory.CreateDirectory(Docs)
+                 Dim load = Function(lines As String())
+                                File.WriteAllLines(ini, lines)
+                                Dim d As New jalvinex.frmDocuwareTransfer(New jalvinex.clsDocuwareControl()) With {.IniFilePath = ini, .ImgFolder = Path.Combine(Docs, "none")}
+                                GetType(jalvinex.frmDocuwareTransfer).GetMethod("Form_Transfer2Docuware_Load", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(d, {d, EventArgs.Empty})
+                                Return d
+                            End Function
+                 Dim form = load({"<Attribut2>;Kurs:|COURSE_NO", "<Unknown>;x", "<Hostname>;http://h/"})
+                 Assert.Equal({"Kurs:", "COURSE_NO"}, {Part(Of TextBox)(form, "TextBox6").Text, CStr(Part(Of TextBox)(form, "TextBox6").Tag)})
+                 Assert.Equal("http://h/", Part(Of String)(form, "Hostname"))
+                 ' No pages in the folder: nothing to transfer.
+                 Assert.Equal("Keine Dateien gefunden", Part(Of TextBox)(form, "Fileinfo").Text)
+                 Assert.False(Part(Of Button)(form, "Button_Transfer").Enabled)
+                 Dim failure = Assert.Throws(Of Reflection.TargetInvocationException)(Function() load({"<Hostname> http://h/"}))
+                 Assert.IsType(Of IndexOutOfRangeException)(failure.InnerException)
+                 failure = Assert.Throws(Of Reflection.TargetInvocationException)(Function() load({"<Attribut1>;SUBJECT"}))
+                 Assert.IsType(Of IndexOutOfRangeException)(failure.InnerException)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TransferLogin_BlankOrUnknownUsersGetTheirMessages_FilesGoInBlocksOfWhichOnlyTheCountedBytesAreKept()
+        OnUi(Sub()
+                 Dim folder = Path.Combine(Docs, "blocks")
+                 Directory.CreateDirectory(folder)
+                 ' Two full blocks and one byte: the last block is sent whole (4097 bytes) with a count of 1.
+                 Dim data(2 * 4097) As Byte
+                 Call New Random(11).NextBytes(data)
+                 File.WriteAllBytes(Path.Combine(folder, "a.bin"), data)
+                 File.WriteAllBytes(Path.Combine(folder, "b.bin"), {})
+                 Using server As New Archive()
+                     Dim shown As New List(Of String)
+                     server.Transfer(Nothing, New jalvinex.clsDocuwareControl(), folder,
+                                     Sub(d)
+                                         shown.Add(Archive.Send(d, " ", "schulung"))
+                                         shown.Add(Archive.Send(d, "trainer", ""))
+                                         shown.Add(Archive.Send(d, "somebody", "schulung"))
+                                         Assert.Empty(server.Documents())
+                                         shown.Add(Archive.Send(d, "trainer", "schulung"))
+                                     End Sub)
+                     Assert.Equal({"Bitte Benutzernamen angeben.", "Bitte Passwort angeben.",
+                                   "Der Benutzername wurde in der Organisation nicht gefunden oder die Organisation existiert nicht.", Nothing}, shown)
+                     Dim doc = Assert.Single(server.Documents())
+                     Assert.Equal(data, File.ReadAllBytes(Path.Combine(doc, "0.bin")))
+                     Assert.Empty(File.ReadAllBytes(Path.Combine(doc, "1.bin")))
+                 End Using
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Email_WithoutPagesOnlySaysSo_AMissingZipIsAnsweredWithMinus3()
+        Run(Sub(f)
+                Dim cc = f.ScrCtrl
+                Dim box As String = Nothing
+                Using Answer(AddressOf IsMessageBox, Sub(b) box = Confirm(b))
+                    Part(Of RadButtonElement)(cc, "RB_Email").PerformClick()
+                End Using
+                Assert.Equal("Keine Folien vorhanden.", box)
+                Dim args = {Path.Combine(PageFolder, "Folien.zip"), ""}
+                Assert.Equal(-3, GetType(jalvinex.ScreenControl).GetMethod("SendMail", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(cc, args))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub StoredLicence_TheCameraRefusesIt_AtTheStartAndAfterTheRegistrationProgram()
+        Run(Sub(f)
+                [Stop]()
+                Registration.Install()
+                Microsoft.Win32.Registry.CurrentUser.OpenSubKey(PresenterKey, True).SetValue("UserLic", "ULIC1234-5678")
+                ' A stored licence is not reminded of at the start.
+                Dim reminder = CloseWhenShown(3)
+                f = Start()
+                Assert.Null(reminder.Result)
+                Assert.True(Part(Of Label)(f, "Demolabel").Visible)
+                Assert.Equal("unregistriert", Part(Of RadButtonElement)(f.ScrCtrl, "RB_Licence").Text)
+                Assert.Equal(1, Feature(RunningCamera(), 2))
+                Dim button = CloseWhenShown()
+                Dim box As String = Nothing
+                Using Answer(AddressOf IsMessageBox, Sub(b) box = Confirm(b))
+                    Part(Of RadButtonElement)(f.ScrCtrl, "RB_Licence").PerformClick()
+                End Using
+                Assert.NotNull(button.Result)
+                Assert.Equal("Lizenz nicht gültig für diese Kamera oder Fehler bei der Eingabe.", box)
+                Assert.True(Part(Of Label)(f, "Demolabel").Visible)
             End Sub)
     End Sub
 End Class
