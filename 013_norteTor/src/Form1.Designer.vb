@@ -515,7 +515,7 @@ Partial Class Form1
         '
         Me.TableLayoutPanel7.Anchor = System.Windows.Forms.AnchorStyles.None
         Me.TableLayoutPanel7.ColumnCount = 4
-        Me.TableLayoutPanel3.SetColumnSpan(Me.TableLayoutPanel7, 2)
+        Me.TableLayoutPanel3.SetColumnSpan(Me.TableLayoutPanel7, 1)
         Me.TableLayoutPanel7.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 25.0!))
         Me.TableLayoutPanel7.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 25.0!))
         Me.TableLayoutPanel7.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 25.0!))
@@ -587,6 +587,7 @@ Partial Class Form1
         '
         'Panel1
         '
+        Me.Panel1.BackColor = System.Drawing.Color.LightGray ' the background's grey: Mono leaves transparent labels and buttons below unpainted
         Me.Panel1.Controls.Add(Me.PanelProfile)
         Me.Panel1.Controls.Add(Me.PanelEditProfile)
         Me.Panel1.Controls.Add(Me.PanelHotkeyConfig)
@@ -624,6 +625,7 @@ Partial Class Form1
         'ImageList1
         '
         Me.ImageList1.ImageStream = CType(resources.GetObject("ImageList1.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        If Me.ImageList1.Images.Count = 0 Then Me.ImageList1.ImageSize = New System.Drawing.Size(32, 32) : For i As Integer = 0 To 5 : Me.ImageList1.Images.Add(CType(resources.GetObject("ImageList1.Image" & i), System.Drawing.Image)) : Next ' without a stream (none can be made off Windows) the pictures come one by one
         Me.ImageList1.TransparentColor = System.Drawing.Color.Transparent
         Me.ImageList1.Images.SetKeyName(0, "image-transfer.png")
         Me.ImageList1.Images.SetKeyName(1, "paste_32x32.png")

@@ -310,6 +310,7 @@ Public Class Form1
         End If
 
         If e.ColumnIndex = 0 And Not oProfile Is Nothing Then
+            RemoveHandler oProfile.GetLngText, AddressOf GetLngText
             AddHandler oProfile.GetLngText, AddressOf GetLngText
             If m_bEditMode = False Then
 
@@ -935,6 +936,7 @@ Public Class Form1
     End Sub
 
     Private Sub Button_CloseHotkeyConfiguration_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button_CloseHotkeyConfiguration.Click
+        LoadFromReg_Hotkeys()
         m_bHotkeyConfiguration = False
         m_bEditMode = False
         PanelHotkeyConfig.Visible = False
@@ -1092,9 +1094,13 @@ Public Class Form1
         ' The top 20 px act as the title bar. Releasing the mouse capture and sending a caption
         ' click lets Windows move the borderless form.
         If e.Button = Windows.Forms.MouseButtons.Left And e.Location.Y < 20 Then
-            ReleaseCapture()
-            Dim curizp As New System.Runtime.InteropServices.HandleRef(Me, Me.Handle)
-            SendMessage(curizp, WM_NCLBUTTONDOWN, HT_CAPTION, 0)
+            Try
+                ReleaseCapture()
+                Dim curizp As New System.Runtime.InteropServices.HandleRef(Me, Me.Handle)
+                SendMessage(curizp, WM_NCLBUTTONDOWN, HT_CAPTION, 0)
+            Catch ex As Exception
+                ' No user32 (Mono): the window is not dragged.
+            End Try
 
             ' SendMessage returns once the drag ends. A click in the rightmost 20 px, where
             ' DrawBackground draws the close button, then closes the form.
@@ -1254,6 +1260,7 @@ Public Class Form1
         ListView1.Focus()
     End Sub
     Private Sub CancelHotkeyConfig()
+        LoadFromReg_Hotkeys()
         m_bHotkeyConfiguration = False
         m_bEditMode = False
         PanelHotkeyConfig.Visible = False
@@ -1377,7 +1384,13 @@ Public Class Form1
     Private Sub ShowHelp()
         ' Opens the help page with the language, version and serial number appended as query
         ' parameters.
-        Process.Start("http://www.help-portal.example/sceye_oms/default.aspx?service_id=15&group_id=233&Version=2" & GetAdditionalURLInfos)
+        Dim strURL As String = "http://www.help-portal.example/sceye_oms/default.aspx?service_id=15&group_id=233&Version=2" & GetAdditionalURLInfos()
+        Try
+            Process.Start(strURL)
+        Catch ex As System.ComponentModel.Win32Exception
+            ' Nothing here opens a web address (Mono's Process.Start can't): it is written out instead.
+            ConsoleWrite("help: " & strURL & " (" & ex.Message & ")")
+        End Try
     End Sub
 
     Private Sub ProfilBearbeitenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ProfilBearbeitenToolStripMenuItem.Click
@@ -1539,13 +1552,13 @@ Public Class Form1
         ' progress, only the filter and sound fields change.
         Select Case iColormode
             Case 1
-                iColormode = 1
+                Me.iColormode = 1
                 If Not m_tmpConfiguration Is Nothing Then m_tmpConfiguration.Colormode = 1 : bChanges = True
             Case 2
-                iColormode = 2
+                Me.iColormode = 2
                 If Not m_tmpConfiguration Is Nothing Then m_tmpConfiguration.Colormode = 2 : bChanges = True
             Case 3
-                iColormode = 3
+                Me.iColormode = 3
                 If Not m_tmpConfiguration Is Nothing Then m_tmpConfiguration.Colormode = 3 : bChanges = True
         End Select
 
@@ -1621,6 +1634,8 @@ Public Class Form1
         ElseIf iPlaySnapshotWav = 0 Then
             bSnapshotSound = False
         End If
+
+        If bChanges Then RefreshProfile(m_tmpConfiguration)
 
     End Sub
 

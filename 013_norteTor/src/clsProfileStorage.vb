@@ -347,7 +347,7 @@ Public Class clsProfileStorage
 
 #Region "Private Methods"
   ''' <summary>
-  ''' Creates each level of the path, then profile keys 00 through 10.
+  ''' Creates each level of the path, then profile keys 00 through 11.
   ''' </summary>
   Private Sub CreateBasePath()
     Registry.CurrentUser.CreateSubKey("Software\Telratro")
@@ -355,7 +355,7 @@ Public Class clsProfileStorage
     Registry.CurrentUser.CreateSubKey("Software\Telratro\sceye5\sceye-RACE")
 
     Dim i As Integer
-    For i = 0 To 10
+    For i = 0 To 11
       Registry.CurrentUser.CreateSubKey(m_strBaseRegPath & String.Format("{0:00}", i))
     Next
   End Sub

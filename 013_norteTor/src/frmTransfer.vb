@@ -12,7 +12,11 @@ Public Class frmTransfer
     Private Sub frmTransfer_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' The rounded region uses the size at load, so a later resize keeps the old outline.
-        Call SetWindowRgn(Me.Handle, CreateRoundRectRgn(0, 0, Me.Width, Me.Height, 24, 24), True)
+        Try
+            Call SetWindowRgn(Me.Handle, CreateRoundRectRgn(0, 0, Me.Width, Me.Height, 24, 24), True)
+        Catch ex As Exception
+            ' No user32/gdi32 (Mono): the window stays square.
+        End Try
 
     End Sub
 

@@ -1329,4 +1329,12 @@ Namespace LandatorDBService
             End Get
         End Property
     End Class
+    
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Xml", "4.0.30319.1"),  _
+     System.SerializableAttribute(),  _
+     System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://dbservice.example/LandatorDBService"),  _
+     System.ComponentModel.DesignerCategoryAttribute("code")>  _
+    Public Class clsBookItem
+    End Class
 End Namespace

@@ -73,10 +73,23 @@ Namespace My
          Global.System.Configuration.ApplicationScopedSettingAttribute(), _
          Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.WebServiceUrl), _
          Global.System.Configuration.DefaultSettingValueAttribute("https://services.example/Sceye_DB_Service/Service.asmx")> _
-        Public ReadOnly Property sceye_RACE_SceyeDBService_Service() As String
+        Public ReadOnly Property norteTor_LandatorDBService_Service() As String
             Get
-                Return CType(Me("sceye_RACE_SceyeDBService_Service"), String)
+                Return CType(Me("norteTor_LandatorDBService_Service"), String)
             End Get
         End Property
     End Class
+
+    <Global.Microsoft.VisualBasic.HideModuleNameAttribute(),  _
+     Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+     Global.System.Runtime.CompilerServices.CompilerGeneratedAttribute()>  _
+    Friend Module MySettingsProperty
+
+        <Global.System.ComponentModel.Design.HelpKeywordAttribute("My.Settings")>  _
+        Friend ReadOnly Property Settings() As Global.norteTor.My.MySettings
+            Get
+                Return Global.norteTor.My.MySettings.Default
+            End Get
+        End Property
+    End Module
 End Namespace
