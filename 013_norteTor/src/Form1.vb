@@ -758,10 +758,10 @@ Public Class Form1
             End If
         Else
             ' While editing, Escape discards the changes instead of closing the form.
-            If m_bEditMode And e.KeyCode = Keys.Escape Then
-                CancelEdit()
-            ElseIf m_bHotkeyConfiguration And e.KeyCode = Keys.Escape Then
+            If m_bHotkeyConfiguration And e.KeyCode = Keys.Escape Then
                 CancelHotkeyConfig()
+            ElseIf m_bEditMode And e.KeyCode = Keys.Escape Then
+                CancelEdit()
             ElseIf e.KeyCode = Keys.F1 And (Not e.Alt) And (Not e.Control) And (Not e.Shift) Then
                 ShowHelp()
             End If

@@ -14,8 +14,9 @@ Public Class clsHotKey
 
     Public Event HotKeyPressed(ByVal strName As String)
 
-    ' The hotkey id of a name is its place in this list + 1.
+    ' The hotkey id of a name is its place in this list + 1; m_lstActive holds the names set and not removed.
     Private m_lstNames As New List(Of String)
+    Private m_lstActive As New List(Of String)
 
     Public Sub New()
         CreateHandle(New CreateParams With {.Caption = ""})
@@ -28,6 +29,7 @@ Public Class clsHotKey
     Public Function AddHotKey(ByVal strName As String, ByVal iKey As Integer, ByVal iModifier As Integer) As Boolean
         RemoveHotKey(strName)
         If Not m_lstNames.Contains(strName) Then m_lstNames.Add(strName)
+        m_lstActive.Add(strName)
         Try
             Return RegisterHotKey(Handle, m_lstNames.IndexOf(strName) + 1, iModifier, iKey)
         Catch ex As Exception
@@ -37,7 +39,7 @@ Public Class clsHotKey
     End Function
 
     Public Sub RemoveHotKey(ByVal strName As String)
-        If Not m_lstNames.Contains(strName) Then Exit Sub
+        If Not m_lstActive.Remove(strName) Then Exit Sub
         Try
             UnregisterHotKey(Handle, m_lstNames.IndexOf(strName) + 1)
         Catch ex As Exception
@@ -45,7 +47,7 @@ Public Class clsHotKey
     End Sub
 
     Protected Overrides Sub WndProc(ByRef m As Message)
-        If m.Msg = WM_HOTKEY AndAlso m.WParam.ToInt32 >= 1 AndAlso m.WParam.ToInt32 <= m_lstNames.Count Then
+        If m.Msg = WM_HOTKEY AndAlso m.WParam.ToInt32 >= 1 AndAlso m.WParam.ToInt32 <= m_lstNames.Count AndAlso m_lstActive.Contains(m_lstNames(m.WParam.ToInt32 - 1)) Then
             RaiseEvent HotKeyPressed(m_lstNames(m.WParam.ToInt32 - 1))
         End If
         MyBase.WndProc(m)
