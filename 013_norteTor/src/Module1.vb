@@ -161,7 +161,10 @@ Public Module Module1
         If m_Form1.m_bEditMode Or m_Form1.m_bHotkeyConfiguration Then Exit Sub
         RememberActiveWindow()
         If strName = "Group0" Then
-            ' Direct copy & paste: a snapshot with the profile of group 0.
+            ' Direct copy & paste: a snapshot with the profile of group 0 (row 1 of the list).
+            For Each item As ListViewItem In m_Form1.ListView1.Items
+                item.Selected = (item.Index = 1)
+            Next
             m_Form1.m_iSelectedProfile = 0
             Dim aProfile As clsProfileSettings = m_Form1.m_storage.GetItem(0)
             SetCamToProfileSettings(aProfile)

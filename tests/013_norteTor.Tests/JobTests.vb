@@ -80,6 +80,7 @@ Public Class JobTests
 
                 Dim direct = Snap(f, Sub() PressHotKey("Group0"))
                 Assert.Equal(0, f.m_iSelectedProfile)
+                Assert.Equal({1}, List(f).SelectedIndices.Cast(Of Integer)())
                 Assert.EndsWith(".jpg", direct)
                 Using img = Image.FromFile(direct)
                     Assert.Equal(img.Size, Module1.m_BitmapBuffer.Size)

@@ -75,16 +75,19 @@ Friend Module Race
                      Pump(1000)
                      body(f)
                  Finally
-                     If f IsNot Nothing AndAlso Not f.IsDisposed Then
-                         For Each open In Application.OpenForms.Cast(Of Form)().Where(Function(o) o.Modal).ToArray()
-                             open.Close()
-                         Next
-                         Field(Of NotifyIcon)("m_TrayIcon").ContextMenuStrip.Items(1).PerformClick()
-                         Pump(200)
-                     End If
-                     Environment.SetEnvironmentVariable("SC_CAMERA_IMAGE", camera)
-                     If Directory.Exists(Snapshots) Then Directory.Delete(Snapshots, True)
-                     If Directory.Exists(aside) Then Directory.Move(aside, Snapshots)
+                     Try
+                         If f IsNot Nothing AndAlso Not f.IsDisposed Then
+                             For Each open In Application.OpenForms.Cast(Of Form)().Where(Function(o) o.Modal).ToArray()
+                                 open.Close()
+                             Next
+                             Field(Of NotifyIcon)("m_TrayIcon").ContextMenuStrip.Items(1).PerformClick()
+                             Pump(200)
+                         End If
+                     Finally
+                         Environment.SetEnvironmentVariable("SC_CAMERA_IMAGE", camera)
+                         If Directory.Exists(Snapshots) Then Directory.Delete(Snapshots, True)
+                         If Directory.Exists(aside) Then Directory.Move(aside, Snapshots)
+                     End Try
                  End Try
              End Sub)
     End Sub
