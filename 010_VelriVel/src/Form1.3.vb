@@ -510,13 +510,23 @@ Partial Public Class Form1
 
     End Sub
 
+    ''' <summary>
+    ''' Sets the contrast to iDelta (bDirectValue) or changes it by iDelta, within 0 to 100; the camera
+    ''' gets it and the registry keeps it for the next start.
+    ''' </summary>
     Private Sub ChangeContrast(ByVal iDelta As Integer, Optional ByVal bDirectValue As Boolean = False)
 
         If bDirectValue Then
+            m_iContrast = iDelta
         Else
             If iDelta > 0 Then
+                m_iContrast = Math.Min(m_iContrast + iDelta, 100)
+            Else
+                m_iContrast = Math.Max(m_iContrast + iDelta, 0)
             End If
         End If
+        CamControl1.SetContrast(m_iContrast)
+        m_clsRegistry.WriteStrValue("", "Contrast", CStr(m_iContrast), False)
 
     End Sub
 

@@ -676,7 +676,16 @@ Partial Public Class Form1
 
     End Sub
 
+    ''' <summary>
+    ''' Runs the registration program and waits for it to end. When it has left a user licence of the
+    ''' right form under the program's key, the camera is asked to register it.
+    ''' </summary>
     Private Sub UserLicRegistration()
+        Dim objRegisterApp As New clsLandatorRegisterAppWrapper("velrivel")
+        If objRegisterApp.RunApp("/VelriVel") Then
+            m_strUserLic = m_clsRegistry.GetStrValue("", "UserLic", "", False)
+            HandleUserRegistration(CamControl1.RegisterUserLicence(m_strUserLic))
+        End If
     End Sub
 
     Private Sub RB_DeletePages_Click(sender As System.Object, e As System.EventArgs) Handles RButton_DeletePages.Click

@@ -75,10 +75,11 @@ Partial Public Class Form1
 
             For i = FileThumb.Items.Count - 1 To 0 Step -1
                 If FileThumb.Items(i).Selected Or FileThumb.SelectedItems.Count = 0 Then
-                    strFilenameOnly = CStr(FileThumb.Items(i).Tag)
-                    ' This check uses the Tag as is, while the export below uses only its
-                    ' file-name part. The two agree only when the Tag holds a bare file name.
+                    strFilenameOnly = GetFilenameOnly(CStr(FileThumb.Items(i).Tag))
+                    ' The file the export below writes: the page's name in the target folder, as
+                    ' a PDF for export types 1 and 2.
                     strDestinationFile = strTargetFolder + "\" + strFilenameOnly
+                    If iExportMode <> 0 AndAlso strDestinationFile.EndsWith(".tif") Then strDestinationFile = strDestinationFile.Replace(".tif", ".pdf")
 
                     If File.Exists(strDestinationFile) Then
                         strMsg1 = m_clsLanguage.GetText("SBE_SendToFileExists1_Text", "")
@@ -103,6 +104,11 @@ Partial Public Class Form1
             dlg.Show()
             Me.Cursor = Cursors.WaitCursor
 
+            ' The export progress window lists the pages in the order of the loop below.
+            Dim lstExportFiles As List(Of String) = GetSelectedFilenamesOrAllFilenames()
+            lstExportFiles.Reverse()
+            StartExportProgress(lstExportFiles)
+
             For i = FileThumb.Items.Count - 1 To 0 Step -1
                 If FileThumb.Items(i).Selected Or FileThumb.SelectedItems.Count = 0 Then
                     strFilenameOnly = GetFilenameOnly(CStr(FileThumb.Items(i).Tag))
@@ -110,6 +116,7 @@ Partial Public Class Form1
                     strDestinationFile = strTargetFolder + "\" + strFilenameOnly
 
                     Export(strSourceFile, strDestinationFile, iExportMode)
+                    FinishExportProgress(strFilenameOnly)
 
                     dlg.ProgressBar1.Value = dlg.ProgressBar1.Value + 1
                     dlg.ProgressBar1.Refresh()

@@ -61,8 +61,9 @@ Partial Public Class Form1
 
         ' Nachsehen, wie viele Dateien sich in diesem Ordner befinden. Sind es mehr als 1 File, dann alle Files in 1 Multipage-Tiff schreiben
 
-        ' 1. Files in Collection Col aufnehmen
-        For Each strFile In Directory.GetFiles(m_strPageTempFolder, "*.tif")
+        ' 1. Files in Collection Col aufnehmen (in the order of their names, as NTFS lists them; other file
+        ' systems list them unordered)
+        For Each strFile In Directory.GetFiles(m_strPageTempFolder, "*.tif").OrderBy(Function(f) f, StringComparer.OrdinalIgnoreCase)
             Col.Add(strFile)
             iPageCount += 1
         Next
@@ -162,11 +163,11 @@ Partial Public Class Form1
                         Else
                             strOutputfolder = strParams(2)
                             ' The format match is case-sensitive. Any text other than "TIFF" or
-                            ' "PDF" selects format 2, and format 2 also sets the OCR start marker
-                            ' after the export.
+                            ' "PDF" selects format 2 (PDF-Plus), which is PDF without a licence; format
+                            ' 2 also sets the OCR start marker after the export.
                             If strParams(1).Equals("TIFF") Then
                                 iFileFormat = 0
-                            ElseIf strParams(1).Equals("PDF") Then
+                            ElseIf strParams(1).Equals("PDF") Or Not VerifyULic() Then
                                 iFileFormat = 1
                             Else
                                 iFileFormat = 2
@@ -186,7 +187,9 @@ Partial Public Class Form1
                     strInputFile = strOutputpath & "\" & strFilenameOnly
                     Dim strSpezial As String = strOutputfolder & "\" & strFilenameOnly
                     Me.Cursor = Cursors.WaitCursor
+                    StartExportProgress(New List(Of String)({strInputFile}))
                     Export(strInputFile, strSpezial, iFileFormat)
+                    FinishExportProgress(strFilenameOnly)
                     Me.Cursor = Cursors.Default
 
                     If iFileFormat = 2 Then
@@ -360,6 +363,7 @@ Partial Public Class Form1
             Next
             pbt.Items.Clear()
             strFiles = Directory.GetFiles(m_strPageTempFolder_Thumbs, "*.tif")
+            Array.Sort(strFiles, StringComparer.OrdinalIgnoreCase)
 
             For iCounter = 0 To strFiles.Length - 1
                 strFile = strFiles(iCounter)
@@ -446,7 +450,10 @@ Partial Public Class Form1
                     Beep()
                 End Try
             End If
+            ' The pages in the order of their names, as NTFS lists them; other file systems list them
+            ' unordered.
             strFiles = Directory.GetFiles(m_strTempFolder_Thumbs, "*.tif")
+            Array.Sort(strFiles, StringComparer.OrdinalIgnoreCase)
 
             For iCounter = 0 To strFiles.Length - 1
                 strFile = strFiles(iCounter)

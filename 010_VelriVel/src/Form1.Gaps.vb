@@ -123,4 +123,158 @@ Partial Public Class Form1
         RCombo_AutoExportProfile.Items.Add(New RadComboBoxItem(m_clsLanguage.GetText("SBE_AutoExportProfile_AddProfile_Text", "")))
     End Sub
 
+    ''' <summary>The context menu's Rename does what F2 does.</summary>
+    Private Sub CtxMenu_RenameFile_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CtxMenu_RenameFile.Click
+        m_bLockEvents = True
+        m_bLockSnapshot = True
+        DoRenameDocument()
+        m_bLockEvents = False
+        m_bLockSnapshot = False
+    End Sub
+
+    ''' <summary>
+    ''' The last item of the auto-export profiles adds one: the target selection opens, and the
+    ''' target picked there becomes the profile selected; without a pick the one selected before
+    ''' stays.
+    ''' </summary>
+    Private Sub RCombo_AutoExportProfile_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles RCombo_AutoExportProfile.SelectedIndexChanged
+        Dim iIndex As Integer = RCombo_AutoExportProfile.SelectedIndex
+        If iIndex >= 0 AndAlso RCombo_AutoExportProfile.Items(iIndex).Tag Is Nothing Then
+            Dim iSelect As Integer = m_iComboBoxPrevIndex
+            Dim strFolder As String = ""
+            Dim iFormat As Integer
+            If ShowStoreSelection(strFolder, iFormat) Then
+                For i As Integer = 0 To RCombo_AutoExportProfile.Items.Count - 2
+                    If CStr(RCombo_AutoExportProfile.Items(i).Tag).EndsWith(">" & strFolder) Then iSelect = i
+                Next
+            End If
+            RCombo_AutoExportProfile.SelectedIndex = iSelect
+        Else
+            m_iComboBoxPrevIndex = iIndex
+        End If
+    End Sub
+
+    ' Documents of the running export whose pages are all done.
+    Private m_iExportDocumentsDone As Integer
+
+    ''' <summary>
+    ''' Lists the pages of the documents about to be exported in the export progress window, one row
+    ''' a page in the order given, and shows it with the status strip's progress bar.
+    ''' </summary>
+    Private Sub StartExportProgress(ByVal lstFiles As List(Of String))
+        SetupFrmExportProgressbarList(True)
+        m_frmExportProgressbarList.ProgressBarList1.Reset()
+        m_iExportDocumentsDone = 0
+        For iDoc As Integer = 0 To lstFiles.Count - 1
+            Dim strDocID As String = GetFilenameOnly(lstFiles(iDoc), True)
+            Dim iPages As Integer = 1
+            Try
+                iPages = GetTiffPageCount(lstFiles(iDoc))
+            Catch ex As Exception
+            End Try
+            For iPage As Integer = 1 To iPages
+                ' Page types: 8 first page of a document, 2 its last, 4 the last of the last.
+                Dim iPageType As Integer = If(iPage = 1, 8, 0) Or If(iPage = iPages, 2 Or If(iDoc = lstFiles.Count - 1, 4, 0), 0)
+                m_frmExportProgressbarList.AddEntry(strDocID, If(iPage = 1, strDocID, m_clsLanguage.GetText("SBE_SnapshotPage_Text", "Seite") & " " & iPage), 0, iPageType)
+            Next
+        Next
+        With m_ProgressData
+            .bProgressVisible = True
+            .bProgressBarListVisible = True
+            .iProgressValue1 = 0
+            .iProgressMaxValue1 = m_DataColl.Count
+            .bUpdateLabel = True
+        End With
+        m_ProgressTimer_Tick(Me, EventArgs.Empty)
+    End Sub
+
+    ''' <summary>The pages of the document just exported are done.</summary>
+    Private Sub FinishExportProgress(ByVal strFilename As String)
+        Dim strDocID As String = GetFilenameOnly(strFilename, True)
+        For i As Integer = 0 To m_DataColl.Count - 1
+            If m_DataColl(i).DocID = strDocID Then m_frmExportProgressbarList.UpdateEntry(i, 100)
+        Next
+        m_ProgressTimer_Tick(Me, EventArgs.Empty)
+        m_frmExportProgressbarList.Refresh()
+    End Sub
+
+    ''' <summary>
+    ''' Shows the progress as m_ProgressData holds it: the status strip's bar and its text, the
+    ''' export progress window, and the steps asked for its current page.
+    ''' </summary>
+    Private Sub m_ProgressTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles m_ProgressTimer.Tick
+        With m_ProgressData
+            ToolStripProgressBar1.Visible = .bProgressVisible
+            ToolStripProgressBar1.Maximum = Math.Max(.iProgressMaxValue1, 1)
+            ToolStripProgressBar1.Value = Math.Min(.iProgressValue1, ToolStripProgressBar1.Maximum)
+            If m_frmExportProgressbarList.Visible <> .bProgressBarListVisible Then
+                m_frmExportProgressbarList.Visible = .bProgressBarListVisible
+            End If
+            If .bRefreshView Then
+                .bRefreshView = False
+                m_frmExportProgressbarList.ProgressBarList1.RefreshView()
+            End If
+            If .bPerformIncrement Then
+                .bPerformIncrement = False
+                m_frmExportProgressbarList.IncrementEntryDelayed()
+            End If
+            If .bPerformSet100 Then
+                .bPerformSet100 = False
+                m_frmExportProgressbarList.UpdateEntry(-1, 100)
+            End If
+            If .bUpdateLabel Then
+                .bUpdateLabel = False
+                ToolStripStatusLabel3.Text = String.Format(m_clsLanguage.GetText("SBE_ExportProgress_Text", "{0}/{1} Seiten, {2}/{3} Dokumente"), _
+                    .iProgressValue1, .iProgressMaxValue1, m_iExportDocumentsDone, m_frmExportProgressbarList.ProgressBarList1.GetDocumentCount())
+            End If
+        End With
+    End Sub
+
+    ''' <summary>The status of the last export: a click shows or hides its progress window.</summary>
+    Private Sub ToolStripStatusLabel3_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ToolStripStatusLabel3.Click
+        If m_DataColl.Count > 0 Then
+            m_ProgressData.bProgressBarListVisible = Not m_ProgressData.bProgressBarListVisible
+        End If
+    End Sub
+
+    ' The export progress window stores no rows: they are kept here, in m_DataColl.
+    Private Sub m_frmExportProgressbarList_DataColl_AddValue(ByVal aRowData As DalriDex.ProgressBarList.RowData) Handles m_frmExportProgressbarList.DataColl_AddValue
+        m_DataColl.Add(aRowData)
+    End Sub
+
+    Private Sub m_frmExportProgressbarList_DataColl_Clear() Handles m_frmExportProgressbarList.DataColl_Clear
+        m_DataColl.Clear()
+    End Sub
+
+    Private Sub m_frmExportProgressbarList_DataColl_GetCount(ByRef iCount As Integer) Handles m_frmExportProgressbarList.DataColl_GetCount
+        iCount = m_DataColl.Count
+    End Sub
+
+    Private Sub m_frmExportProgressbarList_DataColl_GetValue(ByVal iIndex As Integer, ByRef aRowData As DalriDex.ProgressBarList.RowData) Handles m_frmExportProgressbarList.DataColl_GetValue
+        aRowData = m_DataColl(iIndex)
+    End Sub
+
+    Private Sub m_frmExportProgressbarList_DataColl_UpdateValue(ByVal iIndex As Integer, ByRef aRowData As DalriDex.ProgressBarList.RowData) Handles m_frmExportProgressbarList.DataColl_UpdateValue
+        m_DataColl(iIndex) = aRowData
+    End Sub
+
+    ''' <summary>A page is exported: the status strip counts it.</summary>
+    Private Sub m_frmExportProgressbarList_PageFinished(ByVal iIndex As Integer, ByVal iTotalPages As Integer) Handles m_frmExportProgressbarList.PageFinished
+        m_ProgressData.iProgressValue1 = iIndex + 1
+        m_ProgressData.iProgressMaxValue1 = iTotalPages
+        m_ProgressData.bUpdateLabel = True
+    End Sub
+
+    ''' <summary>A document is exported, all its pages: the status strip counts it.</summary>
+    Private Sub m_frmExportProgressbarList_DocumentFinished(ByVal iTotalDocumentcount As Integer) Handles m_frmExportProgressbarList.DocumentFinished
+        m_iExportDocumentsDone += 1
+        m_ProgressData.bUpdateLabel = True
+    End Sub
+
+    ''' <summary>The export is done: its progress window and bar go; the status text stays.</summary>
+    Private Sub m_frmExportProgressbarList_AllFinished() Handles m_frmExportProgressbarList.AllFinished
+        m_ProgressData.bProgressVisible = False
+        m_ProgressData.bProgressBarListVisible = False
+    End Sub
+
 End Class

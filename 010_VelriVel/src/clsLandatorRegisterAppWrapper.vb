@@ -3,11 +3,11 @@ Public Class clsLandatorRegisterAppWrapper
     Private m_strSecondaryAppPath As String
     Private m_strAppName As String
 
-    'RegInstPath abrufen: HKEY_LOCAL_MACHINE\Software\Telratro\Landator5, InstPath
+    'RegInstPath abrufen: HKEY_LOCAL_MACHINE\Software\Telratro\sceye5, InstPath
     Private Function GetRegInstPath() As String
         Dim regKey As Microsoft.Win32.RegistryKey
         Dim strResult As String = ""
-        regKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Telratro\landator5", False)
+        regKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("Software\Telratro\sceye5", False)
         If regKey IsNot Nothing Then
             Dim strTemp As String = CType(regKey.GetValue("InstPath", ""), String)
             strResult = strTemp
@@ -19,9 +19,10 @@ Public Class clsLandatorRegisterAppWrapper
     Public Sub New(ByVal strAppName As String)
         'Eigenen Apppath ermitteln
         Dim strLandatorInstPath As String = GetRegInstPath()
-        'RegistrierungsApp App Path
-        m_strAppPath = strLandatorInstPath & "\components\"
-        m_strSecondaryAppPath = strLandatorInstPath & "\RegisterApp\"
+        'RegistrierungsApp App Path (joined with the system's separator: a program is started by the path as
+        ' written, which Mono does not map from "\" as it does for files)
+        m_strAppPath = System.IO.Path.Combine(strLandatorInstPath, "components") & System.IO.Path.DirectorySeparatorChar
+        m_strSecondaryAppPath = System.IO.Path.Combine(strLandatorInstPath, "RegisterApp") & System.IO.Path.DirectorySeparatorChar
         'Eigenen Appname ermitteln
         m_strAppName = strAppName
     End Sub
@@ -32,8 +33,8 @@ Public Class clsLandatorRegisterAppWrapper
         Dim strExePath As String
         Dim strExeSecondaryPath As String
 
-        strExePath = m_strAppPath & "LandatorRegisterApp.exe"
-        strExeSecondaryPath = m_strSecondaryAppPath & "LandatorRegisterApp.exe"
+        strExePath = m_strAppPath & "SceyeRegisterApp.exe"
+        strExeSecondaryPath = m_strSecondaryAppPath & "SceyeRegisterApp.exe"
 
         Dim myProcessStartInfo As System.Diagnostics.ProcessStartInfo
         Dim strWorkingDir As String
@@ -83,7 +84,7 @@ Public Class clsLandatorRegisterAppWrapper
         'ULic aus der Registry lesen
         Dim regKey As Microsoft.Win32.RegistryKey
         Dim strResult As String = ""
-        regKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Telratro\landator5\" & m_strAppName, False)
+        regKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Telratro\sceye5\" & m_strAppName, False)
         If regKey IsNot Nothing Then
             Dim obULic As Object = regKey.GetValue("UserLic", "", Microsoft.Win32.RegistryValueOptions.None)
             If obULic IsNot Nothing Then

@@ -134,7 +134,8 @@ Public Class ctrlIntroHelp
 
         Try
             If Not Uri.TryCreate(strURL, UriKind.Absolute, m_PageUri) Then
-                m_PageUri = New Uri(New Uri(Application.StartupPath.TrimEnd("/"c, "\"c) & "/"), strURL)
+                ' relative to the program's folder: the one of the assembly the control is built into
+                m_PageUri = New Uri(New Uri(Path.GetDirectoryName(GetType(ctrlIntroHelp).Assembly.Location).TrimEnd("/"c, "\"c) & "/"), strURL)
             End If
             If m_PageUri.IsFile Then
                 ' A file address may carry the query the hosts append (Mono keeps it in LocalPath);

@@ -40,9 +40,9 @@ Public Class frmStoreSelection
                     SelItem.SubItems.Add(Me.m_strDrive & " " & sTemp.Substring(0, 1))
                 End If
             Else
-                ' Otherwise the last path segment is used, so "C:\Scans\Inbox" gets the name
-                ' Inbox.
-                SelItem.SubItems.Add(SelFolder.SelectedPath.Substring(SelFolder.SelectedPath.LastIndexOf("\") + 1))
+                ' Otherwise the last path segment is used, so "C:\Scans\Inbox" (or "/scans/inbox")
+                ' gets the name Inbox.
+                SelItem.SubItems.Add(SelFolder.SelectedPath.Substring(SelFolder.SelectedPath.LastIndexOfAny({"\"c, "/"c}) + 1))
             End If
             SelItem.SubItems.Add(SelFolder.SelectedPath)
             If frmSaveFormat.RadioButton1.Checked Then
@@ -215,12 +215,12 @@ Public Class frmStoreSelection
             Me.m_strSelectedFolder = Me.ListView1.SelectedItems.Item(0).SubItems(2).Text
 
             ' Only the exact tags TIFF and PDF are matched here; any other tag, such as PDFPlus or
-            ' PDFPLUS, selects searchable PDF.
+            ' PDFPLUS, selects searchable PDF, which without a licence is PDF, as the list shows it.
             If Me.ListView1.SelectedItems.Item(0).Tag.Equals("TIFF") Then
                 m_bSaveFormatTIFF = True
                 m_bSaveFormatPDF = False
                 m_bSaveFormatPDFplus = False
-            ElseIf Me.ListView1.SelectedItems.Item(0).Tag.Equals("PDF") Then
+            ElseIf Me.ListView1.SelectedItems.Item(0).Tag.Equals("PDF") Or Not m_bPDFPlusLicenceValid Then
                 m_bSaveFormatTIFF = False
                 m_bSaveFormatPDF = True
                 m_bSaveFormatPDFplus = False
@@ -232,7 +232,9 @@ Public Class frmStoreSelection
 
             Me.SaveTargets()
             ' The form is hidden rather than closed, so the caller can still read the public
-            ' result fields after ShowDialog returns.
+            ' result fields after ShowDialog returns. The result ends the dialog first: a modal
+            ' form only hidden leaves its owner disabled on Mono.
+            Me.DialogResult = System.Windows.Forms.DialogResult.OK
             Me.Hide()
         Else
             ' With no single selection the form stays open, and an empty folder means nothing was
@@ -250,6 +252,7 @@ Public Class frmStoreSelection
         ' the dialog persist.
         Me.m_strSelectedFolder = ""
         Me.SaveTargets()
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Hide()
     End Sub
 
