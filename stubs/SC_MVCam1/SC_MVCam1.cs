@@ -178,7 +178,8 @@ namespace SC_MVCAM1Lib
         public int GetLastConnectedSerialNumber() { return lastSerial; }
         public int GetLastConnectedFirmware() { return lastFirmware; }
         public string GetLastConnectedSerialNumberString() { return lastSerialString; }
-        public void GetFastModeStatus(ref int iFastModeStatus) { iFastModeStatus = 0; }
+        /// <summary>The fast mode as special feature 10 last set it (0 until then).</summary>
+        public void GetFastModeStatus(ref int iFastModeStatus) { iFastModeStatus = Feature(10, 0); }
 
         public void GetServiceStatus(ref int nInstances, ref int ConnectionStatus, ref int ButtonStatus, ref int StreamRunning, ref int FrameCounter, ref int BadFrameCounter)
         {
