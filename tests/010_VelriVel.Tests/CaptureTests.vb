@@ -157,7 +157,7 @@ Public Class CaptureTests
     End Sub
 
     ''' <summary>A special feature as the camera (stand-in) was last given it, -1 if never.</summary>
-    Private Shared Function CameraFeature(ByVal iIndex As Integer) As Integer
+    Friend Shared Function CameraFeature(ByVal iIndex As Integer) As Integer
         Dim cam As Object = GetType(SC_MVCAM1Lib.SC_MVCam1).GetField("active", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
         Dim features As Dictionary(Of Integer, Integer) = CType(cam.GetType().GetField("features", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(cam), Dictionary(Of Integer, Integer))
         Return If(features.ContainsKey(iIndex), features(iIndex), -1)

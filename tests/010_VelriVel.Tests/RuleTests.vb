@@ -1,6 +1,7 @@
 Imports System.IO
 Imports System.Reflection
 Imports System.Runtime.Serialization
+Imports Microsoft.Win32
 Imports Telerik.WinControls.UI
 Imports VelriVel.Telratro
 
@@ -83,11 +84,62 @@ Public Class RuleTests
         End Using
     End Sub
 
+    <Theory>
+    <InlineData("Old>/data/old", "Old", "/data/old", "TIFF", "Old>TIFF>/data/old", 0)>                 ' the older two-part entry
+    <InlineData("Scans>PDF>/data/scans", "Scans", "/data/scans", "PDF", "Scans>PDF>/data/scans", 1)>
+    <InlineData("Ocr>PDFPLUS>/data/ocr", "Ocr", "/data/ocr", "PDF", "Ocr>PDFPLUS>/data/ocr", 1)>         ' without a licence
+    Public Sub TheTargetList_IsReadAsNameFormatFolder_UpToTheFirstGap_AndWrittenBackWhenOneIsPicked(ByVal strEntry As String, ByVal strName As String, ByVal strFolder As String, ByVal strFormat As String, ByVal strStored As String, ByVal iFormat As Integer)
+        Using New Velri(bStart:=False)
+            Velri.SetTargets(strEntry, "Box>TIFF>/data/box")
+            Using k As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\Telratro\sceye5\velrivel\Speicherziele")
+                k.SetValue("3", "Hidden>TIFF>/data/hidden")                   ' after the gap at 2
+            End Using
+            Using dlg As New VelriVel.frmStoreSelection(New ClsLanguage(Path.GetDirectoryName(GetType(VelriVel.Form1).Assembly.Location)))
+                dlg.Show()
+                dlg.InitListView()
+                Dim items As ListView.ListViewItemCollection = CType(dlg.Controls.Find("ListView1", True)(0), ListView).Items
+                Assert.Equal(2, items.Count)
+                Assert.Equal({strName, strFolder, strFormat}, {1, 2, 3}.Select(Function(i) items(0).SubItems(i).Text).ToArray())
+
+                dlg.SaveAndClose()                                          ' the first target is selected
+                Assert.Equal(strFolder, dlg.m_strSelectedFolder)
+                Assert.Equal({iFormat = 0, iFormat = 1}, {dlg.m_bSaveFormatTIFF, dlg.m_bSaveFormatPDF})
+                Assert.False(dlg.m_bSaveFormatPDFplus)
+            End Using
+            Using k As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Telratro\sceye5\velrivel\Speicherziele")
+                Assert.Equal({strStored, "Box>TIFF>/data/box"}, k.GetValueNames().OrderBy(Function(n) n).Select(Function(n) CStr(k.GetValue(n))).ToArray())
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Export_APdfIsNamedAfterThePage_APdfPlusIsQueuedForOcrWithItsPagesAndTarget()
+        Using v As New Velri(bStart:=False)
+            Velri.AddPage("Akte 001.tif", 2)
+            Velri.AddPage("Akte 002.tif")
+            Dim strTarget As String = v.NewFolder("target")
+            v.Start()
+            v.Form.Export(Path.Combine(Velri.WorkFolder, "Akte 002.tif"), Path.Combine(strTarget, "Akte 002.tif"), 1)
+            Assert.Equal("%PDF", File.ReadAllText(Path.Combine(strTarget, "Akte 002.pdf")).Substring(0, 4))
+
+            v.Form.Export(Path.Combine(Velri.WorkFolder, "Akte 001.tif"), Path.Combine(strTarget, "Akte 001.tif"), 2)
+            Dim strJob As String = Directory.GetFiles(Path.Combine(Path.GetTempPath(), "sceye-OCR"), "*.target").Single()
+            Dim strJobFolder As String = strJob.Substring(0, strJob.Length - ".target".Length)
+            Assert.Equal(Path.Combine(strTarget, "Akte 001.pdf"), File.ReadAllText(strJob))
+            Assert.Equal({"export.tif", "export_filename.txt", "export_filenameonly.txt", "page_001.tif", "page_002.tif"},
+                         Directory.GetFiles(strJobFolder).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f).ToArray())
+            Assert.Equal("Akte 001", File.ReadAllText(Path.Combine(strJobFolder, "export_filenameonly.txt")))
+            Assert.Equal(1, Velri.PageCount(Path.Combine(strJobFolder, "page_002.tif")))
+            Assert.Empty(Directory.GetFiles(strTarget, "*.tif"))
+            Assert.Empty(Velri.Pages())                                     ' the pages left the working folder
+        End Using
+    End Sub
+
     <Fact>
     Public Sub AStoredUserLicence_DoesNotUnlockTheOcrLanguages_TheLicenceCheckStaysInForce()
         Using v As New Velri({"UserLic2=ULIC1234-5678"})
             Dim bLocked As Boolean = False
-            Velri.Answer("Software Settings", Sub(f)
+            Velri.Answer("Settings", Sub(f)
                                                   bLocked = Not f.Controls.Find("RB_OCR_Lang1", True)(0).Enabled
                                                   CType(f.Controls.Find("Button_Cancel", True)(0), System.Windows.Forms.Button).PerformClick()
                                               End Sub)

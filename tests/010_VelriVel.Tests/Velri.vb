@@ -73,12 +73,13 @@ Friend Class Velri
         Return myApp
     End Function
 
-    ''' <summary>Starts the program with the command line given: Form1 made and shown, camera connected.</summary>
+    ''' <summary>Starts the program with the command line given: Form1 made and shown, camera connected (capture
+    ''' offered unless the intro of a first start is open).</summary>
     Public Sub Start(ByVal ParamArray args As String())
         App().GetType().GetProperty("InternalCommandLine", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(App(), New ReadOnlyCollection(Of String)(args))
         Form = New VelriVel.Form1()
         Form.Show()
-        WaitFor(Function() Cam.GetConnectionStatus() = 3 AndAlso Element(Of Telerik.WinControls.UI.RadButtonElement)("RButton_Scan").Enabled)
+        WaitFor(Function() Cam.GetConnectionStatus() = 3 AndAlso (Element(Of Telerik.WinControls.UI.RadButtonElement)("RButton_Scan").Enabled OrElse Member(Of VelriVel.ctrlIntroHelp)("m_IntroHelp").m_bOpened))
         Pump(1500)
     End Sub
 
@@ -189,6 +190,103 @@ Friend Class Velri
     ''' <summary>Presses the (first) button of a message box.</summary>
     Public Shared Sub Press(ByVal f As Form)
         f.Controls.OfType(Of Button)().First().PerformClick()
+    End Sub
+
+    ''' <summary>Presses the button of the dialog that has the text (Mono's message boxes: "Yes", "No").</summary>
+    Public Shared Sub Press(ByVal f As Control, ByVal strText As String)
+        Dim b As Button = FindButton(f, strText)
+        If b Is Nothing Then Throw New InvalidOperationException("no button " & strText & " in " & f.Text)
+        b.PerformClick()
+    End Sub
+
+    Private Shared Function FindButton(ByVal parent As Control, ByVal strText As String) As Button
+        For Each c As Control In parent.Controls
+            If TypeOf c Is Button AndAlso c.Text.Replace("&", "") = strText Then Return CType(c, Button)
+            Dim b As Button = FindButton(c, strText)
+            If b IsNot Nothing Then Return b
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>Picks the folder in Mono's folder browser (its tree opened down to the folder) and presses OK.</summary>
+    Public Shared Sub ChooseFolder(ByVal f As Form, ByVal strFolder As String)
+        Dim tree As TreeView = f.Controls.OfType(Of TreeView)().Single()
+        tree.SelectedNode = FolderNode(tree.Nodes, strFolder, 0)
+        Press(f, "OK")
+    End Sub
+
+    Private Shared Function FolderNode(ByVal nodes As TreeNodeCollection, ByVal strFolder As String, ByVal iDepth As Integer) As TreeNode
+        For Each n As TreeNode In nodes
+            Dim strPath As String = CStr(n.GetType().GetProperty("RealPath").GetValue(n))
+            If strPath = strFolder Then Return n
+            If iDepth < 2 OrElse strPath = "/" OrElse strFolder.StartsWith(strPath & "/") Then
+                n.Expand()
+                Dim found As TreeNode = FolderNode(n.Nodes, strFolder, iDepth + 1)
+                If found IsNot Nothing Then Return found
+            End If
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>A new empty folder of the test (removed with the test's other files).</summary>
+    Public Function NewFolder(ByVal strName As String) As String
+        Return Directory.CreateDirectory(Path.Combine(Path.GetDirectoryName(Document), strName)).FullName
+    End Function
+
+    ''' <summary>Puts a document of the given number of pages (and its thumbnail) into the working folder, as a capture
+    ''' leaves it there.</summary>
+    Public Shared Sub AddPage(ByVal strName As String, Optional ByVal iPages As Integer = 1)
+        Dim tf As New Atalasoft.Imaging.Codec.Tiff.TiffFile()
+        For i As Integer = 1 To iPages
+            Using bmp As New Bitmap(300, 420), g As Graphics = Graphics.FromImage(bmp), f As New Font(FontFamily.GenericSansSerif, 20), ms As New MemoryStream()
+                g.Clear(Color.White)
+                g.DrawString(strName & " " & i, f, Brushes.Black, 20, 20)
+                bmp.Save(ms, Imaging.ImageFormat.Png)
+                ms.Position = 0
+                tf.Images.Add(New Atalasoft.Imaging.Codec.Tiff.TiffDirectory(New Atalasoft.Imaging.AtalaImage(ms), New Atalasoft.Imaging.Codec.TiffEncoder()))
+            End Using
+        Next
+        tf.Save(Path.Combine(WorkFolder, strName))
+        File.Copy(Path.Combine(WorkFolder, strName), Path.Combine(WorkFolder, "thumbs", strName))
+    End Sub
+
+    ''' <summary>The number of pages of a TIFF file.</summary>
+    Public Shared Function PageCount(ByVal strFile As String) As Integer
+        Using s As FileStream = File.OpenRead(strFile)
+            Return Atalasoft.Imaging.Codec.Tiff.TiffFile.GetPageCount(s)
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' The installation's folder (HKLM Software\Telratro\sceye5 InstPath) pointed at a folder of the test while it
+    ''' lives; the value found before is put back on Dispose.
+    ''' </summary>
+    Public Class InstallPath
+        Implements IDisposable
+        Private Const Key As String = "Software\Telratro\sceye5"
+        Private ReadOnly m_objOld As Object
+
+        Public Sub New(ByVal strFolder As String)
+            Using k As RegistryKey = Registry.LocalMachine.CreateSubKey(Key)
+                m_objOld = k.GetValue("InstPath")
+                k.SetValue("InstPath", strFolder)
+            End Using
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Using k As RegistryKey = Registry.LocalMachine.CreateSubKey(Key)
+                If m_objOld Is Nothing Then k.DeleteValue("InstPath", False) Else k.SetValue("InstPath", m_objOld)
+            End Using
+        End Sub
+    End Class
+
+    ''' <summary>Stores the transfer targets ("name>format>folder") as the target selection keeps them.</summary>
+    Public Shared Sub SetTargets(ByVal ParamArray targets As String())
+        Using k As RegistryKey = Registry.CurrentUser.CreateSubKey(AppKey & "\Speicherziele")
+            For i As Integer = 0 To targets.Length - 1
+                k.SetValue(CStr(i), targets(i))
+            Next
+        End Using
     End Sub
 
     Private Sub SaveRegistry(ByVal strKey As String)
