@@ -631,7 +631,7 @@ Partial Public Class Form1
                 oPdfEncoder.Metadata = New PdfMetadata("sceye PDF-File", "Telratro Software AG", "document", "", "", "sceye 5.3", Date.Now, Date.Now)
                 'Setting page size handling...
                 oPdfEncoder.SizeMode = PdfPageSizeMode.FitToPage
-                oPdfEncoder.PageSize = New Size(595, 822)
+                oPdfEncoder.PageSize = New Size(595, 842)
 
                 'Now save the Image-Collection to the Given file...
                 oPdfEncoder.Save(objFile, oPdfImageCollection, myProgressHandler)
