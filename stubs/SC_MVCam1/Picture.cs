@@ -53,6 +53,7 @@ namespace SC_MVCAM1Lib
                 if (document != null) document.Dispose();
                 document = loaded; documentKey = key; autoBrightness = -1;
             }
+            Invalidate();
             return isNew;
         }
 

@@ -55,6 +55,7 @@ namespace SC_MVCAM1Lib
             ticker.Tick += delegate { Tick(); };
             Dock = DockStyle.Fill;
             DoubleBuffered = true;
+            SetStyle(ControlStyles.ResizeRedraw, true);   // the picture is scaled to the control's size
         }
 
         /// <summary>What the live view of the running camera shows now (a new bitmap, 1832 pixels wide unless turned),
@@ -92,7 +93,8 @@ namespace SC_MVCAM1Lib
                 int n = ++objects;
                 Raise(s => s.NewObjectDetected(2, n, 1, 4));
             }
-            if (live && !paused) { frames++; Invalidate(); }
+            // the drawn test page shows the frame counter and the time; a document is redrawn where it or the view changes
+            if (live && !paused) { frames++; if (document == null) Invalidate(); }
         }
 
         protected override void OnPaint(PaintEventArgs e)
@@ -188,8 +190,8 @@ namespace SC_MVCAM1Lib
         #endregion
 
         #region settings
-        public void SetColorMode(int colormode) { colorMode = colormode; }
-        public int SetSaveColorMode(int SaveColorMode) { if (SaveColorMode >= 1 && SaveColorMode <= 3) colorMode = SaveColorMode; return 0; }
+        public void SetColorMode(int colormode) { colorMode = colormode; Invalidate(); }
+        public int SetSaveColorMode(int SaveColorMode) { if (SaveColorMode >= 1 && SaveColorMode <= 3) { colorMode = SaveColorMode; Invalidate(); } return 0; }
         public int SetSaveDPI(int SaveDPI) { if (SaveDPI > 0) dpi = SaveDPI; return 0; }
 
         /// <summary>Low four bits: compression (JPEG quality 100 - 5 x compression); bit 64: text filter, unless bit 32 is set.</summary>
