@@ -222,7 +222,13 @@ namespace SC_MVCAM1Lib
         public void SetLightProfile(int iLightProfile) { features[42] = iLightProfile; }
 
         /// <summary>Indices 4000-4002 are the red, green and blue of the colour around the live picture.</summary>
-        public void SetSpecialFeatures(int Index, int value) { features[Index] = value; if (Index >= 4000 && Index <= 4002) Invalidate(); }
+        public void SetSpecialFeatures(int Index, int value)
+        {
+            int old;
+            bool changed = !features.TryGetValue(Index, out old) || old != value;   // 005 sets the same colour every 500 ms
+            features[Index] = value;
+            if (changed && Index >= 4000 && Index <= 4002) Invalidate();
+        }
 
         /// <summary>Selection in live-picture pixels; all zero means none.</summary>
         public int SetSelection(int Left, int Right, int Top, int Bottom) { selection = Rectangle.FromLTRB(Left, Top, Right, Bottom); return 0; }
