@@ -344,8 +344,8 @@ Partial Public Class Multipage_Viewer
         For Each strToken In strDictionary.Keys
             ' Existing tokens are kept, so the first text given for a token wins unless
             ' bClearDictionary is set.
-            If m_strDictLanguage.ContainsKey(strToken.ToUpper) = False Then
-                m_strDictLanguage.Add(strToken.ToUpper, strDictionary(strToken))
+            If m_strDictLanguage.ContainsKey(strToken) = False Then
+                m_strDictLanguage.Add(strToken, strDictionary(strToken))
             End If
         Next
 
@@ -761,7 +761,8 @@ Partial Public Class Multipage_Viewer
 #Region " translation "
 
     Private Function GetLanguage(strKey As String, Optional strDefaultText As String = "") As String
-        ' SetLanguage stores the keys upper-cased, so the lookup ignores case.
+        ' Lookups use the upper-cased key, so a token is found only if it is stored in that
+        ' form or if the dictionary compares without regard to case.
         If m_strDictLanguage.ContainsKey(strKey.ToUpper) = True Then
             Return m_strDictLanguage(strKey.ToUpper)
         Else

@@ -18,7 +18,7 @@ Partial Public Class Multipage_Viewer
         m_strDefaultExtension = ".tiff"
         m_strOCRLanguage = "EN"
         strRegistryFolderName = "VelmeVia"
-        m_strDictLanguage = New Dictionary(Of String, String)
+        m_strDictLanguage = New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
         m_ThumbSize = New System.Drawing.Size(200, 200)
         m_SaveFormat = SaveFormat.JPEG
         m_SaveCompression = SaveCompression.quality_70
