@@ -545,7 +545,6 @@ Partial Class Multipage_Viewer
         ' A right click opens the context menu over the carousel.
         If e.Button = Windows.Forms.MouseButtons.Right Then
             Dim aPt As Point
-            Dim Handle As IntPtr
 
             aPt = e.Location
             RadContextMenu.Show(MyRadCarousel, aPt)
