@@ -30,14 +30,17 @@ namespace Atalasoft.Imaging
 
         public Canvas(AtalaImage image) { this.image = image; }
 
-        /// <summary>Fills the rectangle, then outlines it with the pen (either may be Nothing).</summary>
+        /// <summary>
+        /// Fills the rectangle, then outlines it with the pen (either may be Nothing). The Graphics the image
+        /// hands out stays the image's: the outline is drawn with one of its own, released at once.
+        /// </summary>
         public void DrawRectangle(Rectangle rect, AtalaPen pen, SolidFill fill)
         {
-            using (var g = image.GetGraphics())
-            {
-                if (fill != null) using (var brush = new SolidBrush(fill.Color)) g.FillRectangle(brush, rect);
-                if (pen != null) using (var p = new Pen(pen.Color, pen.Width)) g.DrawRectangle(p, rect.X, rect.Y, rect.Width - 1, rect.Height - 1);
-            }
+            if (fill != null) image.FillRectangle(rect, fill.Color);
+            if (pen != null)
+                using (var g = Graphics.FromImage(image.Bitmap))
+                using (var p = new Pen(pen.Color, pen.Width))
+                    g.DrawRectangle(p, rect.X, rect.Y, rect.Width - 1, rect.Height - 1);
         }
     }
 }
