@@ -80,10 +80,22 @@ namespace Atalasoft.Imaging
 
         private AtalaImage(byte[] data, int frame)
         {
-            Dpi dpi;
             PixelFormat format;
-            using (var decoded = Decode(data, frame, out format, out dpi))
-                bitmap = Copy(decoded, dpi, PixelFormat.Pixel24bppBgr);
+            Dpi dpi;
+            Take(Decode(data, frame, out format, out dpi), format, dpi);
+        }
+
+        /// <summary>Decodes a page of a TIFF file already read.</summary>
+        internal AtalaImage(TiffDirectory page)
+        {
+            PixelFormat format;
+            Dpi dpi;
+            Take(Decode(page, out format, out dpi), format, dpi);
+        }
+
+        private void Take(Bitmap decoded, PixelFormat format, Dpi dpi)
+        {
+            using (decoded) bitmap = Copy(decoded, dpi, PixelFormat.Pixel24bppBgr);
             PixelFormat = format;
         }
 
@@ -222,22 +234,7 @@ namespace Atalasoft.Imaging
             {
                 var file = new TiffFile();
                 file.Read(new MemoryStream(data), frame);
-                var dir = file.Images[0];
-                long spp = dir.Tags.Value(277, 1), bits = dir.Tags.Value(258, 1), photometric = dir.Tags.Value(262, 1);
-                format = spp >= 3 || photometric == 3 ? PixelFormat.Pixel24bppBgr
-                       : bits == 1 ? PixelFormat.Pixel1bppIndexed : PixelFormat.Pixel8bppIndexed;
-                Bitmap bmp;
-                if (dir.Tags.Value(259, 1) == 7 && dir.Blocks.Count == 1 && dir.Blocks[0].Length > 2 && dir.Blocks[0][0] == 0xFF && dir.Blocks[0][1] == 0xD8)
-                    bmp = new Bitmap(new MemoryStream(dir.Blocks[0]));
-                else
-                {
-                    var single = new MemoryStream();
-                    file.Save(single);
-                    bmp = new Bitmap(single);
-                }
-                dpi = new Dpi(Rational(dir, 282, bmp.HorizontalResolution), Rational(dir, 283, bmp.VerticalResolution));
-                if (dir.Tags.Value(296, 2) == 3) dpi = new Dpi(dpi.X * 2.54, dpi.Y * 2.54);
-                return bmp;
+                return Decode(file.Images[0], out format, out dpi);
             }
             try
             {
@@ -253,6 +250,28 @@ namespace Atalasoft.Imaging
             {
                 throw new CodecException("The image format is not supported: " + ex.Message);
             }
+        }
+
+        /// <summary>A TIFF page: its JPEG stream as it stands, else the page alone in a file of its own, read by System.Drawing.</summary>
+        private static Bitmap Decode(TiffDirectory dir, out PixelFormat format, out Dpi dpi)
+        {
+            long spp = dir.Tags.Value(277, 1), bits = dir.Tags.Value(258, 1), photometric = dir.Tags.Value(262, 1);
+            format = spp >= 3 || photometric == 3 ? PixelFormat.Pixel24bppBgr
+                   : bits == 1 ? PixelFormat.Pixel1bppIndexed : PixelFormat.Pixel8bppIndexed;
+            Bitmap bmp;
+            if (dir.Tags.Value(259, 1) == 7 && dir.Blocks.Count == 1 && dir.Blocks[0].Length > 2 && dir.Blocks[0][0] == 0xFF && dir.Blocks[0][1] == 0xD8)
+                bmp = new Bitmap(new MemoryStream(dir.Blocks[0]));
+            else
+            {
+                var single = new MemoryStream();
+                var file = new TiffFile();
+                file.Images.Add(dir);
+                file.Save(single);
+                bmp = new Bitmap(single);
+            }
+            dpi = new Dpi(Rational(dir, 282, bmp.HorizontalResolution), Rational(dir, 283, bmp.VerticalResolution));
+            if (dir.Tags.Value(296, 2) == 3) dpi = new Dpi(dpi.X * 2.54, dpi.Y * 2.54);
+            return bmp;
         }
 
         private static double Rational(TiffDirectory dir, int id, double fallback)

@@ -75,20 +75,26 @@ namespace Atalasoft.Imaging.Codec.Pdf
                 doc.Info.Keywords = Metadata.Keywords; doc.Info.Creator = Metadata.Creator;
                 doc.Info.CreationDate = Metadata.CreationDate; doc.Info.ModificationDate = Metadata.ModificationDate;
             }
-            var pages = new List<KeyValuePair<string, int>>();
+            // each page decodes when its turn comes; the pages of a whole TIFF file come from one reading of it
+            var pages = new List<Func<AtalaImage>>();
             foreach (PdfImage image in images)
             {
-                if (image.Frame >= 0) { pages.Add(new KeyValuePair<string, int>(image.FileName, image.Frame)); continue; }
-                int count = 1;
-                using (var fs = File.OpenRead(image.FileName))
-                    if (fs.ReadByte() is int b && (b == 'I' || b == 'M')) count = TiffFile.GetPageCount(fs);
-                for (int i = 0; i < count; i++) pages.Add(new KeyValuePair<string, int>(image.FileName, i));
+                string name = image.FileName;
+                int frame = image.Frame;
+                if (frame < 0)
+                    using (var fs = File.OpenRead(name))
+                        if (fs.ReadByte() is int b && (b == 'I' || b == 'M'))
+                        {
+                            var tiff = new TiffFile();
+                            tiff.Read(fs);
+                            foreach (TiffDirectory dir in tiff.Images) pages.Add(() => new AtalaImage(dir));
+                            continue;
+                        }
+                pages.Add(() => { using (var fs = File.OpenRead(name)) return new AtalaImage(fs, Math.Max(0, frame), null); });
             }
             for (int i = 0; i < pages.Count; i++)
             {
-                using (var fs = File.OpenRead(pages[i].Key))
-                using (var img = new AtalaImage(fs, pages[i].Value, null))
-                    AddPage(doc, img);
+                using (var img = pages[i]()) AddPage(doc, img);
                 progress?.Invoke(this, new ProgressEventArgs(i + 1, pages.Count));
             }
             doc.Save(stream, false);
