@@ -206,18 +206,14 @@ namespace Atalasoft.Imaging
         /// <summary>Rows of the image reduced to grey (or 1-bit black and white) values 0..255.</summary>
         internal byte[][] GreyRows()
         {
-            var data = bitmap.LockBits(new Rectangle(Point.Empty, bitmap.Size), ImageLockMode.ReadOnly, bitmap.PixelFormat);
+            int stride, n = BytesPerPixel;
+            var px = ImageProcessing.Pixels.Read(bitmap, out stride);
             var rows = new byte[Height][];
-            var line = new byte[data.Stride];
-            int n = BytesPerPixel;
             for (int y = 0; y < Height; y++)
             {
-                System.Runtime.InteropServices.Marshal.Copy(data.Scan0 + y * data.Stride, line, 0, data.Stride);
                 rows[y] = new byte[Width];
-                for (int x = 0; x < Width; x++)
-                    rows[y][x] = (byte)((line[n * x] * 29 + line[n * x + 1] * 150 + line[n * x + 2] * 77) >> 8);
+                for (int x = 0; x < Width; x++) rows[y][x] = (byte)ImageProcessing.Pixels.Luma(px, y * stride + n * x);
             }
-            bitmap.UnlockBits(data);
             return rows;
         }
 
@@ -288,7 +284,7 @@ namespace Atalasoft.Imaging
             return true;
         }
 
-        private static SD.PixelFormat Storage(PixelFormat format)
+        internal static SD.PixelFormat Storage(PixelFormat format)
         {
             return format == PixelFormat.Pixel32bppBgra ? SD.PixelFormat.Format32bppArgb : SD.PixelFormat.Format24bppRgb;
         }
@@ -316,7 +312,7 @@ namespace Atalasoft.Imaging
                 System.Runtime.InteropServices.Marshal.Copy(at, line, 0, data.Stride);
                 for (int x = 0; x < bmp.Width; x++)
                 {
-                    int v = (line[3 * x] * 29 + line[3 * x + 1] * 150 + line[3 * x + 2] * 77) >> 8;
+                    int v = ImageProcessing.Pixels.Luma(line, 3 * x);
                     if (bilevel) v = v < 128 ? 0 : 255;
                     line[3 * x] = line[3 * x + 1] = line[3 * x + 2] = (byte)v;
                 }

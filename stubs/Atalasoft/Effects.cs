@@ -9,33 +9,50 @@ using System.Runtime.InteropServices;
 
 namespace Atalasoft.Imaging.ImageProcessing
 {
-    /// <summary>The bytes of a copy of an image, written back into the copy when the work is done.</summary>
+    /// <summary>The bytes of an image's pixels, and new images made of such bytes.</summary>
     internal static class Pixels
     {
         internal delegate void Work(byte[] px, int stride, int n, int width, int height);
 
-        /// <summary>
-        /// The work gets the source's bytes; they go into a new bitmap (libgdiplus draws a 32-bit bitmap
-        /// cleared to transparent as empty after its bytes were written through LockBits).
-        /// </summary>
-        internal static AtalaImage Change(AtalaImage source, Work work)
+        /// <summary>A copy of the bitmap's bytes in its own format, stride bytes a row.</summary>
+        internal static byte[] Read(Bitmap bmp, out int stride)
         {
-            var bmp = source.Bitmap;
-            var rect = new Rectangle(Point.Empty, bmp.Size);
-            var data = bmp.LockBits(rect, ImageLockMode.ReadOnly, bmp.PixelFormat);
-            var px = new byte[data.Stride * bmp.Height];
-            int stride = data.Stride;
+            var data = bmp.LockBits(new Rectangle(Point.Empty, bmp.Size), ImageLockMode.ReadOnly, bmp.PixelFormat);
+            stride = data.Stride;
+            var px = new byte[stride * bmp.Height];
             Marshal.Copy(data.Scan0, px, 0, px.Length);
             bmp.UnlockBits(data);
-            work(px, stride, source.BytesPerPixel, bmp.Width, bmp.Height);
-            using (var fresh = new Bitmap(bmp.Width, bmp.Height, bmp.PixelFormat))
+            return px;
+        }
+
+        /// <summary>
+        /// A new image of the format made of the bytes; they go into a fresh bitmap (libgdiplus draws a 32-bit
+        /// bitmap cleared to transparent as empty after its bytes were written through LockBits).
+        /// </summary>
+        internal static AtalaImage Image(byte[] px, int stride, Size size, PixelFormat format, Dpi dpi)
+        {
+            using (var fresh = new Bitmap(size.Width, size.Height, AtalaImage.Storage(format)))
             {
-                var target = fresh.LockBits(rect, ImageLockMode.WriteOnly, bmp.PixelFormat);
-                for (int y = 0; y < bmp.Height; y++) Marshal.Copy(px, y * stride, target.Scan0 + y * target.Stride, Math.Min(stride, target.Stride));
+                var target = fresh.LockBits(new Rectangle(Point.Empty, size), ImageLockMode.WriteOnly, fresh.PixelFormat);
+                for (int y = 0; y < size.Height; y++) Marshal.Copy(px, y * stride, target.Scan0 + y * target.Stride, Math.Min(stride, target.Stride));
                 fresh.UnlockBits(target);
-                return new AtalaImage(fresh, source.PixelFormat, source.Resolution) { Background = source.Background };
+                return new AtalaImage(fresh, format, dpi);
             }
         }
+
+        /// <summary>The work changes the source's bytes, which then make a new image.</summary>
+        internal static AtalaImage Change(AtalaImage source, Work work)
+        {
+            int stride;
+            var px = Read(source.Bitmap, out stride);
+            work(px, stride, source.BytesPerPixel, source.Width, source.Height);
+            var changed = Image(px, stride, source.Size, source.PixelFormat, source.Resolution);
+            changed.Background = source.Background;
+            return changed;
+        }
+
+        /// <summary>The grey level (0..255) of the pixel whose blue byte is at the offset.</summary>
+        internal static int Luma(byte[] px, int at) { return (px[at] * 29 + px[at + 1] * 150 + px[at + 2] * 77) >> 8; }
 
         /// <summary>Calls the action with the offset of every pixel's first (blue) byte.</summary>
         internal static void Each(int stride, int n, int width, int height, Action<int> action)
@@ -125,7 +142,7 @@ namespace Atalasoft.Imaging.ImageProcessing.Effects
             return Pixels.Change(image, (px, stride, n, w, h) =>
             {
                 var counts = new long[256];
-                Pixels.Each(stride, n, w, h, at => counts[(px[at] * 29 + px[at + 1] * 150 + px[at + 2] * 77) >> 8]++);
+                Pixels.Each(stride, n, w, h, at => counts[Pixels.Luma(px, at)]++);
                 long clip = (long)w * h / 200, seen = 0;
                 int lo = 0, hi = 255;
                 while (lo < 255 && (seen += counts[lo]) <= clip) lo++;
@@ -177,19 +194,18 @@ namespace Atalasoft.Imaging.ImageProcessing.Effects
             var key = image.Background;
             var content = new byte[w * h * 4];
             var mask = new byte[w * h];
-            Pixels.Change(image, (px, stride, n, width, height) =>
-            {
-                for (int y = 0; y < h; y++)
-                    for (int x = 0; x < w; x++)
-                    {
-                        int at = y * stride + x * n, i = y * w + x;
-                        byte a = n == 4 ? px[at + 3]
-                               : key.HasValue && px[at] == key.Value.B && px[at + 1] == key.Value.G && px[at + 2] == key.Value.R ? (byte)0 : (byte)255;
-                        Array.Copy(px, at, content, i * 4, 3);
-                        content[i * 4 + 3] = a;
-                        mask[i] = a;
-                    }
-            }).Dispose();
+            int stride, n = image.BytesPerPixel;
+            var px = Pixels.Read(image.Bitmap, out stride);
+            for (int y = 0; y < h; y++)
+                for (int x = 0; x < w; x++)
+                {
+                    int at = y * stride + x * n, i = y * w + x;
+                    byte a = n == 4 ? px[at + 3]
+                           : key.HasValue && px[at] == key.Value.B && px[at + 1] == key.Value.G && px[at + 2] == key.Value.R ? (byte)0 : (byte)255;
+                    Array.Copy(px, at, content, i * 4, 3);
+                    content[i * 4 + 3] = a;
+                    mask[i] = a;
+                }
             var shadow = new byte[w * h * 4];
             for (int y = 0; y < h; y++)
                 for (int x = 0; x < w; x++)
@@ -198,22 +214,18 @@ namespace Atalasoft.Imaging.ImageProcessing.Effects
                     if (sx >= 0 && sy >= 0 && sx < w && sy < h) shadow[(y * w + x) * 4 + 3] = mask[sy * w + sx];
                 }
             Pixels.BoxBlur(shadow, w * 4, 4, w, h, 3, (int)Math.Round(softness * 2) + 1);
-            var result = new AtalaImage(w, h, PixelFormat.Pixel32bppBgra, Color.Transparent) { Resolution = image.Resolution };
-            return Pixels.Change(result, (px, stride, n, width, height) =>
+            var result = new byte[w * h * 4]; // transparent where neither content nor shadow falls
+            for (int i = 0; i < result.Length; i += 4)
             {
-                for (int y = 0; y < h; y++)
-                    for (int x = 0; x < w; x++)
-                    {
-                        int i = (y * w + x) * 4, at = y * stride + x * 4;
-                        double sa = shadow[i + 3] / 255.0 * color.A / 255.0, ca = shadowOnly ? 0 : content[i + 3] / 255.0;
-                        double a = ca + sa * (1 - ca);
-                        px[at + 3] = (byte)Math.Round(a * 255);
-                        if (a <= 0) continue;
-                        px[at] = (byte)Math.Round((content[i] * ca + color.B * sa * (1 - ca)) / a);
-                        px[at + 1] = (byte)Math.Round((content[i + 1] * ca + color.G * sa * (1 - ca)) / a);
-                        px[at + 2] = (byte)Math.Round((content[i + 2] * ca + color.R * sa * (1 - ca)) / a);
-                    }
-            });
+                double sa = shadow[i + 3] / 255.0 * color.A / 255.0, ca = shadowOnly ? 0 : content[i + 3] / 255.0;
+                double a = ca + sa * (1 - ca);
+                result[i + 3] = (byte)Math.Round(a * 255);
+                if (a <= 0) continue;
+                result[i] = (byte)Math.Round((content[i] * ca + color.B * sa * (1 - ca)) / a);
+                result[i + 1] = (byte)Math.Round((content[i + 1] * ca + color.G * sa * (1 - ca)) / a);
+                result[i + 2] = (byte)Math.Round((content[i + 2] * ca + color.R * sa * (1 - ca)) / a);
+            }
+            return Pixels.Image(result, w * 4, image.Size, PixelFormat.Pixel32bppBgra, image.Resolution);
         }
     }
 }

@@ -3,8 +3,6 @@
 using System;
 using System.Drawing;
 using System.Drawing.Drawing2D;
-using System.Drawing.Imaging;
-using System.Runtime.InteropServices;
 using SDInterpolation = System.Drawing.Drawing2D.InterpolationMode;
 
 namespace Atalasoft.Imaging.ImageProcessing
@@ -153,31 +151,20 @@ namespace Atalasoft.Imaging.ImageProcessing.Transforms
         /// <summary>Turns by quarter turns pixel for pixel (System.Drawing's RotateFlip fails here on 24-bit images).</summary>
         private static AtalaImage Quarter(AtalaImage image, int turns)
         {
-            int w = image.Width, h = image.Height;
+            int w = image.Width, h = image.Height, n = image.BytesPerPixel, stride;
             bool swap = turns % 2 == 1;
-            var format = image.Bitmap.PixelFormat;
-            int n = image.BytesPerPixel;
-            var src = image.Bitmap.LockBits(new Rectangle(0, 0, w, h), ImageLockMode.ReadOnly, format);
-            var from = new byte[src.Stride * h];
-            Marshal.Copy(src.Scan0, from, 0, from.Length);
-            int srcStride = src.Stride;
-            image.Bitmap.UnlockBits(src);
-            using (var target = new Bitmap(swap ? h : w, swap ? w : h, format))
-            {
-                var dst = target.LockBits(new Rectangle(Point.Empty, target.Size), ImageLockMode.WriteOnly, format);
-                var to = new byte[dst.Stride * target.Height];
-                for (int y = 0; y < h; y++)
-                    for (int x = 0; x < w; x++)
-                    {
-                        int tx = turns == 1 ? h - 1 - y : turns == 2 ? w - 1 - x : turns == 3 ? y : x;
-                        int ty = turns == 1 ? x : turns == 2 ? h - 1 - y : turns == 3 ? w - 1 - x : y;
-                        Array.Copy(from, y * srcStride + n * x, to, ty * dst.Stride + n * tx, n);
-                    }
-                Marshal.Copy(to, 0, dst.Scan0, to.Length);
-                target.UnlockBits(dst);
-                var dpi = swap ? new Dpi(image.Resolution.Y, image.Resolution.X) : image.Resolution;
-                return new AtalaImage(target, image.PixelFormat, dpi);
-            }
+            int tw = swap ? h : w, th = swap ? w : h;
+            var from = Pixels.Read(image.Bitmap, out stride);
+            var to = new byte[tw * n * th];
+            for (int y = 0; y < h; y++)
+                for (int x = 0; x < w; x++)
+                {
+                    int tx = turns == 1 ? h - 1 - y : turns == 2 ? w - 1 - x : turns == 3 ? y : x;
+                    int ty = turns == 1 ? x : turns == 2 ? h - 1 - y : turns == 3 ? w - 1 - x : y;
+                    Array.Copy(from, y * stride + n * x, to, (ty * tw + tx) * n, n);
+                }
+            var dpi = swap ? new Dpi(image.Resolution.Y, image.Resolution.X) : image.Resolution;
+            return Pixels.Image(to, tw * n, new Size(tw, th), image.PixelFormat, dpi);
         }
     }
 }
