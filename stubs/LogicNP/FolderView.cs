@@ -5,6 +5,7 @@
 using System;
 using System.Collections.Generic;
 using System.IO;
+using System.Linq;
 using System.Windows.Forms;
 using LogicNP.FileViewControl;
 
@@ -81,8 +82,15 @@ namespace LogicNP.FolderViewControl
         static FolderViewNode MakeNode(string path, string text)
         {
             var node = new FolderViewNode(path, text) { ImageIndex = 0, SelectedImageIndex = 0 };
-            if (Subfolders(path).Count > 0) node.Nodes.Add(new TreeNode());
+            if (HasSubfolder(path)) node.Nodes.Add(new TreeNode());
             return node;
+        }
+
+        /// <summary>Whether the folder holds a folder that is shown; the look stops at the first one.</summary>
+        static bool HasSubfolder(string path)
+        {
+            try { return new DirectoryInfo(path).EnumerateDirectories().Any(d => !ShellPath.IsHidden(d)); }
+            catch (Exception ex) when (ex is IOException || ex is UnauthorizedAccessException) { return false; }
         }
 
         static List<DirectoryInfo> Subfolders(string path)
