@@ -426,7 +426,7 @@ namespace Telerik.WinControls.UI
             else if (el is RadComboBoxElement cb)
             {
                 g.FillRectangle(cb.IsEnabled ? Brushes.White : SystemBrushes.Control, r);
-                g.DrawRectangle(el == hover ? new Pen(HotLine) : SystemPens.ControlDark, r.X, r.Y, r.Width - 1, r.Height - 1);
+                using (var pen = new Pen(el == hover ? HotLine : SystemColors.ControlDark)) g.DrawRectangle(pen, r.X, r.Y, r.Width - 1, r.Height - 1);
                 TextRenderer.DrawText(g, cb.Text, cb.EffectiveFont, new Rectangle(r.X + 3, r.Y, r.Width - 18, r.Height),
                     cb.IsEnabled ? cb.ForeColor : SystemColors.GrayText, TextFormatFlags.VerticalCenter | TextFormatFlags.EndEllipsis);
                 Arrow(g, new Rectangle(r.Right - 15, r.Y, 15, r.Height));
