@@ -39,12 +39,13 @@ namespace Atalasoft.Imaging.Codec.Pdf
         public IEnumerator GetEnumerator() { return list.GetEnumerator(); }
     }
 
+    /// <summary>The document's information; the producer given is not kept, as PDFsharp names itself the producer.</summary>
     public class PdfMetadata
     {
         public PdfMetadata(string title, string author, string subject, string keywords, string producer, string creator,
             DateTime creationDate, DateTime modificationDate)
         {
-            Title = title; Author = author; Subject = subject; Keywords = keywords; Producer = producer; Creator = creator;
+            Title = title; Author = author; Subject = subject; Keywords = keywords; Creator = creator;
             CreationDate = creationDate; ModificationDate = modificationDate;
         }
 
@@ -52,7 +53,6 @@ namespace Atalasoft.Imaging.Codec.Pdf
         public string Author { get; }
         public string Subject { get; }
         public string Keywords { get; }
-        public string Producer { get; }
         public string Creator { get; }
         public DateTime CreationDate { get; }
         public DateTime ModificationDate { get; }

@@ -33,14 +33,10 @@ namespace Atalasoft.Imaging.WinControls
 
         public Thumbnail(AtalaImage image, string text) { this.image = image; Text = text; }
 
-        public Thumbnail(string fileName, int frame, string text) { FileName = fileName; Frame = frame; Text = text; }
-
         /// <summary>The picture shown; the caller owns it.</summary>
         public AtalaImage Image { get { return image; } set { image = value; Owner?.Invalidate(); } }
         public string Text { get; set; }
         public object Tag { get; set; }
-        public string FileName { get; }
-        public int Frame { get; }
 
         /// <summary>Setting it adds the thumbnail to the selection or takes it out.</summary>
         public bool Selected
@@ -73,18 +69,18 @@ namespace Atalasoft.Imaging.WinControls
         /// <summary>Reads the page (frame) of the file and keeps it reduced to the view's ThumbnailSize.</summary>
         public Thumbnail Add(string fileName, int frame, string text)
         {
-            var thumb = new Thumbnail(fileName, frame, text);
+            AtalaImage image = null;
             try
             {
                 using (var stream = File.OpenRead(fileName))
                 using (var page = new AtalaImage(stream, frame, null))
-                    thumb.Image = new ImageProcessing.Thumbnail(owner.ThumbnailSize).Create(page);
+                    image = new ImageProcessing.Thumbnail(owner.ThumbnailSize).Create(page);
             }
             catch (Exception ex) when (ex is IOException || ex is Codec.CodecException || ex is ArgumentException || ex is UnauthorizedAccessException)
             {
-                thumb.Image = null;
+                // the page can't be read: the thumbnail has no picture and shows LoadErrorMessage
             }
-            return Add(thumb);
+            return Add(image, text);
         }
 
         public Thumbnail Add(Thumbnail thumbnail)

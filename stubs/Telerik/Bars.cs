@@ -87,8 +87,6 @@ namespace Telerik.WinControls.UI
             timer.Tick += (s, e) => { offset = (offset + 8) % Math.Max(1, Width); Invalidate(); };
         }
 
-        public bool IsWaiting { get { return timer.Enabled; } }
-
         public void StartWaiting() { timer.Start(); }
 
         public void EndWaiting() { timer.Stop(); Invalidate(); }
