@@ -80,10 +80,22 @@ namespace Atalasoft.Imaging
 
         private AtalaImage(byte[] data, int frame)
         {
-            Dpi dpi;
             PixelFormat format;
-            using (var decoded = Decode(data, frame, out format, out dpi))
-                bitmap = Copy(decoded, dpi, PixelFormat.Pixel24bppBgr);
+            Dpi dpi;
+            Take(Decode(data, frame, out format, out dpi), format, dpi);
+        }
+
+        /// <summary>Decodes a page of a TIFF file already read.</summary>
+        internal AtalaImage(TiffDirectory page)
+        {
+            PixelFormat format;
+            Dpi dpi;
+            Take(Decode(page, out format, out dpi), format, dpi);
+        }
+
+        private void Take(Bitmap decoded, PixelFormat format, Dpi dpi)
+        {
+            using (decoded) bitmap = Copy(decoded, dpi, PixelFormat.Pixel24bppBgr);
             PixelFormat = format;
         }
 
@@ -194,18 +206,14 @@ namespace Atalasoft.Imaging
         /// <summary>Rows of the image reduced to grey (or 1-bit black and white) values 0..255.</summary>
         internal byte[][] GreyRows()
         {
-            var data = bitmap.LockBits(new Rectangle(Point.Empty, bitmap.Size), ImageLockMode.ReadOnly, bitmap.PixelFormat);
+            int stride, n = BytesPerPixel;
+            var px = ImageProcessing.Pixels.Read(bitmap, out stride);
             var rows = new byte[Height][];
-            var line = new byte[data.Stride];
-            int n = BytesPerPixel;
             for (int y = 0; y < Height; y++)
             {
-                System.Runtime.InteropServices.Marshal.Copy(data.Scan0 + y * data.Stride, line, 0, data.Stride);
                 rows[y] = new byte[Width];
-                for (int x = 0; x < Width; x++)
-                    rows[y][x] = (byte)((line[n * x] * 29 + line[n * x + 1] * 150 + line[n * x + 2] * 77) >> 8);
+                for (int x = 0; x < Width; x++) rows[y][x] = (byte)ImageProcessing.Pixels.Luma(px, y * stride + n * x);
             }
-            bitmap.UnlockBits(data);
             return rows;
         }
 
@@ -222,22 +230,7 @@ namespace Atalasoft.Imaging
             {
                 var file = new TiffFile();
                 file.Read(new MemoryStream(data), frame);
-                var dir = file.Images[0];
-                long spp = dir.Tags.Value(277, 1), bits = dir.Tags.Value(258, 1), photometric = dir.Tags.Value(262, 1);
-                format = spp >= 3 || photometric == 3 ? PixelFormat.Pixel24bppBgr
-                       : bits == 1 ? PixelFormat.Pixel1bppIndexed : PixelFormat.Pixel8bppIndexed;
-                Bitmap bmp;
-                if (dir.Tags.Value(259, 1) == 7 && dir.Blocks.Count == 1 && dir.Blocks[0].Length > 2 && dir.Blocks[0][0] == 0xFF && dir.Blocks[0][1] == 0xD8)
-                    bmp = new Bitmap(new MemoryStream(dir.Blocks[0]));
-                else
-                {
-                    var single = new MemoryStream();
-                    file.Save(single);
-                    bmp = new Bitmap(single);
-                }
-                dpi = new Dpi(Rational(dir, 282, bmp.HorizontalResolution), Rational(dir, 283, bmp.VerticalResolution));
-                if (dir.Tags.Value(296, 2) == 3) dpi = new Dpi(dpi.X * 2.54, dpi.Y * 2.54);
-                return bmp;
+                return Decode(file.Images[0], out format, out dpi);
             }
             try
             {
@@ -255,6 +248,28 @@ namespace Atalasoft.Imaging
             }
         }
 
+        /// <summary>A TIFF page: its JPEG stream as it stands, else the page alone in a file of its own, read by System.Drawing.</summary>
+        private static Bitmap Decode(TiffDirectory dir, out PixelFormat format, out Dpi dpi)
+        {
+            long spp = dir.Tags.Value(277, 1), bits = dir.Tags.Value(258, 1), photometric = dir.Tags.Value(262, 1);
+            format = spp >= 3 || photometric == 3 ? PixelFormat.Pixel24bppBgr
+                   : bits == 1 ? PixelFormat.Pixel1bppIndexed : PixelFormat.Pixel8bppIndexed;
+            Bitmap bmp;
+            if (dir.Tags.Value(259, 1) == 7 && dir.Blocks.Count == 1 && dir.Blocks[0].Length > 2 && dir.Blocks[0][0] == 0xFF && dir.Blocks[0][1] == 0xD8)
+                bmp = new Bitmap(new MemoryStream(dir.Blocks[0]));
+            else
+            {
+                var single = new MemoryStream();
+                var file = new TiffFile();
+                file.Images.Add(dir);
+                file.Save(single);
+                bmp = new Bitmap(single);
+            }
+            dpi = new Dpi(Rational(dir, 282, bmp.HorizontalResolution), Rational(dir, 283, bmp.VerticalResolution));
+            if (dir.Tags.Value(296, 2) == 3) dpi = new Dpi(dpi.X * 2.54, dpi.Y * 2.54);
+            return bmp;
+        }
+
         private static double Rational(TiffDirectory dir, int id, double fallback)
         {
             var tag = dir.Tags.Find(id);
@@ -269,7 +284,7 @@ namespace Atalasoft.Imaging
             return true;
         }
 
-        private static SD.PixelFormat Storage(PixelFormat format)
+        internal static SD.PixelFormat Storage(PixelFormat format)
         {
             return format == PixelFormat.Pixel32bppBgra ? SD.PixelFormat.Format32bppArgb : SD.PixelFormat.Format24bppRgb;
         }
@@ -297,7 +312,7 @@ namespace Atalasoft.Imaging
                 System.Runtime.InteropServices.Marshal.Copy(at, line, 0, data.Stride);
                 for (int x = 0; x < bmp.Width; x++)
                 {
-                    int v = (line[3 * x] * 29 + line[3 * x + 1] * 150 + line[3 * x + 2] * 77) >> 8;
+                    int v = ImageProcessing.Pixels.Luma(line, 3 * x);
                     if (bilevel) v = v < 128 ? 0 : 255;
                     line[3 * x] = line[3 * x + 1] = line[3 * x + 2] = (byte)v;
                 }
