@@ -279,7 +279,12 @@ namespace DocuwareServer
 
         public IEnumerable<string> Fields(string fcSession)
         {
-            return File.ReadAllLines(Path.Combine(Lookup(_cabinets, fcSession), "fields.txt")).Where(l => l.Trim().Length > 0).ToList();
+            return ReadFields(Lookup(_cabinets, fcSession));
+        }
+
+        private static List<string> ReadFields(string cabinetFolder)
+        {
+            return File.ReadAllLines(Path.Combine(cabinetFolder, "fields.txt")).Where(l => l.Trim().Length > 0).ToList();
         }
 
         public string OpenNewDocument(string fcSession)
@@ -290,7 +295,7 @@ namespace DocuwareServer
         public void ModifyMetadata(string docSession, List<KeyValuePair<string, string>> entries)
         {
             var doc = Lookup(_documents, docSession);
-            var fields = Fields(_cabinets.First(c => c.Value == doc.Cabinet).Key).ToList();
+            var fields = ReadFields(doc.Cabinet);
             foreach (var entry in entries)
                 if (entry.Key == null || !fields.Contains(entry.Key))
                     throw new ArchiveFault("Server", "The field " + (entry.Key ?? "(none)") + " does not exist in the file cabinet.");
