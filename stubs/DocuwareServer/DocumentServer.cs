@@ -33,7 +33,6 @@ namespace DocuwareServer
     /// <summary>The archive server: Start opens the four service paths, Dispose closes them.</summary>
     public sealed class DocumentServer : IDisposable
     {
-        public static readonly string[] ServicePaths = { "DWService", "FileCabinetService", "DocumentService", "FilesService" };
         private readonly Archive _archive;
         private readonly int _port;
         private readonly List<ServiceHost> _hosts = new List<ServiceHost>();
@@ -48,7 +47,7 @@ namespace DocuwareServer
 
         public void Start()
         {
-            foreach (string path in ServicePaths)
+            foreach (string path in SoapEndpoint.s_operations.Keys)
             {
                 var host = new ServiceHost(new SoapEndpoint(_archive, path));
                 host.AddServiceEndpoint(typeof(ISoapEndpoint), new BasicHttpBinding { HostNameComparisonMode = HostNameComparisonMode.Exact }, BaseAddress + path);
@@ -86,7 +85,7 @@ namespace DocuwareServer
     {
         internal static readonly XNamespace Tns = "http://tempuri.org/";
         internal static readonly XNamespace Dc = "http://schemas.datacontract.org/2004/07/DocuWare.WebServices.GAPIFunctionality.DataContracts";
-        private static readonly Dictionary<string, string[]> s_operations = new Dictionary<string, string[]>
+        internal static readonly Dictionary<string, string[]> s_operations = new Dictionary<string, string[]>
         {
             { "DWService", new[] { "IDWService/Login", "IDWService/GetAvailableFileCabinets", "IDWService/Logoff" } },
             { "FileCabinetService", new[] { "IFileCabinetService/Connect", "IFileCabinetService/GetAllFields" } },
