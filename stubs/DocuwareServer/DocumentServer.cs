@@ -154,10 +154,10 @@ namespace DocuwareServer
                     reply.Add(Session(op + "Result", _archive.OpenNewDocument(SessionId(body, "fcSession"))));
                     break;
                 case "ModifyMetadata":
-                    var content = body.Element(Tns + "metaData").Elements().FirstOrDefault(e => e.Name.LocalName == "Content");
+                    var content = Child(body.Element(Tns + "metaData"), "Content");
                     var entries = content == null ? Enumerable.Empty<XElement>() : content.Elements();
                     _archive.ModifyMetadata(SessionId(body, "docSession"),
-                        entries.Select(e => new KeyValuePair<string, string>(Text(e.Elements().FirstOrDefault(k => k.Name.LocalName == "Key"), "DbName"),
+                        entries.Select(e => new KeyValuePair<string, string>(Text(Child(e, "Key"), "DbName"),
                                                                              Text(e, "Value"))).ToList());
                     break;
                 case "UploadFile":
@@ -195,10 +195,16 @@ namespace DocuwareServer
         /// <summary>The text of the child element with this local name; null where it is absent or nil.</summary>
         private static string Text(XElement parent, string localName)
         {
-            var e = parent == null ? null : parent.Elements().FirstOrDefault(x => x.Name.LocalName == localName);
+            var e = parent == null ? null : Child(parent, localName);
             if (e == null || (string)e.Attribute(XNamespace.Get("http://www.w3.org/2001/XMLSchema-instance") + "nil") == "true")
                 return null;
             return e.Value;
+        }
+
+        /// <summary>The first child element with this local name, in whatever namespace; null where there is none.</summary>
+        private static XElement Child(XElement parent, string localName)
+        {
+            return parent.Elements().FirstOrDefault(x => x.Name.LocalName == localName);
         }
 
         private static string SessionId(XElement body, string member)
