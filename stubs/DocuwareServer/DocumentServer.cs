@@ -130,13 +130,14 @@ namespace DocuwareServer
         private XElement Dispatch(string op, XElement body)
         {
             var reply = new XElement(Tns + (op + "Response"));
+            XName result = Tns + (op + "Result");
             switch (op)
             {
                 case "Login":
-                    reply.Add(Session(op + "Result", _archive.Login(Text(body, "userName"), Text(body, "password"), Text(body, "organization"))));
+                    reply.Add(Session(result, _archive.Login(Text(body, "userName"), Text(body, "password"), Text(body, "organization"))));
                     break;
                 case "GetAvailableFileCabinets":
-                    reply.Add(new XElement(Tns + (op + "Result"), _archive.FileCabinets(SessionId(body, "clientSession"))
+                    reply.Add(new XElement(result, _archive.FileCabinets(SessionId(body, "clientSession"))
                         .Select(n => new XElement(Dc + "FileCabinet", new XElement(Dc + "DBName", n), new XElement(Dc + "Id", n), new XElement(Dc + "Name", n)))));
                     break;
                 case "Logoff":
@@ -144,14 +145,14 @@ namespace DocuwareServer
                     break;
                 case "Connect":
                     var cabinet = body.Element(Tns + "fileCabinet");
-                    reply.Add(Session(op + "Result", _archive.Connect(SessionId(body, "clientSession"), cabinet == null ? null : Text(cabinet, "DBName"))));
+                    reply.Add(Session(result, _archive.Connect(SessionId(body, "clientSession"), cabinet == null ? null : Text(cabinet, "DBName"))));
                     break;
                 case "GetAllFields":
-                    reply.Add(new XElement(Tns + (op + "Result"), _archive.Fields(SessionId(body, "fcSession"))
+                    reply.Add(new XElement(result, _archive.Fields(SessionId(body, "fcSession"))
                         .Select(f => new XElement(Dc + "Field", new XElement(Dc + "DbName", f)))));
                     break;
                 case "OpenNewDocument":
-                    reply.Add(Session(op + "Result", _archive.OpenNewDocument(SessionId(body, "fcSession"))));
+                    reply.Add(Session(result, _archive.OpenNewDocument(SessionId(body, "fcSession"))));
                     break;
                 case "ModifyMetadata":
                     var content = Child(body.Element(Tns + "metaData"), "Content");
@@ -163,12 +164,12 @@ namespace DocuwareServer
                 case "UploadFile":
                     string doc = SessionId(body, "docSession");
                     string file = _archive.UploadFile(doc, int.Parse(Text(body, "sectionID")), Text(body, "fileExtension"));
-                    reply.Add(new XElement(Tns + (op + "Result"), new XElement(Dc + "SessionID", file),
+                    reply.Add(new XElement(result, new XElement(Dc + "SessionID", file),
                         new XElement(Dc + "DocumentSessionID", doc), new XElement(Dc + "FileName", _archive.FileName(file))));
                     break;
                 case "OpenFileWrite":
                     var session = body.Element(Tns + "fileSession");
-                    _archive.OpenFileWrite(SessionId(body, "fileSession"));
+                    _archive.OpenFileWrite(Text(session, "SessionID"));
                     reply.Add(new XElement(Tns + "fileSession", session.Elements()));
                     break;
                 case "WriteBlock":
@@ -178,7 +179,7 @@ namespace DocuwareServer
                     _archive.CloseFile(SessionId(body, "fileSession"));
                     break;
                 case "Store":
-                    reply.Add(new XElement(Tns + (op + "Result"), _archive.Store(SessionId(body, "docSession"))));
+                    reply.Add(new XElement(result, _archive.Store(SessionId(body, "docSession"))));
                     break;
                 case "CloseDocument":
                     _archive.CloseDocument(SessionId(body, "docSession"));
@@ -187,9 +188,9 @@ namespace DocuwareServer
             return reply;
         }
 
-        private static XElement Session(string name, string id)
+        private static XElement Session(XName name, string id)
         {
-            return new XElement(Tns + name, new XElement(Dc + "SessionID", id));
+            return new XElement(name, new XElement(Dc + "SessionID", id));
         }
 
         /// <summary>The text of the child element with this local name; null where it is absent or nil.</summary>
@@ -265,8 +266,7 @@ namespace DocuwareServer
 
         public void Logoff(string client)
         {
-            Lookup(_clients, client);
-            _clients.Remove(client);
+            EndSession(_clients, client);
         }
 
         public IEnumerable<string> FileCabinets(string client)
@@ -326,9 +326,7 @@ namespace DocuwareServer
 
         public void WriteBlock(string fileSession, byte[] bytes, int count)
         {
-            var upload = Lookup(_uploads, fileSession);
-            if (upload.Data == null)
-                throw new ArchiveFault("Server", "The file is not open for writing.");
+            var upload = OpenUpload(fileSession);
             if (count < 0 || count > bytes.Length)
                 throw new ArchiveFault("Server", "The block holds " + bytes.Length + " bytes, not " + count + ".");
             upload.Data.Write(bytes, 0, count);
@@ -336,9 +334,7 @@ namespace DocuwareServer
 
         public void CloseFile(string fileSession)
         {
-            var upload = Lookup(_uploads, fileSession);
-            if (upload.Data == null)
-                throw new ArchiveFault("Server", "The file is not open for writing.");
+            var upload = OpenUpload(fileSession);
             upload.Document.Files[upload.Section] = upload;
             _uploads.Remove(fileSession);
         }
@@ -359,8 +355,16 @@ namespace DocuwareServer
 
         public void CloseDocument(string docSession)
         {
-            Lookup(_documents, docSession);
-            _documents.Remove(docSession);
+            EndSession(_documents, docSession);
+        }
+
+        /// <summary>The upload of this file session, which OpenFileWrite must have opened.</summary>
+        private Upload OpenUpload(string fileSession)
+        {
+            var upload = Lookup(_uploads, fileSession);
+            if (upload.Data == null)
+                throw new ArchiveFault("Server", "The file is not open for writing.");
+            return upload;
         }
 
         private static string NewSession<T>(Dictionary<string, T> sessions, T value)
@@ -376,6 +380,12 @@ namespace DocuwareServer
             if (id == null || !sessions.TryGetValue(id, out value))
                 throw new ArchiveFault("Server", "The session " + id + " is not open.");
             return value;
+        }
+
+        private static void EndSession<T>(Dictionary<string, T> sessions, string id)
+        {
+            Lookup(sessions, id);
+            sessions.Remove(id);
         }
     }
 }
