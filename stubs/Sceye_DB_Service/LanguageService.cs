@@ -26,8 +26,9 @@ namespace Sceye_DB_Service
         public LanguageService(string languageFolder, int port)
         {
             _languageFolder = languageFolder;
-            Address = "http://127.0.0.1:" + port + "/Sceye_DB_Service/Service.asmx";
-            _listener.Prefixes.Add("http://127.0.0.1:" + port + "/Sceye_DB_Service/");
+            string prefix = "http://127.0.0.1:" + port + "/Sceye_DB_Service/";
+            Address = prefix + "Service.asmx";
+            _listener.Prefixes.Add(prefix);
         }
 
         public string Address { get; private set; }
