@@ -33,7 +33,6 @@ namespace DocuwareServer
     /// <summary>The archive server: Start opens the four service paths, Dispose closes them.</summary>
     public sealed class DocumentServer : IDisposable
     {
-        public static readonly string[] ServicePaths = { "DWService", "FileCabinetService", "DocumentService", "FilesService" };
         private readonly Archive _archive;
         private readonly int _port;
         private readonly List<ServiceHost> _hosts = new List<ServiceHost>();
@@ -48,7 +47,7 @@ namespace DocuwareServer
 
         public void Start()
         {
-            foreach (string path in ServicePaths)
+            foreach (string path in SoapEndpoint.s_operations.Keys)
             {
                 var host = new ServiceHost(new SoapEndpoint(_archive, path));
                 host.AddServiceEndpoint(typeof(ISoapEndpoint), new BasicHttpBinding { HostNameComparisonMode = HostNameComparisonMode.Exact }, BaseAddress + path);
@@ -86,7 +85,7 @@ namespace DocuwareServer
     {
         internal static readonly XNamespace Tns = "http://tempuri.org/";
         internal static readonly XNamespace Dc = "http://schemas.datacontract.org/2004/07/DocuWare.WebServices.GAPIFunctionality.DataContracts";
-        private static readonly Dictionary<string, string[]> s_operations = new Dictionary<string, string[]>
+        internal static readonly Dictionary<string, string[]> s_operations = new Dictionary<string, string[]>
         {
             { "DWService", new[] { "IDWService/Login", "IDWService/GetAvailableFileCabinets", "IDWService/Logoff" } },
             { "FileCabinetService", new[] { "IFileCabinetService/Connect", "IFileCabinetService/GetAllFields" } },
@@ -131,13 +130,14 @@ namespace DocuwareServer
         private XElement Dispatch(string op, XElement body)
         {
             var reply = new XElement(Tns + (op + "Response"));
+            XName result = Tns + (op + "Result");
             switch (op)
             {
                 case "Login":
-                    reply.Add(Session(op + "Result", _archive.Login(Text(body, "userName"), Text(body, "password"), Text(body, "organization"))));
+                    reply.Add(Session(result, _archive.Login(Text(body, "userName"), Text(body, "password"), Text(body, "organization"))));
                     break;
                 case "GetAvailableFileCabinets":
-                    reply.Add(new XElement(Tns + (op + "Result"), _archive.FileCabinets(SessionId(body, "clientSession"))
+                    reply.Add(new XElement(result, _archive.FileCabinets(SessionId(body, "clientSession"))
                         .Select(n => new XElement(Dc + "FileCabinet", new XElement(Dc + "DBName", n), new XElement(Dc + "Id", n), new XElement(Dc + "Name", n)))));
                     break;
                 case "Logoff":
@@ -145,31 +145,31 @@ namespace DocuwareServer
                     break;
                 case "Connect":
                     var cabinet = body.Element(Tns + "fileCabinet");
-                    reply.Add(Session(op + "Result", _archive.Connect(SessionId(body, "clientSession"), cabinet == null ? null : Text(cabinet, "DBName"))));
+                    reply.Add(Session(result, _archive.Connect(SessionId(body, "clientSession"), cabinet == null ? null : Text(cabinet, "DBName"))));
                     break;
                 case "GetAllFields":
-                    reply.Add(new XElement(Tns + (op + "Result"), _archive.Fields(SessionId(body, "fcSession"))
+                    reply.Add(new XElement(result, _archive.Fields(SessionId(body, "fcSession"))
                         .Select(f => new XElement(Dc + "Field", new XElement(Dc + "DbName", f)))));
                     break;
                 case "OpenNewDocument":
-                    reply.Add(Session(op + "Result", _archive.OpenNewDocument(SessionId(body, "fcSession"))));
+                    reply.Add(Session(result, _archive.OpenNewDocument(SessionId(body, "fcSession"))));
                     break;
                 case "ModifyMetadata":
-                    var content = body.Element(Tns + "metaData").Elements().FirstOrDefault(e => e.Name.LocalName == "Content");
+                    var content = Child(body.Element(Tns + "metaData"), "Content");
                     var entries = content == null ? Enumerable.Empty<XElement>() : content.Elements();
                     _archive.ModifyMetadata(SessionId(body, "docSession"),
-                        entries.Select(e => new KeyValuePair<string, string>(Text(e.Elements().FirstOrDefault(k => k.Name.LocalName == "Key"), "DbName"),
+                        entries.Select(e => new KeyValuePair<string, string>(Text(Child(e, "Key"), "DbName"),
                                                                              Text(e, "Value"))).ToList());
                     break;
                 case "UploadFile":
                     string doc = SessionId(body, "docSession");
                     string file = _archive.UploadFile(doc, int.Parse(Text(body, "sectionID")), Text(body, "fileExtension"));
-                    reply.Add(new XElement(Tns + (op + "Result"), new XElement(Dc + "SessionID", file),
+                    reply.Add(new XElement(result, new XElement(Dc + "SessionID", file),
                         new XElement(Dc + "DocumentSessionID", doc), new XElement(Dc + "FileName", _archive.FileName(file))));
                     break;
                 case "OpenFileWrite":
                     var session = body.Element(Tns + "fileSession");
-                    _archive.OpenFileWrite(SessionId(body, "fileSession"));
+                    _archive.OpenFileWrite(Text(session, "SessionID"));
                     reply.Add(new XElement(Tns + "fileSession", session.Elements()));
                     break;
                 case "WriteBlock":
@@ -179,7 +179,7 @@ namespace DocuwareServer
                     _archive.CloseFile(SessionId(body, "fileSession"));
                     break;
                 case "Store":
-                    reply.Add(new XElement(Tns + (op + "Result"), _archive.Store(SessionId(body, "docSession"))));
+                    reply.Add(new XElement(result, _archive.Store(SessionId(body, "docSession"))));
                     break;
                 case "CloseDocument":
                     _archive.CloseDocument(SessionId(body, "docSession"));
@@ -188,18 +188,24 @@ namespace DocuwareServer
             return reply;
         }
 
-        private static XElement Session(string name, string id)
+        private static XElement Session(XName name, string id)
         {
-            return new XElement(Tns + name, new XElement(Dc + "SessionID", id));
+            return new XElement(name, new XElement(Dc + "SessionID", id));
         }
 
         /// <summary>The text of the child element with this local name; null where it is absent or nil.</summary>
         private static string Text(XElement parent, string localName)
         {
-            var e = parent == null ? null : parent.Elements().FirstOrDefault(x => x.Name.LocalName == localName);
+            var e = parent == null ? null : Child(parent, localName);
             if (e == null || (string)e.Attribute(XNamespace.Get("http://www.w3.org/2001/XMLSchema-instance") + "nil") == "true")
                 return null;
             return e.Value;
+        }
+
+        /// <summary>The first child element with this local name, in whatever namespace; null where there is none.</summary>
+        private static XElement Child(XElement parent, string localName)
+        {
+            return parent.Elements().FirstOrDefault(x => x.Name.LocalName == localName);
         }
 
         private static string SessionId(XElement body, string member)
@@ -260,8 +266,7 @@ namespace DocuwareServer
 
         public void Logoff(string client)
         {
-            Lookup(_clients, client);
-            _clients.Remove(client);
+            EndSession(_clients, client);
         }
 
         public IEnumerable<string> FileCabinets(string client)
@@ -279,7 +284,12 @@ namespace DocuwareServer
 
         public IEnumerable<string> Fields(string fcSession)
         {
-            return File.ReadAllLines(Path.Combine(Lookup(_cabinets, fcSession), "fields.txt")).Where(l => l.Trim().Length > 0).ToList();
+            return ReadFields(Lookup(_cabinets, fcSession));
+        }
+
+        private static List<string> ReadFields(string cabinetFolder)
+        {
+            return File.ReadAllLines(Path.Combine(cabinetFolder, "fields.txt")).Where(l => l.Trim().Length > 0).ToList();
         }
 
         public string OpenNewDocument(string fcSession)
@@ -290,7 +300,7 @@ namespace DocuwareServer
         public void ModifyMetadata(string docSession, List<KeyValuePair<string, string>> entries)
         {
             var doc = Lookup(_documents, docSession);
-            var fields = Fields(_cabinets.First(c => c.Value == doc.Cabinet).Key).ToList();
+            var fields = ReadFields(doc.Cabinet);
             foreach (var entry in entries)
                 if (entry.Key == null || !fields.Contains(entry.Key))
                     throw new ArchiveFault("Server", "The field " + (entry.Key ?? "(none)") + " does not exist in the file cabinet.");
@@ -316,9 +326,7 @@ namespace DocuwareServer
 
         public void WriteBlock(string fileSession, byte[] bytes, int count)
         {
-            var upload = Lookup(_uploads, fileSession);
-            if (upload.Data == null)
-                throw new ArchiveFault("Server", "The file is not open for writing.");
+            var upload = OpenUpload(fileSession);
             if (count < 0 || count > bytes.Length)
                 throw new ArchiveFault("Server", "The block holds " + bytes.Length + " bytes, not " + count + ".");
             upload.Data.Write(bytes, 0, count);
@@ -326,9 +334,7 @@ namespace DocuwareServer
 
         public void CloseFile(string fileSession)
         {
-            var upload = Lookup(_uploads, fileSession);
-            if (upload.Data == null)
-                throw new ArchiveFault("Server", "The file is not open for writing.");
+            var upload = OpenUpload(fileSession);
             upload.Document.Files[upload.Section] = upload;
             _uploads.Remove(fileSession);
         }
@@ -349,8 +355,16 @@ namespace DocuwareServer
 
         public void CloseDocument(string docSession)
         {
-            Lookup(_documents, docSession);
-            _documents.Remove(docSession);
+            EndSession(_documents, docSession);
+        }
+
+        /// <summary>The upload of this file session, which OpenFileWrite must have opened.</summary>
+        private Upload OpenUpload(string fileSession)
+        {
+            var upload = Lookup(_uploads, fileSession);
+            if (upload.Data == null)
+                throw new ArchiveFault("Server", "The file is not open for writing.");
+            return upload;
         }
 
         private static string NewSession<T>(Dictionary<string, T> sessions, T value)
@@ -366,6 +380,12 @@ namespace DocuwareServer
             if (id == null || !sessions.TryGetValue(id, out value))
                 throw new ArchiveFault("Server", "The session " + id + " is not open.");
             return value;
+        }
+
+        private static void EndSession<T>(Dictionary<string, T> sessions, string id)
+        {
+            Lookup(sessions, id);
+            sessions.Remove(id);
         }
     }
 }
