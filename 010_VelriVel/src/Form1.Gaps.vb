@@ -79,16 +79,17 @@ Partial Public Class Form1
     ''' <summary>
     ''' Starts the wait for the next page of the multi-page assistant anew: the progress window
     ''' counts m_iPageTimeoutCount ticks of the page time-out timer; when it is full the buffer is
-    ''' closed into one document (AbortPageTimeOutTimer).
+    ''' closed into one document (AbortPageTimeOutTimer). The window and the timer of a wait that
+    ''' runs are kept and only reset; AbortPageTimeOutTimer lets both go.
     ''' </summary>
     Private Sub RestartPageTimeout()
-        If m_tmrPageTimeout IsNot Nothing Then m_tmrPageTimeout.Dispose()
-        OpenProgressTimer()
+        If m_frmProgress Is Nothing OrElse m_frmProgress.IsDisposed Then OpenProgressTimer()
         m_frmProgress.ProgressBar1.Minimum = 0
         m_frmProgress.ProgressBar1.Maximum = m_iPageTimeoutCount
         m_frmProgress.ProgressBar1.Value = 0
-        m_tmrPageTimeout = New System.Windows.Forms.Timer With {.Interval = 500}
-        m_tmrPageTimeout.Enabled = True
+        If m_tmrPageTimeout Is Nothing Then m_tmrPageTimeout = New System.Windows.Forms.Timer With {.Interval = 500}
+        m_tmrPageTimeout.Stop()
+        m_tmrPageTimeout.Start()
     End Sub
 
     ''' <summary>
