@@ -176,9 +176,11 @@ Partial Public Class Form1
             For iPage As Integer = 1 To iPages
                 ' Page types: 8 first page of a document, 2 its last, 4 the last of the last.
                 Dim iPageType As Integer = If(iPage = 1, 8, 0) Or If(iPage = iPages, 2 Or If(iDoc = lstFiles.Count - 1, 4, 0), 0)
-                m_frmExportProgressbarList.AddEntry(strDocID, If(iPage = 1, strDocID, m_clsLanguage.GetText("SBE_SnapshotPage_Text", "Seite") & " " & iPage), 0, iPageType)
+                m_frmExportProgressbarList.ProgressBarList1.AddEntry(strDocID, If(iPage = 1, strDocID, m_clsLanguage.GetText("SBE_SnapshotPage_Text", "Seite") & " " & iPage), 0, iPageType, False)
             Next
         Next
+        ' The grid is built once, for all rows.
+        m_frmExportProgressbarList.ProgressBarList1.RefreshView(True)
         With m_ProgressData
             .bProgressVisible = True
             .bProgressBarListVisible = True
