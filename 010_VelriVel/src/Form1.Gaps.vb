@@ -202,8 +202,8 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Shows the progress as m_ProgressData holds it: the status strip's bar and its text, the
-    ''' export progress window, and the steps asked for its current page.
+    ''' Shows the progress as m_ProgressData holds it: the status strip's bar and its text, and the
+    ''' export progress window.
     ''' </summary>
     Private Sub m_ProgressTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles m_ProgressTimer.Tick
         With m_ProgressData
@@ -212,18 +212,6 @@ Partial Public Class Form1
             ToolStripProgressBar1.Value = Math.Min(.iProgressValue1, ToolStripProgressBar1.Maximum)
             If m_frmExportProgressbarList.Visible <> .bProgressBarListVisible Then
                 m_frmExportProgressbarList.Visible = .bProgressBarListVisible
-            End If
-            If .bRefreshView Then
-                .bRefreshView = False
-                m_frmExportProgressbarList.ProgressBarList1.RefreshView()
-            End If
-            If .bPerformIncrement Then
-                .bPerformIncrement = False
-                m_frmExportProgressbarList.IncrementEntryDelayed()
-            End If
-            If .bPerformSet100 Then
-                .bPerformSet100 = False
-                m_frmExportProgressbarList.UpdateEntry(-1, 100)
             End If
             If .bUpdateLabel Then
                 .bUpdateLabel = False
