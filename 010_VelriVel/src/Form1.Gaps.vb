@@ -1,4 +1,3 @@
-Imports System.IO
 Imports Telerik.WinControls.UI
 
 ''' <summary>
