@@ -113,8 +113,7 @@ Partial Class frmStoreSelection
         '
         'ImageList1
         '
-        Me.ImageList1.ImageStream = CType(resources.GetObject("ImageList1.ImageStream"), System.Windows.Forms.ImageListStreamer)
-        If Me.ImageList1.Images.Count = 0 Then Me.ImageList1.Images.Add(CType(resources.GetObject("ImageList1.Image0"), System.Drawing.Image)) ' without a stream (none can be made off Windows) the picture comes by itself
+        Me.ImageList1.Images.Add(CType(resources.GetObject("ImageList1.Image0"), System.Drawing.Image)) ' the picture itself: an image stream can't be made off Windows
         Me.ImageList1.TransparentColor = System.Drawing.Color.Transparent
         Me.ImageList1.Images.SetKeyName(0, "foldr_16x16.gif")
         '
