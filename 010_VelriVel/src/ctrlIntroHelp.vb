@@ -11,8 +11,9 @@ Imports System.Windows.Forms
 ''' address, and the links of the page below it. A file address is read directly, an http(s)
 ''' address through WebClient; an address without a scheme is taken relative to the program
 ''' folder. A page that can't be loaded shows the error as its text.
-''' The intro video (welcome.SWF) needs a Flash player, which is not to be had here: VPlay keeps the
-''' playing state and the video ends at once, with the FlashStopped event a player raises at the end.
+''' The intro video (welcome.SWF) needs a Flash player, which is not to be had here: VPlay starts
+''' Timer_Video, which runs while the video plays, and the video ends at once, with the FlashStopped
+''' event a player raises at the end.
 ''' </summary>
 Public Class ctrlIntroHelp
 
@@ -25,7 +26,6 @@ Public Class ctrlIntroHelp
     Public m_strLanguage As String
 
     Private m_strApplication As String
-    Private m_bPlaying As Boolean = False
     Private m_PageUri As Uri
 
     Private Const ANIMATIONSTEPS As Integer = 8
@@ -232,7 +232,6 @@ Public Class ctrlIntroHelp
     ''' </summary>
     Public Sub VPlay(ByVal strMovie As String)
         m_bFireFlashEvent = True
-        m_bPlaying = True
         FlowLayoutPanel_Links.Controls.Clear()
         TextBox_Address.Text = strMovie
         TextBox_Page.Text = ""
@@ -244,11 +243,9 @@ Public Class ctrlIntroHelp
     ''' Stops the video. When one was playing and m_bFireFlashEvent is set, FlashStopped follows.
     ''' </summary>
     Public Sub VStop()
+        Dim bPlaying As Boolean = Timer_Video.Enabled
         Timer_Video.Stop()
-        If m_bPlaying Then
-            m_bPlaying = False
-            If m_bFireFlashEvent Then RaiseEvent FlashStopped()
-        End If
+        If bPlaying AndAlso m_bFireFlashEvent Then RaiseEvent FlashStopped()
     End Sub
 
     Private Sub Timer_Video_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Timer_Video.Tick
