@@ -1,4 +1,3 @@
-Imports System.IO
 Imports Telerik.WinControls.UI
 
 ''' <summary>
@@ -79,16 +78,17 @@ Partial Public Class Form1
     ''' <summary>
     ''' Starts the wait for the next page of the multi-page assistant anew: the progress window
     ''' counts m_iPageTimeoutCount ticks of the page time-out timer; when it is full the buffer is
-    ''' closed into one document (AbortPageTimeOutTimer).
+    ''' closed into one document (AbortPageTimeOutTimer). The window and the timer of a wait that
+    ''' runs are kept and only reset; AbortPageTimeOutTimer lets both go.
     ''' </summary>
     Private Sub RestartPageTimeout()
-        If m_tmrPageTimeout IsNot Nothing Then m_tmrPageTimeout.Dispose()
-        OpenProgressTimer()
+        If m_frmProgress Is Nothing OrElse m_frmProgress.IsDisposed Then OpenProgressTimer()
         m_frmProgress.ProgressBar1.Minimum = 0
         m_frmProgress.ProgressBar1.Maximum = m_iPageTimeoutCount
         m_frmProgress.ProgressBar1.Value = 0
-        m_tmrPageTimeout = New System.Windows.Forms.Timer With {.Interval = 500}
-        m_tmrPageTimeout.Enabled = True
+        If m_tmrPageTimeout Is Nothing Then m_tmrPageTimeout = New System.Windows.Forms.Timer With {.Interval = 500}
+        m_tmrPageTimeout.Stop()
+        m_tmrPageTimeout.Start()
     End Sub
 
     ''' <summary>
@@ -175,9 +175,11 @@ Partial Public Class Form1
             For iPage As Integer = 1 To iPages
                 ' Page types: 8 first page of a document, 2 its last, 4 the last of the last.
                 Dim iPageType As Integer = If(iPage = 1, 8, 0) Or If(iPage = iPages, 2 Or If(iDoc = lstFiles.Count - 1, 4, 0), 0)
-                m_frmExportProgressbarList.AddEntry(strDocID, If(iPage = 1, strDocID, m_clsLanguage.GetText("SBE_SnapshotPage_Text", "Seite") & " " & iPage), 0, iPageType)
+                m_frmExportProgressbarList.ProgressBarList1.AddEntry(strDocID, If(iPage = 1, strDocID, m_clsLanguage.GetText("SBE_SnapshotPage_Text", "Seite") & " " & iPage), 0, iPageType, False)
             Next
         Next
+        ' The grid is built once, for all rows.
+        m_frmExportProgressbarList.ProgressBarList1.RefreshView(True)
         With m_ProgressData
             .bProgressVisible = True
             .bProgressBarListVisible = True
@@ -199,8 +201,8 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Shows the progress as m_ProgressData holds it: the status strip's bar and its text, the
-    ''' export progress window, and the steps asked for its current page.
+    ''' Shows the progress as m_ProgressData holds it: the status strip's bar and its text, and the
+    ''' export progress window.
     ''' </summary>
     Private Sub m_ProgressTimer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles m_ProgressTimer.Tick
         With m_ProgressData
@@ -209,18 +211,6 @@ Partial Public Class Form1
             ToolStripProgressBar1.Value = Math.Min(.iProgressValue1, ToolStripProgressBar1.Maximum)
             If m_frmExportProgressbarList.Visible <> .bProgressBarListVisible Then
                 m_frmExportProgressbarList.Visible = .bProgressBarListVisible
-            End If
-            If .bRefreshView Then
-                .bRefreshView = False
-                m_frmExportProgressbarList.ProgressBarList1.RefreshView()
-            End If
-            If .bPerformIncrement Then
-                .bPerformIncrement = False
-                m_frmExportProgressbarList.IncrementEntryDelayed()
-            End If
-            If .bPerformSet100 Then
-                .bPerformSet100 = False
-                m_frmExportProgressbarList.UpdateEntry(-1, 100)
             End If
             If .bUpdateLabel Then
                 .bUpdateLabel = False
