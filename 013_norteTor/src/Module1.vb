@@ -1,5 +1,4 @@
 Imports System.IO
-Imports Microsoft.Win32
 
 ''' <summary>
 ''' The program around Form1: its start with the tray icon, showing and hiding the window, the
@@ -12,6 +11,7 @@ Public Module Module1
 
     Private Const REGPATH As String = "Software\Telratro\sceye5\sceye-RACE"
     Private Const APPNAME As String = "sceye-RACE"
+    Private ReadOnly m_Registry As New ClsRegistry(REGPATH)
 
     Public g_Language As Telratro.ClsLanguage
     ''' <summary>Only when set does closing Form1 end the program; otherwise it hides the window.</summary>
@@ -47,13 +47,13 @@ Public Module Module1
     Public Function StartApp() As Form1
         g_ForceClose = False
         g_Language = New Telratro.ClsLanguage(Path.GetDirectoryName(GetType(Module1).Assembly.Location))
-        g_Language.LoadLanguage(GetRegValue("Software\Telratro\sceye5\alririo\Language", "Value", "German"))
+        g_Language.LoadLanguage(m_Registry.GetStrValue("Software\Telratro\sceye5\alririo\Language", "Value", "German", True))
 
         HotKey = New clsHotKey
         LoadFromReg_Hotkeys()
 
         m_Form1 = New Form1
-        m_Form1.Location = New Point(CInt(GetRegValue(REGPATH, "WindowLeft", CStr(My.Settings.WindowLocation.X))), CInt(GetRegValue(REGPATH, "WindowTop", CStr(My.Settings.WindowLocation.Y))))
+        m_Form1.Location = New Point(CInt(m_Registry.GetStrValue("", "WindowLeft", CStr(My.Settings.WindowLocation.X))), CInt(m_Registry.GetStrValue("", "WindowTop", CStr(My.Settings.WindowLocation.Y))))
 
         m_TrayIcon = New NotifyIcon With {.Icon = m_Form1.Icon, .ContextMenuStrip = New ContextMenuStrip}
         m_TrayIcon.ContextMenuStrip.Items.Add(g_Language.GetText("SR_Show_Text", "Show"), Nothing, Sub() ShowApp(True, False, True, False))
@@ -134,15 +134,15 @@ Public Module Module1
     ''' keeps it in the registry and describes it for the list's header row.
     ''' </summary>
     Public Sub SetHotKey(ByVal iGroup As Integer, ByVal iKey As Integer, ByVal iModifier As Integer)
-        SetRegValue("Hotkey" & iGroup & "_Key", CStr(iKey))
-        SetRegValue("Hotkey" & iGroup & "_Modifier", CStr(iModifier))
+        m_Registry.WriteStrValue("", "Hotkey" & iGroup & "_Key", CStr(iKey))
+        m_Registry.WriteStrValue("", "Hotkey" & iGroup & "_Modifier", CStr(iModifier))
         RegisterGroupHotKey(iGroup, iKey, iModifier)
     End Sub
 
     ''' <summary>Registers both groups' hotkeys as the registry keeps them (CTRL+F7 and CTRL+F8 at first).</summary>
     Public Sub LoadFromReg_Hotkeys()
         For iGroup As Integer = 0 To 1
-            RegisterGroupHotKey(iGroup, CInt(GetRegValue(REGPATH, "Hotkey" & iGroup & "_Key", CStr(Keys.F7 + iGroup))), CInt(GetRegValue(REGPATH, "Hotkey" & iGroup & "_Modifier", "2")))
+            RegisterGroupHotKey(iGroup, CInt(m_Registry.GetStrValue("", "Hotkey" & iGroup & "_Key", CStr(Keys.F7 + iGroup))), CInt(m_Registry.GetStrValue("", "Hotkey" & iGroup & "_Modifier", "2")))
         Next
     End Sub
 
@@ -284,26 +284,13 @@ Public Module Module1
 
 #Region "registry"
     Public Function LoadFromReg_PasteShortcut() As String
-        Return GetRegValue(REGPATH, "PasteShortcut", "^v")
+        Return m_Registry.GetStrValue("", "PasteShortcut", "^v")
     End Function
 
     Public Sub SaveToReg_WindowLocation()
         If m_Form1 Is Nothing Then Exit Sub
-        SetRegValue("WindowLeft", CStr(m_Form1.Left))
-        SetRegValue("WindowTop", CStr(m_Form1.Top))
-    End Sub
-
-    Private Function GetRegValue(ByVal strKey As String, ByVal strName As String, ByVal strDefault As String) As String
-        Using key As RegistryKey = Registry.CurrentUser.OpenSubKey(strKey)
-            If key Is Nothing Then Return strDefault
-            Return CStr(key.GetValue(strName, strDefault))
-        End Using
-    End Function
-
-    Private Sub SetRegValue(ByVal strName As String, ByVal strValue As String)
-        Using key As RegistryKey = Registry.CurrentUser.CreateSubKey(REGPATH)
-            key.SetValue(strName, strValue, RegistryValueKind.String)
-        End Using
+        m_Registry.WriteStrValue("", "WindowLeft", CStr(m_Form1.Left))
+        m_Registry.WriteStrValue("", "WindowTop", CStr(m_Form1.Top))
     End Sub
 #End Region
 End Module
