@@ -19,8 +19,6 @@ Public Class FrmSoftwareSettings
     Public m_strSecondsText As String = "Sekunden"
     Public m_strGroupBoxTimeIntervalText As String = ""
 
-    Private m_iTimeInterval As Integer = 10
-
     Public Sub New()
         InitializeComponent()
     End Sub
@@ -36,17 +34,17 @@ Public Class FrmSoftwareSettings
         End While
         TrackBar1.Value = iValue
         ShowTimeInterval()
+        If m_strGroupBoxTimeIntervalText.Length > 0 Then GroupBox7.Text = m_strGroupBoxTimeIntervalText
     End Sub
 
     Private Sub ShowTimeInterval()
-        m_iTimeInterval = frmTimeScanConfiguration.ConvertTrackBarValueToSeconds(TrackBar1.Value)
-        Dim iMinutes As Integer = m_iTimeInterval \ 60
-        Dim iSeconds As Integer = m_iTimeInterval Mod 60
+        Dim iInterval As Integer = frmTimeScanConfiguration.ConvertTrackBarValueToSeconds(TrackBar1.Value)
+        Dim iMinutes As Integer = iInterval \ 60
+        Dim iSeconds As Integer = iInterval Mod 60
         Dim strText As String = ""
         If iMinutes > 0 Then strText = iMinutes & " " & If(iMinutes = 1, m_strMinuteText, m_strMinutesText) & " "
         If iSeconds > 0 Or iMinutes = 0 Then strText &= iSeconds & " " & If(iSeconds = 1, m_strSecondText, m_strSecondsText)
         Label1.Text = strText.Trim
-        If m_strGroupBoxTimeIntervalText.Length > 0 Then GroupBox7.Text = m_strGroupBoxTimeIntervalText
     End Sub
 
     Private Sub TrackBar1_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TrackBar1.ValueChanged
@@ -81,7 +79,7 @@ Public Class FrmSoftwareSettings
 
     Private Sub Button3_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button3.Click
         If b_Dirty Then
-            RaiseEvent SettingsChanged(TextBox1.Text, CheckBox1.Checked, CheckBox2.Checked, If(RadioButton1.Checked, 0, 1), RadioButton3.Checked, If(RadioButton5.Checked, ".tiff", ".tif"), RB_FastMode_on.Checked, ComboBox_OCR_Language.SelectedIndex, m_iTimeInterval)
+            RaiseEvent SettingsChanged(TextBox1.Text, CheckBox1.Checked, CheckBox2.Checked, If(RadioButton1.Checked, 0, 1), RadioButton3.Checked, If(RadioButton5.Checked, ".tiff", ".tif"), RB_FastMode_on.Checked, ComboBox_OCR_Language.SelectedIndex, frmTimeScanConfiguration.ConvertTrackBarValueToSeconds(TrackBar1.Value))
             b_Dirty = False
         End If
         DialogResult = DialogResult.OK
