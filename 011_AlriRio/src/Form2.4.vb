@@ -64,6 +64,7 @@ Partial Public Class Form2
                     e.Cancel = True
                     m_tmrSnapshotTasks.Enabled = True
                     If Not Timer_SetFormMaxSize Is Nothing Then Timer_SetFormMaxSize.Enabled = True
+                    If Not Timer_EnableScanButton Is Nothing Then Timer_EnableScanButton.Enabled = True
                     Exit Sub
             End Select
         End If
