@@ -1,4 +1,3 @@
-Imports System.Threading
 Imports Microsoft.Win32
 Imports sceye_menucam2
 
@@ -34,20 +33,12 @@ Friend Class CamHost
     End Sub
 
     Public Shared Sub Pump(ByVal ms As Integer)
-        Dim until As DateTime = DateTime.Now.AddMilliseconds(ms)
-        While DateTime.Now < until
-            Application.DoEvents()
-            Thread.Sleep(10)
-        End While
+        UiSteps.Pump(ms)
     End Sub
 
+    ''' <summary>Waits for the condition; the test fails when it has not come true in time.</summary>
     Public Shared Sub WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal ms As Integer = 5000)
-        Dim until As DateTime = DateTime.Now.AddMilliseconds(ms)
-        While Not condition() AndAlso DateTime.Now < until
-            Application.DoEvents()
-            Thread.Sleep(10)
-        End While
-        Assert.True(condition(), "timed out")
+        Assert.True(UiSteps.WaitFor(condition, ms), "timed out")
     End Sub
 
     Public Function Item(ByVal strName As String) As ToolStripItem

@@ -45,24 +45,6 @@ Friend Module Ui
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
     End Sub
 
-    Sub Pump(ms As Integer)
-        Dim until = DateTime.Now.AddMilliseconds(ms)
-        Do
-            Application.DoEvents()
-            Thread.Sleep(10)
-        Loop While DateTime.Now < until
-    End Sub
-
-    Function WaitFor(condition As Func(Of Boolean), Optional ms As Integer = 10000) As Boolean
-        Dim until = DateTime.Now.AddMilliseconds(ms)
-        Do
-            If condition() Then Return True
-            Application.DoEvents()
-            Thread.Sleep(10)
-        Loop While DateTime.Now < until
-        Return condition()
-    End Function
-
     ''' <summary>The viewer inside VelmeVia.</summary>
     Function Mpv(v As VelmeVia.VelmeVia) As VelmeVia.Multipage_Viewer
         Return DirectCast(v.Controls(0), VelmeVia.Multipage_Viewer)

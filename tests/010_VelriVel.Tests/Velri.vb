@@ -1,7 +1,6 @@
 Imports System.Collections.ObjectModel
 Imports System.IO
 Imports System.Reflection
-Imports System.Threading
 Imports Microsoft.VisualBasic
 Imports Microsoft.Win32
 
@@ -154,20 +153,12 @@ Friend Class Velri
     End Function
 
     Public Shared Sub Pump(ByVal ms As Integer)
-        Dim until As DateTime = DateTime.Now.AddMilliseconds(ms)
-        Do
-            Application.DoEvents()
-            Thread.Sleep(10)
-        Loop While DateTime.Now < until
+        UiSteps.Pump(ms)
     End Sub
 
+    ''' <summary>Waits for the condition; the test fails when it has not come true in time.</summary>
     Public Shared Sub WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal ms As Integer = 10000)
-        Dim until As DateTime = DateTime.Now.AddMilliseconds(ms)
-        While Not condition() AndAlso DateTime.Now < until
-            Application.DoEvents()
-            Thread.Sleep(10)
-        End While
-        Assert.True(condition(), "timed out")
+        Assert.True(UiSteps.WaitFor(condition, ms), "timed out")
     End Sub
 
     ''' <summary>Once a visible form with the title appears (a modal dialog or message box), acts on it as the user

@@ -1,7 +1,6 @@
 Imports System.IO
 Imports System.Reflection
 Imports System.Text.RegularExpressions
-Imports System.Threading
 Imports Microsoft.Win32
 
 ' One program at a time: the tests share the display, the registry and the camera's device state.
@@ -119,20 +118,12 @@ Friend Class Host
     End Function
 
     Public Shared Sub Pump(ByVal ms As Integer)
-        Dim until As DateTime = DateTime.Now.AddMilliseconds(ms)
-        While DateTime.Now < until
-            Application.DoEvents()
-            Thread.Sleep(10)
-        End While
+        UiSteps.Pump(ms)
     End Sub
 
+    ''' <summary>Waits for the condition; the test fails when it has not come true in time.</summary>
     Public Shared Sub WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal ms As Integer = 10000)
-        Dim until As DateTime = DateTime.Now.AddMilliseconds(ms)
-        While Not condition() AndAlso DateTime.Now < until
-            Application.DoEvents()
-            Thread.Sleep(10)
-        End While
-        Assert.True(condition(), "timed out")
+        Assert.True(UiSteps.WaitFor(condition, ms), "timed out")
     End Sub
 
     ''' <summary>Once a form with the title appears (a modal dialog), acts on it as the user would.</summary>

@@ -130,24 +130,6 @@ Friend Module Presenter
         Pump(50)
     End Sub
 
-    Sub Pump(ms As Integer)
-        Dim until = DateTime.Now.AddMilliseconds(ms)
-        Do
-            Application.DoEvents()
-            Thread.Sleep(10)
-        Loop While DateTime.Now < until
-    End Sub
-
-    Function WaitFor(condition As Func(Of Boolean), Optional ms As Integer = 10000) As Boolean
-        Dim until = DateTime.Now.AddMilliseconds(ms)
-        Do
-            If condition() Then Return True
-            Application.DoEvents()
-            Thread.Sleep(10)
-        Loop While DateTime.Now < until
-        Return condition()
-    End Function
-
     ''' <summary>Once a dialog that fits appears (a modal one), acts on it as the user would (until then, or until the
     ''' returned timer is disposed).</summary>
     Function Answer(fits As Func(Of Form, Boolean), act As Action(Of Form)) As IDisposable
