@@ -22,4 +22,27 @@ Friend Module UiSteps
         Loop While DateTime.Now < until
         Return condition()
     End Function
+
+    ''' <summary>Once a visible form with the title appears (a modal dialog), acts on it as the user would.</summary>
+    Sub Answer(title As String, act As Action(Of Form))
+        Answer(Function(f) f.Text = title, act)
+    End Sub
+
+    ''' <summary>Once a visible form that fits appears (a modal dialog), acts on it as the user would (until then, or
+    ''' until the returned timer is disposed).</summary>
+    Function Answer(fits As Func(Of Form, Boolean), act As Action(Of Form)) As IDisposable
+        Dim t As New System.Windows.Forms.Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms
+                                   If f.Visible AndAlso fits(f) Then
+                                       t.Stop()
+                                       t.Dispose()
+                                       act(f)
+                                       Exit For
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Return t
+    End Function
 End Module

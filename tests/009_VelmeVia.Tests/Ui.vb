@@ -56,22 +56,6 @@ Friend Module Ui
         Return DirectCast(fld.GetValue(Mpv(v)), T)
     End Function
 
-    ''' <summary>Once a form with the title appears (a modal dialog), acts on it as the user would.</summary>
-    Sub Answer(title As String, act As Action(Of Form))
-        Dim t As New System.Windows.Forms.Timer With {.Interval = 100}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms
-                                   If f.Text = title AndAlso f.Visible Then
-                                       t.Stop()
-                                       act(f)
-                                       t.Dispose()
-                                       Exit For
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
-    End Sub
-
     ''' <summary>Loads a new document of the pages 1..count and returns its file name.</summary>
     Function Load(v As VelmeVia.VelmeVia, count As Integer, Optional text As String = "") As String
         Dim file = MakeTiff(Path.Combine(TempDir(), "doc.tif"), count, text)

@@ -164,18 +164,7 @@ Friend Class Velri
     ''' <summary>Once a visible form with the title appears (a modal dialog or message box), acts on it as the user
     ''' would.</summary>
     Public Shared Sub Answer(ByVal strTitle As String, ByVal act As Action(Of Form))
-        Dim t As New System.Windows.Forms.Timer With {.Interval = 100}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms
-                                   If f.Text = strTitle AndAlso f.Visible Then
-                                       t.Stop()
-                                       t.Dispose()
-                                       act(f)
-                                       Exit For
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
+        UiSteps.Answer(strTitle, act)
     End Sub
 
     ''' <summary>Presses the (first) button of a message box.</summary>

@@ -128,23 +128,12 @@ Friend Class Host
 
     ''' <summary>Once a form with the title appears (a modal dialog), acts on it as the user would.</summary>
     Public Shared Sub Answer(ByVal strTitle As String, ByVal act As Action(Of Form))
-        Answer(Function(f) f.Text = strTitle, act)
+        UiSteps.Answer(strTitle, act)
     End Sub
 
     ''' <summary>Once a form the predicate picks appears, acts on it as the user would.</summary>
     Public Shared Sub Answer(ByVal pick As Func(Of Form, Boolean), ByVal act As Action(Of Form))
-        Dim t As New System.Windows.Forms.Timer With {.Interval = 100}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms
-                                   If pick(f) AndAlso f.Visible Then
-                                       t.Stop()
-                                       t.Dispose()
-                                       act(f)
-                                       Exit For
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
+        UiSteps.Answer(pick, act)
     End Sub
 
     ''' <summary>Clicks the dialog's button with the text (mnemonic marks aside).</summary>

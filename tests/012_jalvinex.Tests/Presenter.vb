@@ -130,24 +130,6 @@ Friend Module Presenter
         Pump(50)
     End Sub
 
-    ''' <summary>Once a dialog that fits appears (a modal one), acts on it as the user would (until then, or until the
-    ''' returned timer is disposed).</summary>
-    Function Answer(fits As Func(Of Form, Boolean), act As Action(Of Form)) As IDisposable
-        Dim t As New System.Windows.Forms.Timer With {.Interval = 100}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms
-                                   If f.Visible AndAlso fits(f) Then
-                                       t.Stop()
-                                       t.Dispose()
-                                       act(f)
-                                       Exit For
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
-        Return t
-    End Function
-
     Function IsMessageBox(f As Form) As Boolean
         Return f.GetType().Name.Contains("MessageBox")
     End Function

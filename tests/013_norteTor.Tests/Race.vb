@@ -205,22 +205,6 @@ Friend Module Race
         End Using
     End Function
 
-    ''' <summary>Once a dialog that fits appears (a modal one), acts on it as the user would.</summary>
-    Sub Answer(fits As Func(Of Form, Boolean), act As Action(Of Form))
-        Dim t As New System.Windows.Forms.Timer With {.Interval = 100}
-        AddHandler t.Tick, Sub()
-                               For Each d As Form In Application.OpenForms
-                                   If d.Visible AndAlso fits(d) Then
-                                       t.Stop()
-                                       t.Dispose()
-                                       act(d)
-                                       Exit For
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
-    End Sub
-
     Function IsMessageBox(d As Form) As Boolean
         Return d.GetType().Name.Contains("MessageBox")
     End Function
