@@ -45,4 +45,24 @@ Friend Module UiSteps
         t.Start()
         Return t
     End Function
+
+    ''' <summary>The first control of the type below parent that the predicate picks, or Nothing.</summary>
+    Function Find(Of T As Control)(parent As Control, predicate As Func(Of T, Boolean)) As T
+        For Each c As Control In parent.Controls
+            If TypeOf c Is T AndAlso predicate(DirectCast(c, T)) Then Return DirectCast(c, T)
+            Dim inner = Find(c, predicate)
+            If inner IsNot Nothing Then Return inner
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>All controls of the type below parent.</summary>
+    Function All(Of T As Control)(parent As Control) As IEnumerable(Of T)
+        Dim found As New List(Of T)
+        For Each c As Control In parent.Controls
+            If TypeOf c Is T Then found.Add(DirectCast(c, T))
+            found.AddRange(All(Of T)(c))
+        Next
+        Return found
+    End Function
 End Module

@@ -79,15 +79,6 @@ Friend Module Ui
         End Using
     End Function
 
-    Function Find(Of T As Control)(parent As Control, predicate As Func(Of T, Boolean)) As T
-        For Each c As Control In parent.Controls
-            If TypeOf c Is T AndAlso predicate(DirectCast(c, T)) Then Return DirectCast(c, T)
-            Dim inner = Find(c, predicate)
-            If inner IsNot Nothing Then Return inner
-        Next
-        Return Nothing
-    End Function
-
     Function TempDir() As String
         Dim d = Path.Combine(Path.GetTempPath(), "velmevia_test_" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(d)

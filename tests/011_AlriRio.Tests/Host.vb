@@ -142,12 +142,7 @@ Friend Class Host
     End Sub
 
     Public Shared Function Find(Of T As Control)(ByVal parent As Control, ByVal predicate As Func(Of T, Boolean)) As T
-        For Each c As Control In parent.Controls
-            If TypeOf c Is T AndAlso predicate(DirectCast(c, T)) Then Return DirectCast(c, T)
-            Dim inner As T = Find(c, predicate)
-            If inner IsNot Nothing Then Return inner
-        Next
-        Return Nothing
+        Return UiSteps.Find(parent, predicate)
     End Function
 
     ''' <summary>Takes pages with the ribbon's scan button until the viewer holds iPages more.</summary>

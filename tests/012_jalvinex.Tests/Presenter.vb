@@ -164,15 +164,6 @@ Friend Module Presenter
         End Using
     End Function
 
-    Function All(Of T As Control)(parent As Control) As IEnumerable(Of T)
-        Dim found As New List(Of T)
-        For Each c As Control In parent.Controls
-            If TypeOf c Is T Then found.Add(DirectCast(c, T))
-            found.AddRange(All(Of T)(c))
-        Next
-        Return found
-    End Function
-
     ''' <summary>A grey page (100 dpi, 6 x 8 inch, grey 150) with a darker square (grey 100): what the camera sees.</summary>
     Function MakeDocument(name As String, square As Rectangle) As String
         Directory.CreateDirectory(Docs)

@@ -220,15 +220,6 @@ Friend Module Race
         All(Of Button)(dialog).First(Function(b) b.Text.Replace("&", "") = text).PerformClick()
     End Sub
 
-    Function All(Of T As Control)(parent As Control) As IEnumerable(Of T)
-        Dim found As New List(Of T)
-        For Each c As Control In parent.Controls
-            If TypeOf c Is T Then found.Add(DirectCast(c, T))
-            found.AddRange(All(Of T)(c))
-        Next
-        Return found
-    End Function
-
     ''' <summary>A white page (100 dpi, 6 x 8 inch) with a red square and grey lines: what the camera sees.</summary>
     Function MakeDocument() As String
         Directory.CreateDirectory(Docs)
