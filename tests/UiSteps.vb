@@ -65,4 +65,14 @@ Friend Module UiSteps
         Next
         Return found
     End Function
+
+    ''' <summary>Runs a command line tool and returns what it printed.</summary>
+    Function Tool(file As String, args As String) As String
+        Dim psi As New ProcessStartInfo(file, args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
+        Using p = Process.Start(psi)
+            Dim text = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            Return text
+        End Using
+    End Function
 End Module

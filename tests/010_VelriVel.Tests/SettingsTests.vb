@@ -89,14 +89,6 @@ Public Class SettingsTests
         Return ids.ToArray()
     End Function
 
-    Private Shared Function WindowNames() As String
-        Using x As Process = Process.Start(New ProcessStartInfo("xwininfo", "-root -tree") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-            Dim strOut As String = x.StandardOutput.ReadToEnd()
-            x.WaitForExit()
-            Return strOut
-        End Using
-    End Function
-
     <Fact>
     Public Sub TheLicenceButton_RunsTheRegistrationProgramAndWaitsForIt_TheProgramStaysUnlicensed()
         Using v As New Velri()
@@ -108,7 +100,7 @@ Public Class SettingsTests
                 Dim bShown As Boolean = False
                 Dim user As New Thread(Sub()
                                            For i As Integer = 1 To 120
-                                               If WindowNames().Contains("""Time limit active""") Then bShown = True : Exit For
+                                               If Tool("xwininfo", "-root -tree").Contains("""Time limit active""") Then bShown = True : Exit For
                                                Thread.Sleep(250)
                                            Next
                                            For Each iId As Integer In ProcessesOf(strProgram)

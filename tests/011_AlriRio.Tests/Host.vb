@@ -187,16 +187,6 @@ Friend Class Host
         Return If(m.Success, CInt(m.Groups(1).Value), 0)
     End Function
 
-    ''' <summary>Runs a program and returns what it printed.</summary>
-    Public Shared Function Tool(ByVal strFile As String, ByVal strArgs As String) As String
-        Dim psi As New ProcessStartInfo(strFile, strArgs) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
-        Using p As Process = Process.Start(psi)
-            Dim strText As String = p.StandardOutput.ReadToEnd()
-            p.WaitForExit()
-            Return strText
-        End Using
-    End Function
-
     ''' <summary>A file of the repository, found upwards from the test's folder.</summary>
     Public Shared Function Repo(ByVal strRelative As String) As String
         Dim d As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)

@@ -154,16 +154,6 @@ Friend Module Presenter
         Return If(features.ContainsKey(index), features(index), -1)
     End Function
 
-    ''' <summary>What a tool writes to its output.</summary>
-    Function Tool(file As String, args As String) As String
-        Dim psi As New ProcessStartInfo(file, args) With {.UseShellExecute = False, .RedirectStandardOutput = True}
-        Using p = Process.Start(psi)
-            Dim text = p.StandardOutput.ReadToEnd()
-            p.WaitForExit()
-            Return text
-        End Using
-    End Function
-
     ''' <summary>A grey page (100 dpi, 6 x 8 inch, grey 150) with a darker square (grey 100): what the camera sees.</summary>
     Function MakeDocument(name As String, square As Rectangle) As String
         Directory.CreateDirectory(Docs)

@@ -247,15 +247,6 @@ Friend Module Race
         Return file
     End Function
 
-    Function Tool(file As String, args As String) As String
-        Dim psi As New ProcessStartInfo(file, args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
-        Using p = Process.Start(psi)
-            Dim text = p.StandardOutput.ReadToEnd()
-            p.WaitForExit()
-            Return text
-        End Using
-    End Function
-
     ''' <summary>A file of the repository, found upwards from the test's folder.</summary>
     Function Repo(relative As String) As String
         Dim d = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)

@@ -11,7 +11,7 @@ Public Class StartTests
             Try
                 Dim bFound As Boolean = False
                 For i As Integer = 1 To 60
-                    If WindowNames().Contains("""Time limit active""") Then bFound = True : Exit For
+                    If Tool("xwininfo", "-root -tree").Contains("""Time limit active""") Then bFound = True : Exit For
                     Threading.Thread.Sleep(250)
                 Next
                 Assert.True(bFound)
@@ -21,13 +21,5 @@ Public Class StartTests
             End Try
         End Using
     End Sub
-
-    Private Shared Function WindowNames() As String
-        Using x As Process = Process.Start(New ProcessStartInfo("xwininfo", "-root -tree") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-            Dim strOut As String = x.StandardOutput.ReadToEnd()
-            x.WaitForExit()
-            Return strOut
-        End Using
-    End Function
 
 End Class
