@@ -1,3 +1,4 @@
+Imports System.IO
 Imports System.Threading
 
 ''' <summary>
@@ -74,5 +75,14 @@ Friend Module UiSteps
             p.WaitForExit()
             Return text
         End Using
+    End Function
+
+    ''' <summary>A file of the repository, found upwards from the test's folder.</summary>
+    Function Repo(relative As String) As String
+        Dim d = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        Do Until File.Exists(Path.Combine(d.FullName, relative))
+            d = d.Parent
+        Loop
+        Return Path.Combine(d.FullName, relative)
     End Function
 End Module

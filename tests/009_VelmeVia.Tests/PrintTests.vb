@@ -22,13 +22,4 @@ Public Class PrintTests
                        Assert.Matches("Pages:\s+3\b", info)
                    End Sub)
     End Sub
-
-    ''' <summary>A file of the repository, found upwards from the test's folder.</summary>
-    Private Function Repo(relative As String) As String
-        Dim d = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        Do Until File.Exists(Path.Combine(d.FullName, relative))
-            d = d.Parent
-        Loop
-        Return Path.Combine(d.FullName, relative)
-    End Function
 End Class

@@ -70,7 +70,7 @@ Public Class ExportTests
 
     <Fact>
     Public Sub Print_SendsTheDocumentToThePrinter()
-        Dim outDir As String = Tool("bash", """" & Host.Repo("stubs/cups-pdf/setup.sh") & """").Trim()
+        Dim outDir As String = Tool("bash", """" & Repo("stubs/cups-pdf/setup.sh") & """").Trim()
         Using h As New Host()
             Host.Scan(h, 2)
             Dim before() As String = Directory.GetFiles(outDir)

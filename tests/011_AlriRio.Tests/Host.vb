@@ -187,15 +187,6 @@ Friend Class Host
         Return If(m.Success, CInt(m.Groups(1).Value), 0)
     End Function
 
-    ''' <summary>A file of the repository, found upwards from the test's folder.</summary>
-    Public Shared Function Repo(ByVal strRelative As String) As String
-        Dim d As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        Do Until File.Exists(Path.Combine(d.FullName, strRelative))
-            d = d.Parent
-        Loop
-        Return Path.Combine(d.FullName, strRelative)
-    End Function
-
     ''' <summary>The number of pages of a TIFF file.</summary>
     Public Shared Function TiffPages(ByVal strFile As String) As Integer
         Using img As Image = Image.FromFile(strFile)

@@ -247,15 +247,6 @@ Friend Module Race
         Return file
     End Function
 
-    ''' <summary>A file of the repository, found upwards from the test's folder.</summary>
-    Function Repo(relative As String) As String
-        Dim d = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        Do Until IO.File.Exists(Path.Combine(d.FullName, relative))
-            d = d.Parent
-        Loop
-        Return Path.Combine(d.FullName, relative)
-    End Function
-
     ''' <summary>Keeps a registry key with all below it; the returned action puts it back as it was (or removes it).</summary>
     Function KeepTree(path As String) As Action
         Dim kept = Read(path)
