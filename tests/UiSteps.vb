@@ -1,5 +1,6 @@
 Imports System.IO
 Imports System.Threading
+Imports Microsoft.Win32
 
 ''' <summary>
 ''' The steps the VB tests take on a program's windows, written once: linked into every VB test project by
@@ -86,3 +87,43 @@ Friend Module UiSteps
         Return Path.Combine(d.FullName, relative)
     End Function
 End Module
+
+''' <summary>A registry subtree as it was when made; Restore puts it back so (deletes what came since).</summary>
+Friend Class RegistryCopy
+    Private ReadOnly m_Root As RegistryKey
+    Private ReadOnly m_Path As String
+    Private ReadOnly m_Values As New List(Of Tuple(Of String, String, Object, RegistryValueKind))
+    Private ReadOnly m_Keys As New List(Of String)
+
+    Public Sub New(ByVal root As RegistryKey, ByVal strPath As String)
+        m_Root = root
+        m_Path = strPath
+        Read(strPath)
+    End Sub
+
+    Private Sub Read(ByVal strPath As String)
+        Using k As RegistryKey = m_Root.OpenSubKey(strPath)
+            If k Is Nothing Then Exit Sub
+            m_Keys.Add(strPath)
+            For Each n As String In k.GetValueNames()
+                m_Values.Add(Tuple.Create(strPath, n, k.GetValue(n), k.GetValueKind(n)))
+            Next
+            For Each s As String In k.GetSubKeyNames()
+                Read(strPath & "\" & s)
+            Next
+        End Using
+    End Sub
+
+    Public Sub Restore()
+        m_Root.DeleteSubKeyTree(m_Path, False)
+        If m_Keys.Count = 0 Then Exit Sub
+        For Each p As String In m_Keys
+            m_Root.CreateSubKey(p).Close()
+        Next
+        For Each v In m_Values
+            Using k As RegistryKey = m_Root.OpenSubKey(v.Item1, True)
+                k.SetValue(v.Item2, v.Item3, v.Item4)
+            End Using
+        Next
+    End Sub
+End Class

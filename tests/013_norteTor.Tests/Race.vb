@@ -37,7 +37,8 @@ Friend Module Race
             UiThread.Start()
         End If
         Work.Add(Sub()
-                     Dim restore = {KeepTree(RaceKey), KeepValues(MenuKey)}
+                     Dim race As New RegistryCopy(Registry.CurrentUser, RaceKey)
+                     Dim restore As Action() = {AddressOf race.Restore, KeepValues(MenuKey)}
                      Try
                          body()
                      Catch ex As Exception
@@ -247,58 +248,21 @@ Friend Module Race
         Return file
     End Function
 
-    ''' <summary>Keeps a registry key with all below it; the returned action puts it back as it was (or removes it).</summary>
-    Function KeepTree(path As String) As Action
-        Dim kept = Read(path)
-        Return Sub()
-                   Registry.CurrentUser.DeleteSubKeyTree(path, False)
-                   If kept IsNot Nothing Then Write(path, kept)
-               End Sub
-    End Function
-
     ''' <summary>Keeps the values of a key (not the keys below it); the returned action puts them back.</summary>
     Function KeepValues(path As String) As Action
-        Dim kept = Read(path)
+        Dim kept As New List(Of Tuple(Of String, Object, RegistryValueKind))
+        Using k = Registry.CurrentUser.OpenSubKey(path)
+            If k IsNot Nothing Then kept.AddRange(k.GetValueNames().Select(Function(n) Tuple.Create(n, k.GetValue(n), k.GetValueKind(n))))
+        End Using
         Return Sub()
                    Using k = Registry.CurrentUser.CreateSubKey(path)
                        For Each n In k.GetValueNames()
                            k.DeleteValue(n)
                        Next
+                       For Each v In kept
+                           k.SetValue(v.Item1, v.Item2, v.Item3)
+                       Next
                    End Using
-                   If kept IsNot Nothing Then
-                       kept.Keys.Clear()
-                       Write(path, kept)
-                   End If
                End Sub
     End Function
-
-    Private Class KeptKey
-        Public Values As New Dictionary(Of String, Tuple(Of Object, RegistryValueKind))
-        Public Keys As New Dictionary(Of String, KeptKey)
-    End Class
-
-    Private Function Read(path As String) As KeptKey
-        Using k = Registry.CurrentUser.OpenSubKey(path)
-            If k Is Nothing Then Return Nothing
-            Dim kept As New KeptKey
-            For Each n In k.GetValueNames()
-                kept.Values(n) = Tuple.Create(k.GetValue(n), k.GetValueKind(n))
-            Next
-            For Each s In k.GetSubKeyNames()
-                kept.Keys(s) = Read(path & "\" & s)
-            Next
-            Return kept
-        End Using
-    End Function
-
-    Private Sub Write(path As String, kept As KeptKey)
-        Using k = Registry.CurrentUser.CreateSubKey(path)
-            For Each v In kept.Values
-                k.SetValue(v.Key, v.Value.Item1, v.Value.Item2)
-            Next
-        End Using
-        For Each s In kept.Keys
-            Write(path & "\" & s.Key, s.Value)
-        Next
-    End Sub
 End Module
