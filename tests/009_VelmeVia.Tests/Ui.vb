@@ -45,24 +45,6 @@ Friend Module Ui
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
     End Sub
 
-    Sub Pump(ms As Integer)
-        Dim until = DateTime.Now.AddMilliseconds(ms)
-        Do
-            Application.DoEvents()
-            Thread.Sleep(10)
-        Loop While DateTime.Now < until
-    End Sub
-
-    Function WaitFor(condition As Func(Of Boolean), Optional ms As Integer = 10000) As Boolean
-        Dim until = DateTime.Now.AddMilliseconds(ms)
-        Do
-            If condition() Then Return True
-            Application.DoEvents()
-            Thread.Sleep(10)
-        Loop While DateTime.Now < until
-        Return condition()
-    End Function
-
     ''' <summary>The viewer inside VelmeVia.</summary>
     Function Mpv(v As VelmeVia.VelmeVia) As VelmeVia.Multipage_Viewer
         Return DirectCast(v.Controls(0), VelmeVia.Multipage_Viewer)
@@ -73,22 +55,6 @@ Friend Module Ui
         Dim fld = GetType(VelmeVia.Multipage_Viewer).GetField("_" & name, BindingFlags.Instance Or BindingFlags.NonPublic)
         Return DirectCast(fld.GetValue(Mpv(v)), T)
     End Function
-
-    ''' <summary>Once a form with the title appears (a modal dialog), acts on it as the user would.</summary>
-    Sub Answer(title As String, act As Action(Of Form))
-        Dim t As New System.Windows.Forms.Timer With {.Interval = 100}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms
-                                   If f.Text = title AndAlso f.Visible Then
-                                       t.Stop()
-                                       act(f)
-                                       t.Dispose()
-                                       Exit For
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
-    End Sub
 
     ''' <summary>Loads a new document of the pages 1..count and returns its file name.</summary>
     Function Load(v As VelmeVia.VelmeVia, count As Integer, Optional text As String = "") As String
@@ -113,28 +79,9 @@ Friend Module Ui
         End Using
     End Function
 
-    Function Find(Of T As Control)(parent As Control, predicate As Func(Of T, Boolean)) As T
-        For Each c As Control In parent.Controls
-            If TypeOf c Is T AndAlso predicate(DirectCast(c, T)) Then Return DirectCast(c, T)
-            Dim inner = Find(c, predicate)
-            If inner IsNot Nothing Then Return inner
-        Next
-        Return Nothing
-    End Function
-
     Function TempDir() As String
         Dim d = Path.Combine(Path.GetTempPath(), "velmevia_test_" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(d)
         Return d
-    End Function
-
-    ''' <summary>Runs a command line tool and returns what it printed.</summary>
-    Function Tool(file As String, args As String) As String
-        Dim psi As New ProcessStartInfo(file, args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
-        Using p = Process.Start(psi)
-            Dim text = p.StandardOutput.ReadToEnd()
-            p.WaitForExit()
-            Return text
-        End Using
     End Function
 End Module

@@ -1,7 +1,6 @@
 Imports System.IO
 Imports System.Reflection
 Imports System.Text.RegularExpressions
-Imports System.Threading
 Imports Microsoft.Win32
 
 ' One program at a time: the tests share the display, the registry and the camera's device state.
@@ -119,41 +118,22 @@ Friend Class Host
     End Function
 
     Public Shared Sub Pump(ByVal ms As Integer)
-        Dim until As DateTime = DateTime.Now.AddMilliseconds(ms)
-        While DateTime.Now < until
-            Application.DoEvents()
-            Thread.Sleep(10)
-        End While
+        UiSteps.Pump(ms)
     End Sub
 
+    ''' <summary>Waits for the condition; the test fails when it has not come true in time.</summary>
     Public Shared Sub WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal ms As Integer = 10000)
-        Dim until As DateTime = DateTime.Now.AddMilliseconds(ms)
-        While Not condition() AndAlso DateTime.Now < until
-            Application.DoEvents()
-            Thread.Sleep(10)
-        End While
-        Assert.True(condition(), "timed out")
+        Assert.True(UiSteps.WaitFor(condition, ms), "timed out")
     End Sub
 
     ''' <summary>Once a form with the title appears (a modal dialog), acts on it as the user would.</summary>
     Public Shared Sub Answer(ByVal strTitle As String, ByVal act As Action(Of Form))
-        Answer(Function(f) f.Text = strTitle, act)
+        UiSteps.Answer(strTitle, act)
     End Sub
 
     ''' <summary>Once a form the predicate picks appears, acts on it as the user would.</summary>
     Public Shared Sub Answer(ByVal pick As Func(Of Form, Boolean), ByVal act As Action(Of Form))
-        Dim t As New System.Windows.Forms.Timer With {.Interval = 100}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms
-                                   If pick(f) AndAlso f.Visible Then
-                                       t.Stop()
-                                       t.Dispose()
-                                       act(f)
-                                       Exit For
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
+        UiSteps.Answer(pick, act)
     End Sub
 
     ''' <summary>Clicks the dialog's button with the text (mnemonic marks aside).</summary>
@@ -162,12 +142,7 @@ Friend Class Host
     End Sub
 
     Public Shared Function Find(Of T As Control)(ByVal parent As Control, ByVal predicate As Func(Of T, Boolean)) As T
-        For Each c As Control In parent.Controls
-            If TypeOf c Is T AndAlso predicate(DirectCast(c, T)) Then Return DirectCast(c, T)
-            Dim inner As T = Find(c, predicate)
-            If inner IsNot Nothing Then Return inner
-        Next
-        Return Nothing
+        Return UiSteps.Find(parent, predicate)
     End Function
 
     ''' <summary>Takes pages with the ribbon's scan button until the viewer holds iPages more.</summary>
@@ -212,69 +187,10 @@ Friend Class Host
         Return If(m.Success, CInt(m.Groups(1).Value), 0)
     End Function
 
-    ''' <summary>Runs a program and returns what it printed.</summary>
-    Public Shared Function Tool(ByVal strFile As String, ByVal strArgs As String) As String
-        Dim psi As New ProcessStartInfo(strFile, strArgs) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
-        Using p As Process = Process.Start(psi)
-            Dim strText As String = p.StandardOutput.ReadToEnd()
-            p.WaitForExit()
-            Return strText
-        End Using
-    End Function
-
-    ''' <summary>A file of the repository, found upwards from the test's folder.</summary>
-    Public Shared Function Repo(ByVal strRelative As String) As String
-        Dim d As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        Do Until File.Exists(Path.Combine(d.FullName, strRelative))
-            d = d.Parent
-        Loop
-        Return Path.Combine(d.FullName, strRelative)
-    End Function
-
     ''' <summary>The number of pages of a TIFF file.</summary>
     Public Shared Function TiffPages(ByVal strFile As String) As Integer
         Using img As Image = Image.FromFile(strFile)
             Return img.GetFrameCount(Imaging.FrameDimension.Page)
         End Using
     End Function
-End Class
-
-''' <summary>A registry subtree as it was when made; Restore puts it back so (deletes what came since).</summary>
-Friend Class RegistryCopy
-    Private ReadOnly m_Root As RegistryKey
-    Private ReadOnly m_Path As String
-    Private ReadOnly m_Values As New List(Of Tuple(Of String, String, Object, RegistryValueKind))
-    Private ReadOnly m_Keys As New List(Of String)
-
-    Public Sub New(ByVal root As RegistryKey, ByVal strPath As String)
-        m_Root = root
-        m_Path = strPath
-        Read(strPath)
-    End Sub
-
-    Private Sub Read(ByVal strPath As String)
-        Using k As RegistryKey = m_Root.OpenSubKey(strPath)
-            If k Is Nothing Then Exit Sub
-            m_Keys.Add(strPath)
-            For Each n As String In k.GetValueNames()
-                m_Values.Add(Tuple.Create(strPath, n, k.GetValue(n), k.GetValueKind(n)))
-            Next
-            For Each s As String In k.GetSubKeyNames()
-                Read(strPath & "\" & s)
-            Next
-        End Using
-    End Sub
-
-    Public Sub Restore()
-        m_Root.DeleteSubKeyTree(m_Path, False)
-        If m_Keys.Count = 0 Then Exit Sub
-        For Each p As String In m_Keys
-            m_Root.CreateSubKey(p).Close()
-        Next
-        For Each v In m_Values
-            Using k As RegistryKey = m_Root.OpenSubKey(v.Item1, True)
-                k.SetValue(v.Item2, v.Item3, v.Item4)
-            End Using
-        Next
-    End Sub
 End Class

@@ -130,42 +130,6 @@ Friend Module Presenter
         Pump(50)
     End Sub
 
-    Sub Pump(ms As Integer)
-        Dim until = DateTime.Now.AddMilliseconds(ms)
-        Do
-            Application.DoEvents()
-            Thread.Sleep(10)
-        Loop While DateTime.Now < until
-    End Sub
-
-    Function WaitFor(condition As Func(Of Boolean), Optional ms As Integer = 10000) As Boolean
-        Dim until = DateTime.Now.AddMilliseconds(ms)
-        Do
-            If condition() Then Return True
-            Application.DoEvents()
-            Thread.Sleep(10)
-        Loop While DateTime.Now < until
-        Return condition()
-    End Function
-
-    ''' <summary>Once a dialog that fits appears (a modal one), acts on it as the user would (until then, or until the
-    ''' returned timer is disposed).</summary>
-    Function Answer(fits As Func(Of Form, Boolean), act As Action(Of Form)) As IDisposable
-        Dim t As New System.Windows.Forms.Timer With {.Interval = 100}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms
-                                   If f.Visible AndAlso fits(f) Then
-                                       t.Stop()
-                                       t.Dispose()
-                                       act(f)
-                                       Exit For
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
-        Return t
-    End Function
-
     Function IsMessageBox(f As Form) As Boolean
         Return f.GetType().Name.Contains("MessageBox")
     End Function
@@ -188,25 +152,6 @@ Friend Module Presenter
     Function Feature(camera As SC_MVCAM1Lib.SC_MVCam1, index As Integer) As Integer
         Dim features = Part(Of Dictionary(Of Integer, Integer))(camera, "features")
         Return If(features.ContainsKey(index), features(index), -1)
-    End Function
-
-    ''' <summary>What a tool writes to its output.</summary>
-    Function Tool(file As String, args As String) As String
-        Dim psi As New ProcessStartInfo(file, args) With {.UseShellExecute = False, .RedirectStandardOutput = True}
-        Using p = Process.Start(psi)
-            Dim text = p.StandardOutput.ReadToEnd()
-            p.WaitForExit()
-            Return text
-        End Using
-    End Function
-
-    Function All(Of T As Control)(parent As Control) As IEnumerable(Of T)
-        Dim found As New List(Of T)
-        For Each c As Control In parent.Controls
-            If TypeOf c Is T Then found.Add(DirectCast(c, T))
-            found.AddRange(All(Of T)(c))
-        Next
-        Return found
     End Function
 
     ''' <summary>A grey page (100 dpi, 6 x 8 inch, grey 150) with a darker square (grey 100): what the camera sees.</summary>

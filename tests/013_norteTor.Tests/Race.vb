@@ -37,7 +37,8 @@ Friend Module Race
             UiThread.Start()
         End If
         Work.Add(Sub()
-                     Dim restore = {KeepTree(RaceKey), KeepValues(MenuKey)}
+                     Dim race As New RegistryCopy(Registry.CurrentUser, RaceKey)
+                     Dim restore As Action() = {AddressOf race.Restore, KeepValues(MenuKey)}
                      Try
                          body()
                      Catch ex As Exception
@@ -205,40 +206,6 @@ Friend Module Race
         End Using
     End Function
 
-    Sub Pump(ms As Integer)
-        Dim until = DateTime.Now.AddMilliseconds(ms)
-        Do
-            Application.DoEvents()
-            Thread.Sleep(10)
-        Loop While DateTime.Now < until
-    End Sub
-
-    Function WaitFor(condition As Func(Of Boolean), Optional ms As Integer = 10000) As Boolean
-        Dim until = DateTime.Now.AddMilliseconds(ms)
-        Do
-            If condition() Then Return True
-            Application.DoEvents()
-            Thread.Sleep(10)
-        Loop While DateTime.Now < until
-        Return condition()
-    End Function
-
-    ''' <summary>Once a dialog that fits appears (a modal one), acts on it as the user would.</summary>
-    Sub Answer(fits As Func(Of Form, Boolean), act As Action(Of Form))
-        Dim t As New System.Windows.Forms.Timer With {.Interval = 100}
-        AddHandler t.Tick, Sub()
-                               For Each d As Form In Application.OpenForms
-                                   If d.Visible AndAlso fits(d) Then
-                                       t.Stop()
-                                       t.Dispose()
-                                       act(d)
-                                       Exit For
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
-    End Sub
-
     Function IsMessageBox(d As Form) As Boolean
         Return d.GetType().Name.Contains("MessageBox")
     End Function
@@ -253,15 +220,6 @@ Friend Module Race
     Sub Press(dialog As Form, text As String)
         All(Of Button)(dialog).First(Function(b) b.Text.Replace("&", "") = text).PerformClick()
     End Sub
-
-    Function All(Of T As Control)(parent As Control) As IEnumerable(Of T)
-        Dim found As New List(Of T)
-        For Each c As Control In parent.Controls
-            If TypeOf c Is T Then found.Add(DirectCast(c, T))
-            found.AddRange(All(Of T)(c))
-        Next
-        Return found
-    End Function
 
     ''' <summary>A white page (100 dpi, 6 x 8 inch) with a red square and grey lines: what the camera sees.</summary>
     Function MakeDocument() As String
@@ -290,76 +248,21 @@ Friend Module Race
         Return file
     End Function
 
-    Function Tool(file As String, args As String) As String
-        Dim psi As New ProcessStartInfo(file, args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True}
-        Using p = Process.Start(psi)
-            Dim text = p.StandardOutput.ReadToEnd()
-            p.WaitForExit()
-            Return text
-        End Using
-    End Function
-
-    ''' <summary>A file of the repository, found upwards from the test's folder.</summary>
-    Function Repo(relative As String) As String
-        Dim d = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        Do Until IO.File.Exists(Path.Combine(d.FullName, relative))
-            d = d.Parent
-        Loop
-        Return Path.Combine(d.FullName, relative)
-    End Function
-
-    ''' <summary>Keeps a registry key with all below it; the returned action puts it back as it was (or removes it).</summary>
-    Function KeepTree(path As String) As Action
-        Dim kept = Read(path)
-        Return Sub()
-                   Registry.CurrentUser.DeleteSubKeyTree(path, False)
-                   If kept IsNot Nothing Then Write(path, kept)
-               End Sub
-    End Function
-
     ''' <summary>Keeps the values of a key (not the keys below it); the returned action puts them back.</summary>
     Function KeepValues(path As String) As Action
-        Dim kept = Read(path)
+        Dim kept As New List(Of Tuple(Of String, Object, RegistryValueKind))
+        Using k = Registry.CurrentUser.OpenSubKey(path)
+            If k IsNot Nothing Then kept.AddRange(k.GetValueNames().Select(Function(n) Tuple.Create(n, k.GetValue(n), k.GetValueKind(n))))
+        End Using
         Return Sub()
                    Using k = Registry.CurrentUser.CreateSubKey(path)
                        For Each n In k.GetValueNames()
                            k.DeleteValue(n)
                        Next
+                       For Each v In kept
+                           k.SetValue(v.Item1, v.Item2, v.Item3)
+                       Next
                    End Using
-                   If kept IsNot Nothing Then
-                       kept.Keys.Clear()
-                       Write(path, kept)
-                   End If
                End Sub
     End Function
-
-    Private Class KeptKey
-        Public Values As New Dictionary(Of String, Tuple(Of Object, RegistryValueKind))
-        Public Keys As New Dictionary(Of String, KeptKey)
-    End Class
-
-    Private Function Read(path As String) As KeptKey
-        Using k = Registry.CurrentUser.OpenSubKey(path)
-            If k Is Nothing Then Return Nothing
-            Dim kept As New KeptKey
-            For Each n In k.GetValueNames()
-                kept.Values(n) = Tuple.Create(k.GetValue(n), k.GetValueKind(n))
-            Next
-            For Each s In k.GetSubKeyNames()
-                kept.Keys(s) = Read(path & "\" & s)
-            Next
-            Return kept
-        End Using
-    End Function
-
-    Private Sub Write(path As String, kept As KeptKey)
-        Using k = Registry.CurrentUser.CreateSubKey(path)
-            For Each v In kept.Values
-                k.SetValue(v.Key, v.Value.Item1, v.Value.Item2)
-            Next
-        End Using
-        For Each s In kept.Keys
-            Write(path & "\" & s.Key, s.Value)
-        Next
-    End Sub
 End Module
