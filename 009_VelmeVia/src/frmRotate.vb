@@ -111,7 +111,9 @@ Public Class frmRotate
 
     Private Sub btn_OK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_OK.Click
         m_bOK = True
-        ' Hiding keeps the form alive so the caller can read m_bOK.
+        ' Hiding keeps the form alive so the caller can read m_bOK; the result ends the dialog first, as a
+        ' modal form only hidden leaves its owner disabled on Mono.
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Hide()
     End Sub
 
@@ -126,6 +128,7 @@ Public Class frmRotate
 
     Private Sub btn_Cancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cancel.Click
         m_bOK = False
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.Hide()
     End Sub
 End Class

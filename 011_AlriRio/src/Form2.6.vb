@@ -223,7 +223,15 @@ Partial Public Class Form2
 
     Private Sub Clipboard_Paste()
         'Paste
-
+        Dim img As Image = Clipboard.GetImage()
+        If img Is Nothing Then Exit Sub
+        ' The picture is stored as a scanned page is: a numbered snapshot in the temp folder, written
+        ' as a TIFF page beside it, which the viewer appends. Image.Save takes no "\" paths on Mono.
+        Dim strSnapshotFilename As String = Path.Combine(strTempPath, "sceye_" & GetAppendFileIndex().ToString("0000") & ".jpg")
+        img.Save(strSnapshotFilename, System.Drawing.Imaging.ImageFormat.Jpeg)
+        img.Dispose()
+        SaveJPGtoTIF_Atalasoft(strSnapshotFilename, strSnapshotFilename.Replace(".jpg", ".tif"))
+        VelmeVia1.AddPage(strSnapshotFilename.Replace(".jpg", ".tif"))
     End Sub
 
 

@@ -1,5 +1,5 @@
 // Stand-in for Telerik.WinControls.UI.RadCarousel (Telerik WinForms UI suite): a control that
-// lays its items out on an arc, the selected one in front at full size, and selects by click.
+// lays its items out on an arc, the selected one in front, and selects by click.
 using System;
 using System.Collections.Generic;
 using System.Drawing;
@@ -131,7 +131,10 @@ namespace Telerik.WinControls.UI
                 var item = Items[i] as RadButtonItem;
                 if (item == null || item.Visibility != ElementVisibility.Visible || item.Image == null) continue;
                 int d = Math.Abs(i - centre);
-                float scale = (AnimationsToApply & Animations.Rotate3D) != 0 ? 1f / (1f + 0.45f * d) : 1f;
+                // The path keeps the items inside the control: the front item takes at most two fifths of its
+                // width and height, and the items behind it are smaller still.
+                float scale = Math.Min(1f, 0.4f * Math.Min((float)Width / item.Image.Width, (float)Height / item.Image.Height));
+                if ((AnimationsToApply & Animations.Rotate3D) != 0) scale /= 1f + 0.45f * d;
                 item.ScaleTransform = new SizeF(scale, scale);
                 float w = item.Image.Width * scale, h = item.Image.Height * scale;
                 float x = Width / 2f + (i - centre) * Width / (2f * reach + 1f) - w / 2f;

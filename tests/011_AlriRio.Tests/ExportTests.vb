@@ -29,6 +29,8 @@ Public Class ExportTests
             Assert.Matches("^" & DateName & " \[001\]\.jpg$", jpgs(0))
             Assert.Matches("^" & DateName & " \[002\]\.jpg$", jpgs(1))
             Assert.Equal(2, h.Viewer.PageCount)
+            Assert.True(h.Form.Enabled)   ' the hint gave its result: the window takes input again
+            Host.Scan(h, 1)
         End Using
     End Sub
 
