@@ -7,6 +7,11 @@ set -e
 repo=$(cd "$(dirname "$0")/.." && pwd)
 inst="$repo/012_jalvinex/src/bin/Debug/net48"
 ln -sfn "$repo/015_SceyeRegisterApp/src/bin/Debug/net48" "$inst/RegisterApp"
+# Mono writes a key's values when the key is closed; another run reads them back, and the script fails without them.
 csharp -e "var m = Microsoft.Win32.Registry.LocalMachine;
-m.CreateSubKey(@\"Software\Microsoft\NET Framework Setup\NDP\v3.0\Setup\").SetValue(\"InstallSuccess\", 1);
-m.CreateSubKey(@\"Software\Telratro\sceye5\").SetValue(\"InstPath\", \"$inst\");"
+using (var k = m.CreateSubKey(@\"Software\Microsoft\NET Framework Setup\NDP\v3.0\Setup\")) k.SetValue(\"InstallSuccess\", 1);
+using (var k = m.CreateSubKey(@\"Software\Telratro\sceye5\")) k.SetValue(\"InstPath\", \"$inst\");"
+got=$(csharp -e "var m = Microsoft.Win32.Registry.LocalMachine;
+Console.Write(m.OpenSubKey(@\"Software\Microsoft\NET Framework Setup\NDP\v3.0\Setup\").GetValue(\"InstallSuccess\") + \"|\" +
+m.OpenSubKey(@\"Software\Telratro\sceye5\").GetValue(\"InstPath\"));" || true)
+[ "$got" = "1|$inst" ] || { echo "install.sh: HKLM InstallSuccess and InstPath were not written ($got)" >&2; exit 1; }
