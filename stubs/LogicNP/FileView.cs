@@ -1,7 +1,8 @@
 // Stand-in for LogicNP's FileView shell control (LogicNP.FileViewControl): a ListView of one folder's subfolders
 // and files read from the file system, as large icons, list, details, or thumbnails of picture files drawn with
 // System.Drawing; its string table, its background menu, renaming on disk, opening items, and the events the
-// programs handle. Only the members the programs use; item paths are this machine's full paths.
+// programs handle. Like the shell's list, it follows its folder: a change there is read again on the UI thread.
+// Only the members the programs use; item paths are this machine's full paths.
 using System;
 using System.Collections.Generic;
 using System.ComponentModel;
@@ -81,6 +82,9 @@ namespace LogicNP.FileViewControl
     {
         readonly ImageList small = Icons(16, 16), large = Icons(32, 32), thumbs = Icons(96, 96);
         readonly Timer hover = new Timer();
+        readonly System.Threading.SynchronizationContext ui;
+        FileSystemWatcher watcher;
+        int pending;
         ListItem hoverItem;
         string folder;
         ViewStyles style = ViewStyles.Large_Icons;
@@ -89,6 +93,7 @@ namespace LogicNP.FileViewControl
 
         public FileView()
         {
+            ui = System.Threading.SynchronizationContext.Current;
             LabelEdit = true;
             SmallImageList = small;
             LargeImageList = large;
@@ -113,7 +118,7 @@ namespace LogicNP.FileViewControl
         public string CurrentFolder
         {
             get { return folder; }
-            set { folder = ShellPath.Normalize(value); RefreshView(); }
+            set { folder = ShellPath.Normalize(value); Watch(); RefreshView(); }
         }
 
         public bool ShowFolders
@@ -172,6 +177,27 @@ namespace LogicNP.FileViewControl
             entries.Sort(Compare);
             foreach (FileSystemInfo info in entries) Items.Add(MakeItem(info));
             EndUpdate();
+        }
+
+        // Files and folders added, removed, renamed or written in the current folder: one reading for a burst of them.
+        void Watch()
+        {
+            watcher?.Dispose();
+            watcher = null;
+            if (folder == null || !Directory.Exists(folder)) return;
+            watcher = new FileSystemWatcher(folder);
+            FileSystemEventHandler changed = (s, e) => Changed();
+            watcher.Created += changed;
+            watcher.Deleted += changed;
+            watcher.Changed += changed;
+            watcher.Renamed += (s, e) => Changed();
+            watcher.EnableRaisingEvents = true;
+        }
+
+        void Changed()
+        {
+            if (System.Threading.Interlocked.Exchange(ref pending, 1) == 0)
+                ui.Post(_ => { pending = 0; if (!IsDisposed) RefreshView(); }, null);
         }
 
         ListItem MakeItem(FileSystemInfo info)
@@ -338,7 +364,7 @@ namespace LogicNP.FileViewControl
 
         protected override void Dispose(bool disposing)
         {
-            if (disposing) { hover.Dispose(); small.Dispose(); large.Dispose(); thumbs.Dispose(); }
+            if (disposing) { watcher?.Dispose(); hover.Dispose(); small.Dispose(); large.Dispose(); thumbs.Dispose(); }
             base.Dispose(disposing);
         }
     }

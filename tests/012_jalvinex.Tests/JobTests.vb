@@ -197,6 +197,7 @@ Public Class JobTests
                 Key(f, Keys.Return)
                 Key(f, Keys.OemPeriod)
                 Key(f, Keys.OemPeriod)
+                Part(Of RibbonTab)(cc, "RadRibbonBarCommandTab3").IsSelected = True
                 Dim pages = Directory.GetFiles(PageFolder).OrderBy(Function(p) p).Select(Function(p) File.ReadAllBytes(p)).ToArray()
                 Using server As New Archive()
                     Dim wrong As String = Nothing, right As String = Nothing
@@ -219,6 +220,8 @@ Public Class JobTests
                     Assert.Equal({"TRAINER_NO;T-17", "COURSE_NO;K-2024", "SUBJECT;Optik", "NOTE;Tafelbilder"}, File.ReadAllLines(Path.Combine(doc, "index.txt")))
                     Assert.Equal(pages, {"0.jpg", "1.jpg"}.Select(Function(n) File.ReadAllBytes(Path.Combine(doc, n))))
                     Assert.Empty(Directory.GetFiles(PageFolder))
+                    ' The History list lets the transferred pages go.
+                    Assert.True(WaitFor(Function() Part(Of LogicNP.FileViewControl.FileView)(cc, "FileView1").ItemCount = 0))
                 End Using
             End Sub)
     End Sub
@@ -241,11 +244,14 @@ Public Class JobTests
                     Assert.StartsWith("Es muss mindestens Microsoft .Net Framework 3.0 installiert sein.", notice)
                     Assert.Equal(ElementVisibility.Visible, Part(Of RadRibbonBarGroup)(cc, "RGroup_Email").Visibility)
                     Assert.Equal(ElementVisibility.Collapsed, Part(Of RadRibbonBarGroup)(cc, "RGroup_Docuware").Visibility)
-                    Key(f, Keys.Return)
-                    Part(Of RadButtonElement)(cc, "RB_SaveScreen2").PerformClick()
-                    Part(Of RadButtonElement)(cc, "RB_SaveScreen2").PerformClick()
-                    Dim pages = Directory.GetFiles(PageFolder).ToDictionary(Function(p) Path.GetFileName(p), Function(p) File.ReadAllBytes(p))
+                    ' Pages saved while the History tab is shown join its list, which the e-mail button counts.
                     Part(Of RibbonTab)(cc, "RadRibbonBarCommandTab3").IsSelected = True
+                    Dim history = Part(Of LogicNP.FileViewControl.FileView)(cc, "FileView1")
+                    Key(f, Keys.Return)
+                    Key(f, Keys.OemPeriod)
+                    Key(f, Keys.OemPeriod)
+                    Assert.True(WaitFor(Function() history.ItemCount = 2))
+                    Dim pages = Directory.GetFiles(PageFolder).ToDictionary(Function(p) Path.GetFileName(p), Function(p) File.ReadAllBytes(p))
                     Dim asked As New List(Of String)
                     For Each reply In {"No", "Yes"}
                         Using Answer(AddressOf IsMessageBox, Sub(b) asked.Add(Confirm(b, reply)))
