@@ -161,8 +161,8 @@ Partial Public Class Form1
         frmOptions.Text = m_clsLanguage.GetText("Ribbonbar_Button_SoftwareSettings_Text", "Software Settings")
         frmOptions.GroupBox1.Text = m_clsLanguage.GetText("SBE_Options_WindowTitle_Text", "")
         frmOptions.GroupBox2.Text = m_clsLanguage.GetText("FrmSoftwareSettings_FastModeGroup_Text", "")
-        frmOptions.RB_FastMode_on.Text = m_clsLanguage.GetText("FrmSoftwareSettings_FastModeOff_Text", "")
-        frmOptions.RB_FastMode_off.Text = m_clsLanguage.GetText("FrmSoftwareSettings_FastModeOn_Text", "")
+        frmOptions.RB_FastMode_on.Text = m_clsLanguage.GetText("FrmSoftwareSettings_FastModeOn_Text", "")
+        frmOptions.RB_FastMode_off.Text = m_clsLanguage.GetText("FrmSoftwareSettings_FastModeOff_Text", "")
         frmOptions.GroupBox3.Text = m_clsLanguage.GetText("SBE_Options_OCRLanguage_Text", "OCR languages")
 
         frmOptions.RB_OCR_Lang1.Text = m_clsLanguage.GetText("SBE_Options_OCR_Lang_EN", "english")

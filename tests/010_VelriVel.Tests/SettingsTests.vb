@@ -32,6 +32,11 @@ Public Class SettingsTests
         End Using
     End Sub
 
+    ''' <summary>The fast-mode choice of the options dialog by its text ("on", "off" in English.lng).</summary>
+    Private Shared Function FastMode(ByVal f As Form, ByVal strText As String) As RadioButton
+        Return UiSteps.Find(Of RadioButton)(f.Controls.Find("GroupBox2", True)(0), Function(r) r.Text = strText)
+    End Function
+
     <Fact>
     Public Sub Options_TimeOutSensitivityAndFastModeReachTheCameraAndAreKept_TheOcrLanguagesStayLocked()
         Using v As New Velri()
@@ -39,7 +44,7 @@ Public Class SettingsTests
             Velri.Answer("Settings", Sub(f)
                                          CType(f.Controls.Find("TrackBar1", True)(0), TrackBar).Value = 50
                                          CType(f.Controls.Find("TrackBar2", True)(0), TrackBar).Value = 7
-                                         CType(f.Controls.Find("RB_FastMode_on", True)(0), RadioButton).Checked = True
+                                         FastMode(f, "on").Checked = True
                                          bLocked = Not f.Controls.Find("RB_OCR_Lang1", True)(0).Enabled
                                          Velri.Press(f, "OK")
                                      End Sub)
@@ -54,11 +59,13 @@ Public Class SettingsTests
             Dim values As Object() = Nothing
             Velri.Answer("Settings", Sub(f)
                                          values = {CType(f.Controls.Find("TrackBar1", True)(0), TrackBar).Value, CType(f.Controls.Find("TrackBar2", True)(0), TrackBar).Value,
-                                                   CType(f.Controls.Find("RB_FastMode_on", True)(0), RadioButton).Checked}
-                                         Velri.Press(f, "Cancel")
+                                                   FastMode(f, "on").Checked}
+                                         FastMode(f, "off").Checked = True
+                                         Velri.Press(f, "OK")
                                      End Sub)
             v.Element(Of RadButtonElement)("RB_AdjustTimeSettings").PerformClick()
             Assert.Equal(New Object() {50, 7, True}, values)
+            Assert.Equal(0, CaptureTests.CameraFeature(10))
         End Using
     End Sub
 
@@ -76,7 +83,7 @@ Public Class SettingsTests
     End Sub
 
     ''' <summary>The processes started from the program file (their command lines name it).</summary>
-    Private Shared Function ProcessesOf(ByVal strProgram As String) As Integer()
+    Friend Shared Function ProcessesOf(ByVal strProgram As String) As Integer()
         Dim ids As New List(Of Integer)
         For Each strDir As String In Directory.GetDirectories("/proc")
             Dim iId As Integer
