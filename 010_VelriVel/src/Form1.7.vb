@@ -674,10 +674,10 @@ Partial Public Class Form1
 
             ' Settings fixed by the auto-feed configuration are locked in the camera menu.
             If (m_bAutoFeedColorModeSet = True) Then
-                CamControl1.AddToDisabledMenuItemList("COLORMODE_GROUP")
+                CamControl1.AddToDisabledMenuItemList("COLOR_GROUP")
             End If
             If (m_bAutoFeedResolutionSet = True) Then
-                CamControl1.AddToDisabledMenuItemList("RESOLUTION_GROUP")
+                CamControl1.AddToDisabledMenuItemList("DPIGROUP")
             End If
 
         End If

@@ -40,6 +40,8 @@ Public Class CaptureTests
             Assert.Equal(2, v.CameraState(0)(0))   ' colour mode grey
             Assert.Equal(100, v.CameraState(4)(2)) ' capture dpi
             Assert.Equal(0, v.Cam.GetLaserStatus())
+            Dim menu As ToolStrip = UiSteps.Find(Of ToolStrip)(v.Cam, Function(t) t.Name = "ToolStrip1")
+            Assert.Equal({False, False, True}, {"MainMenuButton_Colormode", "MainMenuButton_Resolution", "MainMenuButton_Light"}.Select(Function(s) menu.Items(s).Available).ToArray())   ' what the switches set is locked
             Assert.Equal(Telerik.WinControls.ElementVisibility.Visible, v.Element(Of RadRibbonBarGroup)("Group_Twain").Visibility)
         End Using
     End Sub
