@@ -1,5 +1,6 @@
 Imports System.IO
 Imports System.IO.Compression
+Imports System.Reflection
 Imports Telerik.WinControls.UI
 
 ''' <summary>What the window does with the captured pages: merge, split, rename, delete, open, send by e-mail.</summary>
@@ -69,15 +70,13 @@ Public Class PageTests
     End Sub
 
     <Fact>
-    Public Sub DeleteAndOpen_DeleteRemovesTheSelectedPage_ViewOpensThePageInTheInstalledViewer()
+    Public Sub DeleteAndOpen_DeleteRemovesTheSelectedPage_ViewAndADoubleClickShowThePageInTheInstalledViewer()
         Using v As New Velri(bStart:=False)
             Velri.AddPage("Akte 001.tif")
             Velri.AddPage("Akte 002.tif")
             Dim strInstall As String = v.NewFolder("install")
-            Dim strViewer As String = Directory.CreateDirectory(Path.Combine(strInstall, "app")).FullName & "/sceye-viewer.exe"
-            Dim strOpened As String = Path.Combine(strInstall, "opened.txt")
-            File.WriteAllText(strViewer, "#!/bin/sh" & vbLf & "echo ""$@"" > '" & strOpened & "'" & vbLf)   ' notes what it is given
-            Process.Start("chmod", "+x """ & strViewer & """").WaitForExit()
+            Dim strViewer As String = Path.Combine(Directory.CreateDirectory(Path.Combine(strInstall, "app")).FullName, "sceye-viewer.exe")
+            File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "sceye-viewer.exe"), strViewer)   ' where the install script puts it
             Using New Velri.InstallPath(strInstall)
                 v.Start()
                 SelectPages(v, "Akte 001.tif")
@@ -85,9 +84,23 @@ Public Class PageTests
                 Assert.Equal({"Akte 002.tif"}, Velri.Pages())
                 Assert.Equal({"Akte 002.tif"}, v.Thumbs())
 
-                v.Element(Of RadButtonElement)("RButton_View").PerformClick()
-                Velri.WaitFor(Function() File.Exists(strOpened) AndAlso File.ReadAllText(strOpened).Length > 0)
-                Assert.Equal(Path.Combine(Velri.WorkFolder, "Akte 002.tif"), Path.GetFullPath(File.ReadAllText(strOpened).Trim().Replace("\", "/")))
+                SelectPages(v, "Akte 002.tif")
+                Dim thumbs As Control = v.Member(Of Control)("FileThumb")
+                Dim shown As Func(Of Boolean) = Function() Tool("xwininfo", "-root -tree").Contains("Akte 002.tif""")   ' the viewer's title: its file
+                For Each open As Action In {Sub() v.Element(Of RadButtonElement)("RButton_View").PerformClick(),
+                                            Sub() GetType(Control).GetMethod("OnMouseDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(thumbs, {New MouseEventArgs(MouseButtons.Left, 2, 10, 10, 0)})}
+                    open()
+                    Try
+                        Velri.WaitFor(shown)
+                        Assert.Single(SettingsTests.ProcessesOf(strInstall))
+                    Finally
+                        For Each iId As Integer In SettingsTests.ProcessesOf(strInstall)
+                            Process.GetProcessById(iId).Kill()
+                        Next
+                    End Try
+                    Velri.WaitFor(Function() Not shown())
+                    Assert.False(v.Form.IsDisposed)
+                Next
             End Using
         End Using
     End Sub
