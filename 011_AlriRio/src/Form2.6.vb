@@ -230,8 +230,9 @@ Partial Public Class Form2
         Dim strSnapshotFilename As String = Path.Combine(strTempPath, "sceye_" & GetAppendFileIndex().ToString("0000") & ".jpg")
         img.Save(strSnapshotFilename, System.Drawing.Imaging.ImageFormat.Jpeg)
         img.Dispose()
-        SaveJPGtoTIF_Atalasoft(strSnapshotFilename, strSnapshotFilename.Replace(".jpg", ".tif"))
-        VelmeVia1.AddPage(strSnapshotFilename.Replace(".jpg", ".tif"))
+        Dim strPageFilename As String = strSnapshotFilename.Replace(".jpg", ".tif")
+        SaveJPGtoTIF_Atalasoft(strSnapshotFilename, strPageFilename)
+        VelmeVia1.AddPage(strPageFilename)
     End Sub
 
 
