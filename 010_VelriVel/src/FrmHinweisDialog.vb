@@ -34,7 +34,8 @@ Public Class FrmHinweisDialog
     Public m_strDialog As String
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        ' The result ends the dialog first: a modal form only hidden leaves its owner disabled on Mono.
+        ' Hiding rather than closing keeps the instance and its check state for the next time it
+        ' is shown; the result ends the dialog first, as a modal form only hidden leaves its owner disabled on Mono.
         Me.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.Hide()
     End Sub
