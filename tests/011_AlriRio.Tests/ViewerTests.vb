@@ -13,11 +13,13 @@ Public Class ViewerTests
             Invoke(carousel, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, carousel.Width \ 2, carousel.Height \ 2, 0))
             Assert.True(ws.Visible)
             Assert.True(ws.Width <= carousel.Width AndAlso ws.Height <= carousel.Height)
+            ' 011 gives the keypad + and - to the camera, so the page is zoomed from the viewer's menu (Options > Zoom).
+            Dim zoom As Func(Of String, ToolStripMenuItem) = Function(s) DirectCast(ViewerMember(h, "_" & s & "ToolStripMenuItem"), ToolStripMenuItem)
             Dim dZoom As Double = ws.Zoom
-            Invoke(carousel, "OnKeyDown", New KeyEventArgs(Keys.Control Or Keys.Add))
+            zoom("ZoomIn").PerformClick()
             Host.WaitFor(Function() ws.Zoom > dZoom)
             For i As Integer = 1 To 10
-                Invoke(carousel, "OnKeyDown", New KeyEventArgs(Keys.Control Or Keys.Subtract))
+                zoom("ZoomOut").PerformClick()
                 Host.Pump(100)
             Next
             Assert.False(ws.Visible)   ' zoomed out to the carousel
@@ -36,13 +38,18 @@ Public Class ViewerTests
                             Host.Find(Of TextBox)(f, Function(t) t.Name = "TextBox1").Text = "90"
                             Host.Find(Of Button)(f, Function(b) b.Name = "btn_OK").PerformClick()
                         End Sub)
-            Dim mpv As Object = h.Viewer.Controls.Find("Multipage_Viewer1", True)(0)
-            DirectCast(mpv.GetType().GetField("_RMI_RotatePageAngle", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(mpv), RadMenuItem).PerformClick()
+            DirectCast(ViewerMember(h, "_RMI_RotatePageAngle"), RadMenuItem).PerformClick()
             Host.WaitFor(Function() thumb() = New Size(before.Height, before.Width))
             Assert.True(h.Form.Enabled)   ' the dialog gave its result: the window takes input again
             Host.Scan(h, 1)
         End Using
     End Sub
+
+    ''' <summary>A designer field of the page viewer (009's Multipage_Viewer) inside 011's viewer.</summary>
+    Private Shared Function ViewerMember(ByVal h As Host, ByVal strField As String) As Object
+        Dim mpv As Object = h.Viewer.Controls.Find("Multipage_Viewer1", True)(0)
+        Return mpv.GetType().GetField(strField, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(mpv)
+    End Function
 
     Private Shared Sub Invoke(ByVal c As Control, ByVal strMethod As String, ByVal e As EventArgs)
         GetType(Control).GetMethod(strMethod, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(c, New Object() {e})
