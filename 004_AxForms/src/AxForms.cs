@@ -86,8 +86,8 @@ namespace AxForms
         /// </summary>
         private void OnResize()
         {
-            m_axCtrl.Width = this.Width;
-            m_axCtrl.Height = this.Height;
+            m_axCtrl.Width = this.ClientSize.Width;
+            m_axCtrl.Height = this.ClientSize.Height;
         }
 
         private void AxForm_Resize(object sender, System.EventArgs e)
