@@ -116,13 +116,18 @@ namespace Telratro
 
                 // The block must be unlocked before the clipboard is handed it.
                 Kernel32.NativeMethods.GlobalUnlock(hGlobal);
-                User32.NativeMethods.OpenClipboard(IntPtr.Zero);
+                if (!User32.NativeMethods.OpenClipboard(IntPtr.Zero))
+                {
+                    Kernel32.NativeMethods.GlobalFree(hGlobal);
+                    return;
+                }
                 // Without emptying, CF_DIBV5 is set alongside whatever formats are already on the
                 // clipboard.
                 if (bClearClipboardFirst)
                     User32.NativeMethods.EmptyClipboard();
-                // After this call the clipboard holds hGlobal, so it is not freed here.
-                User32.NativeMethods.SetClipboardData(User32.CF_DIBV5, hGlobal);
+                // After a successful call the clipboard holds hGlobal, so it is not freed here.
+                if (User32.NativeMethods.SetClipboardData(User32.CF_DIBV5, hGlobal) == IntPtr.Zero)
+                    Kernel32.NativeMethods.GlobalFree(hGlobal);
                 User32.NativeMethods.CloseClipboard();
             }
         }
@@ -195,6 +200,9 @@ namespace Telratro
 
             [DllImport("kernel32.dll", ExactSpelling = false)]
             public static extern bool GlobalUnlock(IntPtr hMem);
+
+            [DllImport("kernel32.dll", ExactSpelling = false)]
+            public static extern IntPtr GlobalFree(IntPtr hMem);
         }
     }
 
