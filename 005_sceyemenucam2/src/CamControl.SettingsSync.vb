@@ -586,20 +586,20 @@ Partial Public Class CamControl
                     Dim Cam_InstalledA3 As Integer = 0
                     Dim Cam_InstalledA3Backlight As Integer = 0
 
-                    Dim Strrr As String
-                    Dim Strhhh As String
+                    Dim strSerialNumber As String
+                    Dim strFirmwareRevision As String
                     Dim Tmp_dblBrightnessValue As Double
                     Dim Tmp_dblContrastValue As Double
 
-                    Strrr = ""
-                    Strhhh = ""
+                    strSerialNumber = ""
+                    strFirmwareRevision = ""
 
                     If m_bDisableTimerOnExitControl = False Then
                         SyncLock m_objSyncLockOCXCall
                             ' In mode 0 the fifth and sixth out values are used as the camera's
                             ' brightness and contrast, despite the bookmode names of the
                             ' variables.
-                            AxSC_MVCam11.GetInternalState(0, Tmp_bookmode_enable, Tmp_bookmode_cutoff, Tmp_bookmode_region_x1, Tmp_bookmode_region_y1, Tmp_bookmode_region_x2, Tmp_bookmode_region_y2, Tmp_Cam_laser_value, Tmp_Cam_light_value, Strrr, Strhhh, Tmp_dblBrightnessValue, Tmp_dblContrastValue)
+                            AxSC_MVCam11.GetInternalState(0, Tmp_bookmode_enable, Tmp_bookmode_cutoff, Tmp_bookmode_region_x1, Tmp_bookmode_region_y1, Tmp_bookmode_region_x2, Tmp_bookmode_region_y2, Tmp_Cam_laser_value, Tmp_Cam_light_value, strSerialNumber, strFirmwareRevision, Tmp_dblBrightnessValue, Tmp_dblContrastValue)
                         End SyncLock
                     End If
 
@@ -623,7 +623,7 @@ Partial Public Class CamControl
                         SyncLock m_objSyncLockOCXCall
                             ' Mode 2 reuses the same variables and fills the bookmode enable flag,
                             ' cutoff and region that the write branch compares against.
-                            AxSC_MVCam11.GetInternalState(2, Tmp_bookmode_enable, Tmp_bookmode_cutoff, Tmp_bookmode_region_x1, Tmp_bookmode_region_y1, Tmp_bookmode_region_x2, Tmp_bookmode_region_y2, Tmp_Cam_laser_value, Tmp_Cam_light_value, Strrr, Strhhh, Tmp_dblBrightnessValue, Tmp_dblContrastValue)
+                            AxSC_MVCam11.GetInternalState(2, Tmp_bookmode_enable, Tmp_bookmode_cutoff, Tmp_bookmode_region_x1, Tmp_bookmode_region_y1, Tmp_bookmode_region_x2, Tmp_bookmode_region_y2, Tmp_Cam_laser_value, Tmp_Cam_light_value, strSerialNumber, strFirmwareRevision, Tmp_dblBrightnessValue, Tmp_dblContrastValue)
                         End SyncLock
                     End If
                     m_iInternalBookmodeEnabled = Tmp_bookmode_enable
@@ -667,8 +667,8 @@ Partial Public Class CamControl
                     Dim Cam_Contrast_Value As Integer = -1
                     Dim Cam_Compression_Value As Integer = -1
 
-                    Dim Tmp_Strrr As Integer = 0
-                    Dim Tmp_Strhhh As Integer = 0
+                    Dim Tmp_RetVal1 As Integer = 0
+                    Dim Tmp_RetVal2 As Integer = 0
 
                     ' A setting that is not dirty keeps -1 in its slot. Mode 0 carries colour mode
                     ' through white balance, mode 1 carries orientation, contrast and compression,
@@ -713,13 +713,13 @@ Partial Public Class CamControl
 
                         If (Tmp_Cam_colormode_value <> -1) Or (Tmp_Cam_resolution_value <> -1) Or (Tmp_Cam_filter_value <> -1) Or (Tmp_Cam_brightness_value <> -1) Or (Tmp_Cam_laser_value <> -1) Or (Tmp_Cam_light_value <> -1) Or (Cam_AutoCropValue <> -1) Or (Cam_WhiteBalance_Value <> -1) Then
                             SyncLock m_objSyncLockOCXCall
-                                AxSC_MVCam11.SetInternalState(0, (Tmp_Cam_colormode_value), (Tmp_Cam_resolution_value), (Tmp_Cam_filter_value), (Tmp_Cam_brightness_value), (Tmp_Cam_laser_value), (Tmp_Cam_light_value), (Cam_AutoCropValue), (Cam_WhiteBalance_Value), Tmp_Strrr, Tmp_Strhhh)
+                                AxSC_MVCam11.SetInternalState(0, (Tmp_Cam_colormode_value), (Tmp_Cam_resolution_value), (Tmp_Cam_filter_value), (Tmp_Cam_brightness_value), (Tmp_Cam_laser_value), (Tmp_Cam_light_value), (Cam_AutoCropValue), (Cam_WhiteBalance_Value), Tmp_RetVal1, Tmp_RetVal2)
                             End SyncLock
                         End If
 
                         If (Cam_Orientation_Value <> -1) Or (Cam_Contrast_Value <> -1) Or (Cam_Compression_Value <> -1) Then
                             SyncLock m_objSyncLockOCXCall
-                                AxSC_MVCam11.SetInternalState(1, (Cam_Orientation_Value), (Cam_Contrast_Value), (Cam_Compression_Value), CInt(-1), CInt(-1), CInt(-1), CInt(-1), CInt(-1), Tmp_Strrr, Tmp_Strhhh)
+                                AxSC_MVCam11.SetInternalState(1, (Cam_Orientation_Value), (Cam_Contrast_Value), (Cam_Compression_Value), CInt(-1), CInt(-1), CInt(-1), CInt(-1), CInt(-1), Tmp_RetVal1, Tmp_RetVal2)
                             End SyncLock
                         End If
 
@@ -736,7 +736,7 @@ Partial Public Class CamControl
                                 SyncLock m_objSyncLockOCXCall
                                     ' Bookmode is switched on with the stored region as Left, Top,
                                     ' Right, Bottom and the stored cutoff.
-                                    AxSC_MVCam11.SetInternalState(2, CInt(1), (r.Left), (r.Top), CInt(r.Right), CInt(r.Bottom), (LocalCamMenuSettings.Bookmode_Cutoff), 0, 0, Tmp_Strrr, Tmp_Strhhh)
+                                    AxSC_MVCam11.SetInternalState(2, CInt(1), (r.Left), (r.Top), CInt(r.Right), CInt(r.Bottom), (LocalCamMenuSettings.Bookmode_Cutoff), 0, 0, Tmp_RetVal1, Tmp_RetVal2)
                                 End SyncLock
 
                             ElseIf LocalCamMenuSettings.Bookmode = 0 Then
@@ -744,7 +744,7 @@ Partial Public Class CamControl
                                 SyncLock m_objSyncLockOCXCall
                                     ' Switching bookmode off passes -1 in every slot except the
                                     ' enable flag.
-                                    AxSC_MVCam11.SetInternalState(2, CInt(0), CInt(-1), CInt(-1), CInt(-1), CInt(-1), CInt(-1), CInt(-1), CInt(-1), Tmp_Strrr, Tmp_Strhhh)
+                                    AxSC_MVCam11.SetInternalState(2, CInt(0), CInt(-1), CInt(-1), CInt(-1), CInt(-1), CInt(-1), CInt(-1), CInt(-1), Tmp_RetVal1, Tmp_RetVal2)
                                 End SyncLock
                             End If
 
