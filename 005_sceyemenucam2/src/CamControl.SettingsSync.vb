@@ -607,7 +607,7 @@ Partial Public Class CamControl
                     m_iInternalCurrentBrightnessValue = Tmp_bookmode_region_x2
 
                     ' check if cam returns changed settings that have to be updated
-                    If Not (LocalCamMenuSettings.Brightness = 65536) And Not (LocalCamMenuSettings.Brightness = CInt(-1)) Then
+                    If Not (LocalCamMenuSettings.Brightness = 65536) And Not (LocalCamMenuSettings.Brightness = -1) Then
                         If (LocalCamMenuSettings.Brightness <> Tmp_bookmode_region_x2) Then
                             LocalCamMenuSettings.Brightness = Tmp_bookmode_region_x2
                             ' should not be required there
@@ -719,7 +719,7 @@ Partial Public Class CamControl
 
                         If (Cam_Orientation_Value <> -1) Or (Cam_Contrast_Value <> -1) Or (Cam_Compression_Value <> -1) Then
                             SyncLock m_objSyncLockOCXCall
-                                AxSC_MVCam11.SetInternalState(1, (Cam_Orientation_Value), (Cam_Contrast_Value), (Cam_Compression_Value), CInt(-1), CInt(-1), CInt(-1), CInt(-1), CInt(-1), Tmp_RetVal1, Tmp_RetVal2)
+                                AxSC_MVCam11.SetInternalState(1, (Cam_Orientation_Value), (Cam_Contrast_Value), (Cam_Compression_Value), -1, -1, -1, -1, -1, Tmp_RetVal1, Tmp_RetVal2)
                             End SyncLock
                         End If
 
@@ -736,7 +736,7 @@ Partial Public Class CamControl
                                 SyncLock m_objSyncLockOCXCall
                                     ' Bookmode is switched on with the stored region as Left, Top,
                                     ' Right, Bottom and the stored cutoff.
-                                    AxSC_MVCam11.SetInternalState(2, CInt(1), (r.Left), (r.Top), CInt(r.Right), CInt(r.Bottom), (LocalCamMenuSettings.Bookmode_Cutoff), 0, 0, Tmp_RetVal1, Tmp_RetVal2)
+                                    AxSC_MVCam11.SetInternalState(2, 1, (r.Left), (r.Top), r.Right, r.Bottom, (LocalCamMenuSettings.Bookmode_Cutoff), 0, 0, Tmp_RetVal1, Tmp_RetVal2)
                                 End SyncLock
 
                             ElseIf LocalCamMenuSettings.Bookmode = 0 Then
@@ -744,7 +744,7 @@ Partial Public Class CamControl
                                 SyncLock m_objSyncLockOCXCall
                                     ' Switching bookmode off passes -1 in every slot except the
                                     ' enable flag.
-                                    AxSC_MVCam11.SetInternalState(2, CInt(0), CInt(-1), CInt(-1), CInt(-1), CInt(-1), CInt(-1), CInt(-1), CInt(-1), Tmp_RetVal1, Tmp_RetVal2)
+                                    AxSC_MVCam11.SetInternalState(2, 0, -1, -1, -1, -1, -1, -1, -1, Tmp_RetVal1, Tmp_RetVal2)
                                 End SyncLock
                             End If
 

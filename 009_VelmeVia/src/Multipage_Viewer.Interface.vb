@@ -65,7 +65,7 @@ Partial Public Class Multipage_Viewer
                 Else
                     ' The compression value times 10 becomes the JPEG quality, e.g. a value of
                     ' 7 gives 70; Original uses 85.
-                    pdfEnc.JpegQuality = CInt(m_SaveCompression) * CInt(10)
+                    pdfEnc.JpegQuality = CInt(m_SaveCompression) * 10
                 End If
                 pdfEnc.Metadata = New Pdf.PdfMetadata("sceye PDF-File", "Telratro Software AG", "document", "", "", "sceye 5.5", DateTime.Now, DateTime.Now)
                 pdfEnc.SizeMode = Pdf.PdfPageSizeMode.FitToPage

@@ -77,10 +77,10 @@ Partial Public Class Multipage_Viewer
             ' example, button 200, page 2000x2800, zoom 0 of 10: 200/2800*1.69 ≈ 0.121, giving
             ' 241x338.
             dBaseZoomFactor = CType(iZoomBaseSize, Double) / CType(WorkspaceViewer1.Image.Width, Double) _
-                                * CType(dZoomStep ^ (iZoomValue + 2), Double)
+                                * dZoomStep ^ (iZoomValue + 2)
         Else
             dBaseZoomFactor = CType(iZoomBaseSize, Double) / CType(WorkspaceViewer1.Image.Height, Double) _
-                                * CType(dZoomStep ^ (iZoomValue + 2), Double)
+                                * dZoomStep ^ (iZoomValue + 2)
         End If
 
         NewSize = New Drawing.Size(Math.Round(WorkspaceViewer1.Image.Size.Width * dBaseZoomFactor), Math.Round(WorkspaceViewer1.Image.Size.Height * dBaseZoomFactor))
