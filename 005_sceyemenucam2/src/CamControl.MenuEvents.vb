@@ -507,7 +507,6 @@ Partial Public Class CamControl
     End Function
 
     Private Sub SetCaptureProgressValue(ByVal iValue As Integer)
-        Dim iRetVal As Integer = 0
         Dim regKey As RegistryKey
         ' The key is opened for writing but not created, so if it is missing nothing is written.
         regKey = Registry.CurrentUser.OpenSubKey("Software\Telratro\sceye5\sceye_ocx", True)

@@ -728,7 +728,6 @@ Partial Public Class Multipage_Viewer
         Dim bigDimension As Double
         Dim thumbHeight As Integer
         Dim thumbWidth As Integer
-        Dim t As Integer = 100
 
         ' The file is read through a stream, so the path is resolved like every other file access
         ' of the viewer (also where System.Drawing opens files natively, as under Mono).
