@@ -492,14 +492,14 @@ Partial Public Class CamControl
         Dim regKey As RegistryKey
         regKey = Registry.CurrentUser.OpenSubKey("Software\Telratro\sceye5\sceye_ocx", False)
         If Not (regKey Is Nothing) Then
-            Dim strPicture As String
-            Dim iPicture As Integer
+            Dim strProgress As String
+            Dim iProgress As Integer
             ' A missing value reads as "0". Text that is not an integer also gives 0, as does a
             ' missing key.
-            strPicture = regKey.GetValue("CaptureProgress", "0")
-            iPicture = 0
-            If (Integer.TryParse(strPicture, iPicture)) Then
-                iRetVal = iPicture
+            strProgress = regKey.GetValue("CaptureProgress", "0")
+            iProgress = 0
+            If (Integer.TryParse(strProgress, iProgress)) Then
+                iRetVal = iProgress
             End If
             regKey.Close()
         End If

@@ -724,34 +724,34 @@ Partial Public Class Multipage_Viewer
     End Sub
 
     Private Function CreateNewThumb(FilenamePath As String) As Image
-        Dim ticketImage As Image
+        Dim sourceImage As Image
         Dim bigDimension As Double
         Dim thumbHeight As Integer
         Dim thumbWidth As Integer
 
         ' The file is read through a stream, so the path is resolved like every other file access
         ' of the viewer (also where System.Drawing opens files natively, as under Mono).
-        ticketImage = Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(FilenamePath)))
+        sourceImage = Image.FromStream(New IO.MemoryStream(IO.File.ReadAllBytes(FilenamePath)))
 
-        bigDimension = ticketImage.Size.Height
-        If ticketImage.Size.Width > bigDimension Then
-            bigDimension = ticketImage.Size.Width
+        bigDimension = sourceImage.Size.Height
+        If sourceImage.Size.Width > bigDimension Then
+            bigDimension = sourceImage.Size.Width
         End If
 
         ' The longer side of the image is scaled to the thumb size, e.g. a 2480 x 3508 page
         ' with a 200 x 200 thumb size gives 141 x 200.
-        thumbWidth = CInt(m_ThumbSize.Width * ticketImage.Size.Width / bigDimension)
+        thumbWidth = CInt(m_ThumbSize.Width * sourceImage.Size.Width / bigDimension)
 
-        thumbHeight = CInt(m_ThumbSize.Height * ticketImage.Size.Height / bigDimension)
+        thumbHeight = CInt(m_ThumbSize.Height * sourceImage.Size.Height / bigDimension)
 
         Dim result As Image
         ' GetThumbnailImage returns a separate image, so the source bitmap can be disposed
         ' before the thumbnail is returned.
-        result = ticketImage.GetThumbnailImage(thumbWidth, thumbHeight, Nothing, IntPtr.Zero)
+        result = sourceImage.GetThumbnailImage(thumbWidth, thumbHeight, Nothing, IntPtr.Zero)
 
-        If Not (ticketImage Is Nothing) Then
-            ticketImage.Dispose()
-            ticketImage = Nothing
+        If Not (sourceImage Is Nothing) Then
+            sourceImage.Dispose()
+            sourceImage = Nothing
         End If
 
         Return result
