@@ -1,9 +1,9 @@
 Imports Telerik.WinControls.UI
 
 ''' <summary>
-''' Members of Form1 that its other parts call and no file held: the licence check, the GUID of an
-''' OCR job, auto-capture of a newly detected document, the page time-out of the multi-page
-''' assistant, the export progress window and the auto-export profiles.
+''' Members of Form1: the licence check, the GUID of an OCR job, auto-capture of a newly detected
+''' document, the page time-out of the multi-page assistant, the export progress window and the
+''' auto-export profiles.
 ''' </summary>
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
