@@ -402,23 +402,23 @@ Partial Public Class Form1
 
         ' Each OCR job gets its own folder named by a new GUID, so File.Copy of export.tif below
         ' never meets an existing file.
-        Dim strTempfile As String = Me.GenerateGUID()
+        Dim strJobGuid As String = Me.GenerateGUID()
 
-        If Not Directory.Exists(Me.m_strTempFolder_OCR & "\" & strTempfile) Then
-            Directory.CreateDirectory(Me.m_strTempFolder_OCR & "\" & strTempfile)
+        If Not Directory.Exists(Me.m_strTempFolder_OCR & "\" & strJobGuid) Then
+            Directory.CreateDirectory(Me.m_strTempFolder_OCR & "\" & strJobGuid)
         End If
 
         ' The ".target" file lies beside the job folder, not inside it, and holds the final PDF
         ' path.
-        File.WriteAllText(Me.m_strTempFolder_OCR & "\" & strTempfile & ".target", strTargetFilename)
+        File.WriteAllText(Me.m_strTempFolder_OCR & "\" & strJobGuid & ".target", strTargetFilename)
 
-        File.Copy(strSourceFilename, Me.m_strTempFolder_OCR & "\" & strTempfile & "\export.tif")
-        File.WriteAllText(Me.m_strTempFolder_OCR & "\" & strTempfile & "\export_filenameonly.txt", GetFilenameOnly(strTargetFilename, False))
-        File.WriteAllText(Me.m_strTempFolder_OCR & "\" & strTempfile & "\export_filename.txt", strTargetFilename)
+        File.Copy(strSourceFilename, Me.m_strTempFolder_OCR & "\" & strJobGuid & "\export.tif")
+        File.WriteAllText(Me.m_strTempFolder_OCR & "\" & strJobGuid & "\export_filenameonly.txt", GetFilenameOnly(strTargetFilename, False))
+        File.WriteAllText(Me.m_strTempFolder_OCR & "\" & strJobGuid & "\export_filename.txt", strTargetFilename)
 
         ' The job copy is split into page_001.tif, page_002.tif and so on inside the job folder,
         ' next to export.tif.
-        Me.SplitTiffFile(Me.m_strTempFolder_OCR & "\" & strTempfile & "\export.tif", Me.m_strTempFolder_OCR & "\" & strTempfile & "\")
+        Me.SplitTiffFile(Me.m_strTempFolder_OCR & "\" & strJobGuid & "\export.tif", Me.m_strTempFolder_OCR & "\" & strJobGuid & "\")
 
         ' The source and its thumbnail are removed only after the job is written. Failures to
         ' delete them are ignored.

@@ -123,11 +123,11 @@ Partial Public Class Form1
 
         Dim iTimeoutCount As Integer
 
-        Dim iTimeoutCount_string As String = m_clsRegistry.GetStrValue("", "PageTimeoutCount", "20", False)
+        Dim strTimeoutCount As String = m_clsRegistry.GetStrValue("", "PageTimeoutCount", "20", False)
         ' A missing value gives "20". A non-numeric stored value also falls back to 20 instead
         ' of throwing.
-        If IsNumeric(iTimeoutCount_string) Then
-            iTimeoutCount = CInt(iTimeoutCount_string)
+        If IsNumeric(strTimeoutCount) Then
+            iTimeoutCount = CInt(strTimeoutCount)
         Else
             iTimeoutCount = 20
         End If
@@ -177,10 +177,10 @@ Partial Public Class Form1
 
         Dim oRegistry As New ClsRegistry
 
-        Dim bFastMode As Integer = 0
-        CamControl1.GetFastModeStatus(bFastMode)
+        Dim iFastMode As Integer = 0
+        CamControl1.GetFastModeStatus(iFastMode)
         ' Any non-zero status from the camera counts as fast mode on.
-        If bFastMode > 0 Then
+        If iFastMode > 0 Then
             frmOptions.RB_FastMode_on.Checked = True
             frmOptions.RB_FastMode_off.Checked = False
         Else

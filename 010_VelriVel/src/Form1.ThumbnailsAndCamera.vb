@@ -54,17 +54,17 @@ Partial Public Class Form1
 
     Private Sub SavePages()
 
-        Dim Col As New Collection
+        Dim aColPageFilenames As New Collection
         Dim iPageCount As Integer = 0
         Dim strOutputFilename As String
         Dim strFile As String
 
         ' Nachsehen, wie viele Dateien sich in diesem Ordner befinden. Sind es mehr als 1 File, dann alle Files in 1 Multipage-Tiff schreiben
 
-        ' 1. Files in Collection Col aufnehmen (in the order of their names, as NTFS lists them; other file
+        ' 1. Files in Collection aColPageFilenames aufnehmen (in the order of their names, as NTFS lists them; other file
         ' systems list them unordered)
         For Each strFile In Directory.GetFiles(m_strPageTempFolder, "*.tif").OrderBy(Function(f) f, StringComparer.OrdinalIgnoreCase)
-            Col.Add(strFile)
+            aColPageFilenames.Add(strFile)
             iPageCount += 1
         Next
 
@@ -72,7 +72,7 @@ Partial Public Class Form1
         Try
             ' Merge errors are swallowed. The File.Exists checks further down then decide whether
             ' anything is copied or deleted.
-            MergeTiffFiles(Col, m_strPageTempFolder & "Multipage.tiff")
+            MergeTiffFiles(aColPageFilenames, m_strPageTempFolder & "Multipage.tiff")
         Catch ex As Exception
         End Try
 
@@ -102,7 +102,7 @@ Partial Public Class Form1
             Try
                 ' VB Collection indexes start at 1, so this is the first page file. It becomes the
                 ' thumbnail of the merged document under the output file name.
-                File.Copy(CType(Col(1), String), m_strTempFolder_Thumbs & GetFilenameOnly(strOutputFilename, True), True)
+                File.Copy(CType(aColPageFilenames(1), String), m_strTempFolder_Thumbs & GetFilenameOnly(strOutputFilename, True), True)
             Catch ex As Exception
 
             End Try
@@ -111,7 +111,7 @@ Partial Public Class Form1
         ' 5. Falls nun beide Dateien existieren, diese einzelnen PageScans, inkl. Thumbfile und Multipagefile löschen
         If ((File.Exists(strOutputFilename)) And (File.Exists(m_strTempFolder_Thumbs & GetFilenameOnly(strOutputFilename, True)))) Then
 
-            For Each s As String In Col
+            For Each s As String In aColPageFilenames
                 Try
                     File.Delete(s)
                 Catch ex As Exception
@@ -403,8 +403,8 @@ Partial Public Class Form1
         For Each thumb As Thumbnail In FileThumb.Items
             ' Only bare file names are compared, and case is ignored. Thumbnails need their Tag
             ' set, which DoRefresh1 does.
-            Dim p1 As String = thumb.Tag.ToString
-            Dim strName As String = GetFilenameOnly(p1, True)
+            Dim strThumbPath As String = thumb.Tag.ToString
+            Dim strName As String = GetFilenameOnly(strThumbPath, True)
             Dim strFileNameNew As String = GetFilenameOnly(strFilename, True)
 
             If strName.ToUpper.Equals(strFileNameNew.ToUpper) Then
@@ -625,7 +625,7 @@ Partial Public Class Form1
 
         Dim strLaserReg As String
         Dim strLightReg As String
-        Dim strAutoAdjustReg As String
+        Dim strColormodeReg As String
         Dim sk As String = ""
         ' Outside auto-feed the save colour mode is fixed at 3. The registry "Colormode" further
         ' down changes only the capture colour mode.
@@ -708,8 +708,8 @@ Partial Public Class Form1
             End If
 
             ' Farbmode setzen
-            strAutoAdjustReg = m_clsRegistry.GetStrValue(sk, "Colormode", "3", False)
-            m_iColormode = CInt(strAutoAdjustReg)
+            strColormodeReg = m_clsRegistry.GetStrValue(sk, "Colormode", "3", False)
+            m_iColormode = CInt(strColormodeReg)
 
             ' Colour modes outside 1 to 3 are not passed to the camera, but m_iColormode keeps the
             ' value.

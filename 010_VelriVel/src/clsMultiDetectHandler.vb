@@ -26,11 +26,11 @@ Public Class clsMultiDetectHandler
     ''' </summary>
     Public Sub AddItem(ByVal strSourceFilename As String, ByVal strTargetFilename As String)
 
-        Dim m_MultiDetectItem As New MultiDetectItem
+        Dim aMultiDetectItem As New MultiDetectItem
 
-        m_MultiDetectItem.strSourceFilename = strSourceFilename
-        m_MultiDetectItem.strTargetFilename = strTargetFilename
-        m_lstMultiDetectItems.Add(m_MultiDetectItem)
+        aMultiDetectItem.strSourceFilename = strSourceFilename
+        aMultiDetectItem.strTargetFilename = strTargetFilename
+        m_lstMultiDetectItems.Add(aMultiDetectItem)
 
     End Sub
 
