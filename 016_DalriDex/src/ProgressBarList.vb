@@ -407,9 +407,9 @@ Public Class ProgressBarList
 
         ' One shared blank bitmap for all cells. The base image cell gets an image to paint and
         ' never tries to treat the RowData value as one.
-        Static DoTheDamnWork As Bitmap = New Bitmap(1, 1, Imaging.PixelFormat.Format32bppArgb)
+        Static bmpBlank As Bitmap = New Bitmap(1, 1, Imaging.PixelFormat.Format32bppArgb)
 
-        Return DoTheDamnWork
+        Return bmpBlank
       End Function
 
 
@@ -428,7 +428,7 @@ Public Class ProgressBarList
 
         ' Fraction of the bar to fill, for example 45 gives 0.45. Only a negative value reaches
         ' the ElseIf and Else branches.
-        Dim end2 As Single = CSng((iValue / 100))
+        Dim sngFillFraction As Single = CSng((iValue / 100))
         cellStyle.BackColor = Color.White
 
 
@@ -438,16 +438,16 @@ Public Class ProgressBarList
 
         MyBase.Paint(g, clipBounds, cellBounds, rowIndex, cellState, value, formattedValue, errorText, cellStyle, advancedBorderStyle, paintParts)
 
-        If (end2 >= 0) Then
+        If (sngFillFraction >= 0) Then
 
           Dim DrawArea As New LinearGradientBrush(cellBounds, Color.FromArgb(240, aRowData.ForeColor2), Color.FromArgb(60, aRowData.ForeColor2), LinearGradientMode.Horizontal)
 
           'Background  without Line behind Text anyway
-          g.FillRectangle(New SolidBrush(m_DrawColor), cellBounds.X + 2, cellBounds.Y + 2, Convert.ToInt32((end2 * cellBounds.Width) - 4), cellBounds.Height - 4)
+          g.FillRectangle(New SolidBrush(m_DrawColor), cellBounds.X + 2, cellBounds.Y + 2, Convert.ToInt32((sngFillFraction * cellBounds.Width) - 4), cellBounds.Height - 4)
 
           ' Drawn over the solid fill. With a cell width of 200 at 50 %, the solid fill is 96
           ' pixels wide and the gradient 98.
-          g.FillRectangle(DrawArea, New Rectangle(cellBounds.X + 2, cellBounds.Y + 2, CInt(CSng(end2 * (cellBounds.Width - 4))), cellBounds.Height - 4))
+          g.FillRectangle(DrawArea, New Rectangle(cellBounds.X + 2, cellBounds.Y + 2, CInt(CSng(sngFillFraction * (cellBounds.Width - 4))), cellBounds.Height - 4))
 
           'Text-Layout  
           Dim sf As New StringFormat With {.Alignment = StringAlignment.Far, .LineAlignment = StringAlignment.Center}
