@@ -546,7 +546,7 @@ Partial Public Class Form1
                             objMyOutputFile.Flush()
                             objMyOutputFile.Close()
                         Finally
-                            If objMyOutputFile IsNot Nothing Then DirectCast(objMyOutputFile, IDisposable).Dispose()
+                            If objMyOutputFile IsNot Nothing Then objMyOutputFile.Dispose()
                         End Try
 
                         'Increase counters...
@@ -1022,7 +1022,7 @@ Partial Public Class Form1
                 oThumbnail.Save(strThumbname, New JpegEncoder(30), Nothing)
 
             Finally
-                If Not oThumbnail Is Nothing Then DirectCast(oThumbnail, IDisposable).Dispose()
+                If Not oThumbnail Is Nothing Then oThumbnail.Dispose()
             End Try
 
         End Using

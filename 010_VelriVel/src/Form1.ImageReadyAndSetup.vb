@@ -415,7 +415,7 @@ Partial Public Class Form1
          End If
          If k IsNot Nothing Then  'finally write and close
             'SettingsBitArray
-            k.SetValue("SettingsBitArray", CStr(CDbl(&H40000)))
+            k.SetValue("SettingsBitArray", CStr(&H40000))
             k.Close()
          End If
       End If

@@ -429,7 +429,7 @@ Partial Public Class Form1
             strTiffFileBase = m_strPageTempFolder & "\" & strTmp & " " & String.Format("{0:0##}", iNumTiffFiles + 1) & ".jpg"
         End If
 
-        CamControl1.SetAnimation(CInt(m_clsRegistry.GetStrValue("", "AnimationTime", CStr(2))), &H1)
+        CamControl1.SetAnimation(CInt(m_clsRegistry.GetStrValue("", "AnimationTime", "2")), &H1)
 
         ' Only modes 1 to 3 are passed on; any other value leaves the camera's current colour mode
         ' in place.
@@ -496,7 +496,7 @@ Partial Public Class Form1
         ' An empty name aborts before any camera setting is changed.
         If VMSnapshot.Trim.Length = 0 Then Exit Sub
 
-        CamControl1.SetAnimation(CInt(m_clsRegistry.GetStrValue("", "AnimationTime", CStr(2))), &H1)
+        CamControl1.SetAnimation(CInt(m_clsRegistry.GetStrValue("", "AnimationTime", "2")), &H1)
 
         If (iColorMode = 1) Or (iColorMode = 2) Or (iColorMode = 3) Then
             CamControl1.SetSaveColorMode(iColorMode)

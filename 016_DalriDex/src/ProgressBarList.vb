@@ -447,7 +447,7 @@ Public Class ProgressBarList
 
           ' Drawn over the solid fill. With a cell width of 200 at 50 %, the solid fill is 96
           ' pixels wide and the gradient 98.
-          g.FillRectangle(DrawArea, New Rectangle(cellBounds.X + 2, cellBounds.Y + 2, CInt(CSng(sngFillFraction * (cellBounds.Width - 4))), cellBounds.Height - 4))
+          g.FillRectangle(DrawArea, New Rectangle(cellBounds.X + 2, cellBounds.Y + 2, CInt(sngFillFraction * (cellBounds.Width - 4)), cellBounds.Height - 4))
 
           'Text-Layout  
           Dim sf As New StringFormat With {.Alignment = StringAlignment.Far, .LineAlignment = StringAlignment.Center}
@@ -466,9 +466,9 @@ Public Class ProgressBarList
           DrawArea.Dispose()
 
         ElseIf (DataGridView.CurrentCell IsNot Nothing) AndAlso DataGridView.CurrentCell.RowIndex = rowIndex Then
-          g.DrawString(iValue.ToString() & " %", cellStyle.Font, New SolidBrush(cellStyle.SelectionForeColor), CInt(cellBounds.X) + 6, CInt(cellBounds.Y) + 2)
+          g.DrawString(iValue.ToString() & " %", cellStyle.Font, New SolidBrush(cellStyle.SelectionForeColor), cellBounds.X + 6, cellBounds.Y + 2)
         Else
-          g.DrawString(iValue.ToString() & " %", cellStyle.Font, brOverallForeColor, CInt(cellBounds.X) + 6, CInt(cellBounds.Y) + 2)
+          g.DrawString(iValue.ToString() & " %", cellStyle.Font, brOverallForeColor, cellBounds.X + 6, cellBounds.Y + 2)
         End If
 
       End Sub
