@@ -996,10 +996,6 @@ Partial Public Class Form1
 
     Private Sub GenerateThumbnail(strFilename As String)
 
-        Dim strLiteFilename As String
-
-        strLiteFilename = GetFilenameOnly(strFilename, True)
-
         Using oTempImage As New AtalaImage(strFilename)
 
             ' The thumbnail fits within 320 x 320 and is saved as JPEG at quality 30.

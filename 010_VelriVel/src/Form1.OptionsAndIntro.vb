@@ -188,8 +188,6 @@ Partial Public Class Form1
             frmOptions.RB_FastMode_off.Checked = True
         End If
 
-        Dim iAutoDetectionSensibility2 As Integer
-
         ' The comparison ignores case. A missing value gives "de" and checks German, but any
         ' unknown code checks English.
         Select Case oRegistry.GetStrValue("Software\Telratro\sceye5\velrivel", "OCRLanguage", "de", True).ToLower
@@ -320,8 +318,7 @@ Partial Public Class Form1
             m_clsRegistry.WriteStrValue("", "PageTimeoutCount", CStr(frmOptions.m_TrackbarData.iCurrentValue1), False)
             m_iPageTimeoutCount = frmOptions.m_TrackbarData.iCurrentValue1
 
-            iAutoDetectionSensibility2 = frmOptions.m_TrackbarData.iCurrentValue2
-            CamControl1.SetAutoDetectionSensibility(iAutoDetectionSensibility2)
+            CamControl1.SetAutoDetectionSensibility(frmOptions.m_TrackbarData.iCurrentValue2)
         End If
 
         ' Fast mode is applied whenever the dialog marked it as changed, whether or not the

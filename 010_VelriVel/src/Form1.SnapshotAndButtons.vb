@@ -403,8 +403,6 @@ Partial Public Class Form1
     Private Sub DoPageSnapshot()
 
         Dim clsMHandler As clsMultiDetectHandler
-        Dim dtm As DateTime
-        dtm = DateTime.Now
         Dim iColorMode As Integer
         Dim iNumTiffFiles As Integer
         Dim strTiffFileBase As String
@@ -479,8 +477,6 @@ Partial Public Class Form1
     Private Sub DoDirectSnapshot()
 
         Dim clsMHandler As clsMultiDetectHandler
-        Dim dtm As DateTime
-        dtm = DateTime.Now
         Dim iColorMode As Integer
 
         If m_bAutoFeedGUI = False Then

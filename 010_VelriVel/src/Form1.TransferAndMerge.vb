@@ -610,7 +610,6 @@ Partial Public Class Form1
         ' empty.
         ReDim fsStreams(iPageCount)
         bFirst = True
-        Dim OutputFilename2 As String = OutputFilename
 
         Dim dlg As frmProgress
         dlg = New frmProgress

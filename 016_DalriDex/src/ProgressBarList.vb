@@ -418,11 +418,8 @@ Public Class ProgressBarList
                                     cellStyle As DataGridViewCellStyle, advancedBorderStyle As DataGridViewAdvancedBorderStyle,
                                     paintParts As DataGridViewPaintParts)
 
-        Dim r = value
         ' An empty cell paints as a default RowData with value 0.
-        Dim DisplayObject As RowData = If(value Is Nothing, Nothing, DirectCast(r, RowData))
-
-        Dim aRowData As RowData = DisplayObject
+        Dim aRowData As RowData = If(value Is Nothing, Nothing, DirectCast(value, RowData))
         Dim iValue As Integer = aRowData.value
         m_DrawColor = aRowData.ForeColor
 
