@@ -27,7 +27,7 @@ Partial Public Class Form1
             Dim construct As System.Windows.Forms.CreateParams = MyBase.CreateParams
             ' Order matters here: the caption bits are cleared first, so the frame styles ORed
             ' in afterwards cannot be removed again by this mask.
-            construct.Style = construct.Style And Not &HC00000
+            construct.Style = construct.Style And Not WS_CAPTION
             construct.Style = construct.Style Or WS_DLGFRAME
             construct.Style = construct.Style Or WS_THICKFRAME
             Return construct
