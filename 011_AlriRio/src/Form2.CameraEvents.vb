@@ -10,10 +10,10 @@ Partial Public Class Form2
     Inherits System.Windows.Forms.Form
 
     Private Sub FileView1_MouseLeave(ByVal sender As Object, ByVal e As EventArgs) Handles FileView1.MouseLeave
-        ' While g is True this handler returns at once. g is set for the teardown below and
-        ' cleared after it.
-        If g Then Exit Sub
-        g = True
+        ' While m_bClosingPreview is True this handler returns at once. It is set for the teardown
+        ' below and cleared after it.
+        If m_bClosingPreview Then Exit Sub
+        m_bClosingPreview = True
         ' Both branches close the preview. Only the first also disables and drops the hover timer,
         ' so it cannot fire after the pointer has left.
         If Not Timer_MouseOverFileItem Is Nothing Then
@@ -27,7 +27,7 @@ Partial Public Class Form2
             Preview.Close()
             Preview = Nothing
         End If
-        g = False
+        m_bClosingPreview = False
     End Sub
 
     Private Sub FileView1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles FileView1.MouseMove

@@ -636,9 +636,9 @@ Partial Public Class Form2
     Private Sub ProcessFile(strSnapshotFilename As String, InsertPos As Long)
         Dim myItem As MultiDetectItem
         ' Item slots 0 to 30 are scanned. Slots whose source file does not exist are skipped.
-        For I_ As Int32 = 0 To 30
+        For iSlot As Int32 = 0 To 30
             myItem = New MultiDetectItem
-            m_MultiDetectFiles.GetItem(I_, myItem)
+            m_MultiDetectFiles.GetItem(iSlot, myItem)
             If System.IO.File.Exists(myItem.strSourceFilename) Then
                 ProcessFile_Sub(myItem.strSourceFilename, myItem.strTargetFilename, InsertPos)
             End If

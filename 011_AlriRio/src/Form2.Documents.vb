@@ -108,8 +108,8 @@ Partial Public Class Form2
                 Dim td12 As TiffDirectory = New TiffDirectory(Img, EConverted)
                 t.Images.Add(td12)
             Else
-                Dim tdLZW As TiffDirectory = New TiffDirectory(Img, tpe) 'Packbits
-                t.Images.Add(tdLZW)
+                Dim tdPackBits As TiffDirectory = New TiffDirectory(Img, tpe) 'Packbits
+                t.Images.Add(tdPackBits)
             End If
 
         End If
@@ -596,8 +596,8 @@ Partial Public Class Form2
         ' NewFile(True). Without a live stream or with a failed snapshot (-1) nothing is saved.
         If VelmeVia1.PageCount = 0 Then
             If gbLiveStreamOn Then
-                Dim Tries As Integer = DoSnapshot(-1)
-                If Tries = -1 Then Exit Sub
+                Dim PagesCaptured As Integer = DoSnapshot(-1)
+                If PagesCaptured = -1 Then Exit Sub
             Else
                 Exit Sub
             End If

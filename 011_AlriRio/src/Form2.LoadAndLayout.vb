@@ -264,13 +264,13 @@ Partial Public Class Form2
         gbRescale = False
         PositionElements(False)
 
-        Dim X As New ClsRegistry
-        Dim strValueHintsAtStartup As String = X.GetStrValue("AddDialogs", "StartupHwAssistant", "1", False)
+        Dim reg As New ClsRegistry
+        Dim strValueHintsAtStartup As String = reg.GetStrValue("AddDialogs", "StartupHwAssistant", "1", False)
 
         If strValueHintsAtStartup = "0" Then
         End If
 
-        m_iTimeScanInterval = X.GetStrValue("", "TimeScanInterval", "10", False)
+        m_iTimeScanInterval = reg.GetStrValue("", "TimeScanInterval", "10", False)
         gStartupDialog = New Timer
         gStartupDialog.Interval = 500
         gStartupDialog.Enabled = True
@@ -305,7 +305,7 @@ Partial Public Class Form2
 
         SetProgData_DBService()
 
-        Dim strSensibility As String = X.GetStrValue("AutoDetect", "Sensibility", "8", False)
+        Dim strSensibility As String = reg.GetStrValue("AutoDetect", "Sensibility", "8", False)
         Dim iSensibility As Integer
         ' Sensibility is clamped to 3..20, so "25" becomes 20 and "1" becomes 3. A non-numeric
         ' value skips the call, and the camera is left unchanged.
@@ -326,36 +326,36 @@ Partial Public Class Form2
     Private Sub LoadSplitterDistances()
         If Not m_bFormInitialized Then Exit Sub
         Dim RegKey As Microsoft.Win32.RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Telratro\Sceye5\AlriRio", False)
-        Dim ValueBack1 As Integer = 0
-        Dim ValueBack2 As Integer = 0
-        Dim ValueBack4 As Integer = 0
+        Dim iSplitter1Percent As Integer = 0
+        Dim iSplitter2Percent As Integer = 0
+        Dim iSplitter4Percent As Integer = 0
         If Not RegKey Is Nothing Then
             Try
-                ValueBack1 = RegKey.GetValue("SplitterDistance1", -1)
+                iSplitter1Percent = RegKey.GetValue("SplitterDistance1", -1)
             Catch ex As Exception
-                ValueBack1 = -1
+                iSplitter1Percent = -1
             End Try
             Try
-                ValueBack2 = RegKey.GetValue("SplitterDistance2", -1)
+                iSplitter2Percent = RegKey.GetValue("SplitterDistance2", -1)
             Catch ex As Exception
-                ValueBack2 = -1
+                iSplitter2Percent = -1
             End Try
             Try
-                ValueBack4 = RegKey.GetValue("SplitterDistance3", -1)
+                iSplitter4Percent = RegKey.GetValue("SplitterDistance3", -1)
             Catch ex As Exception
-                ValueBack4 = -1
+                iSplitter4Percent = -1
             End Try
             RegKey.Close()
         End If
-        If ValueBack1 < 5 Then ValueBack1 = 10
-        If ValueBack2 < 5 Then ValueBack2 = 50
-        If ValueBack4 < 5 Then ValueBack4 = 30
+        If iSplitter1Percent < 5 Then iSplitter1Percent = 10
+        If iSplitter2Percent < 5 Then iSplitter2Percent = 50
+        If iSplitter4Percent < 5 Then iSplitter4Percent = 30
         ' Stored distances are percentages of the container size. A missing or unreadable value
         ' (-1) or anything below 5 falls back to 10, 50 and 30 percent. For example, 10 percent of
         ' a 1000 pixel wide SplitContainer1 gives 100 pixels.
-        SplitContainer1.SplitterDistance = SplitContainer1.Width * ValueBack1 / 100
-        SplitContainer2.SplitterDistance = SplitContainer2.Height * ValueBack2 / 100
-        SplitContainer4.SplitterDistance = SplitContainer4.Width * ValueBack4 / 100
+        SplitContainer1.SplitterDistance = SplitContainer1.Width * iSplitter1Percent / 100
+        SplitContainer2.SplitterDistance = SplitContainer2.Height * iSplitter2Percent / 100
+        SplitContainer4.SplitterDistance = SplitContainer4.Width * iSplitter4Percent / 100
         ' Writes the normalized percentages back, so defaults chosen above are saved.
         SaveSplitterDistance()
     End Sub
@@ -363,42 +363,42 @@ Partial Public Class Form2
     Private Sub LoadFormPosition()
         If Not m_bFormInitialized Then Exit Sub
         Dim RegKey As Microsoft.Win32.RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Telratro\Sceye5\AlriRio", True)
-        Dim ValueBackF1 As Integer = 0
-        Dim ValueBackF2 As Integer = 0
-        Dim ValueBackF3 As Integer = 0
-        Dim ValueBackF4 As Integer = 0
+        Dim iWidth As Integer = 0
+        Dim iHeight As Integer = 0
+        Dim iLeft As Integer = 0
+        Dim iTop As Integer = 0
 
         If Not RegKey Is Nothing Then
             Try
-                ValueBackF3 = RegKey.GetValue("FormLeft", 0)
+                iLeft = RegKey.GetValue("FormLeft", 0)
             Catch ex As Exception
             End Try
 
 
             Try
-                ValueBackF4 = RegKey.GetValue("FormTop", 0)
+                iTop = RegKey.GetValue("FormTop", 0)
             Catch ex As Exception
             End Try
 
             Try
-                ValueBackF1 = RegKey.GetValue("FormWidth", 0)
+                iWidth = RegKey.GetValue("FormWidth", 0)
             Catch ex As Exception
             End Try
 
             Try
-                ValueBackF2 = RegKey.GetValue("FormHeight", 0)
+                iHeight = RegKey.GetValue("FormHeight", 0)
             Catch ex As Exception
             End Try
 
             RegKey.Close()
         End If
 
-        If ValueBackF3 < 0 Then ValueBackF3 = 0
-        If ValueBackF4 < 0 Then ValueBackF4 = 0
+        If iLeft < 0 Then iLeft = 0
+        If iTop < 0 Then iTop = 0
         ' Any width or height below 100, including a missing value read as 0, falls back to 1024
         ' by 700.
-        If ValueBackF1 < 100 Then ValueBackF1 = 1024
-        If ValueBackF2 < 100 Then ValueBackF2 = 700
+        If iWidth < 100 Then iWidth = 1024
+        If iHeight < 100 Then iHeight = 700
 
         Dim ScreenWidth% = Screen.GetWorkingArea(Me.Location).Width
         Dim ScreenHeight% = Screen.GetWorkingArea(Me.Location).Height
@@ -406,26 +406,26 @@ Partial Public Class Form2
         ' Keeps the window inside the working area. For example, with a screen width of 1920, left
         ' 1500 and width 1024, left becomes 896. A window wider than the screen is placed at 0 and
         ' given the screen width.
-        If ValueBackF3 + ValueBackF1 > ScreenWidth% Then
-            ValueBackF3 = ScreenWidth% - ValueBackF1
-            If ValueBackF3 < 0 Then
-                ValueBackF3 = 0
-                ValueBackF1 = ScreenWidth%
+        If iLeft + iWidth > ScreenWidth% Then
+            iLeft = ScreenWidth% - iWidth
+            If iLeft < 0 Then
+                iLeft = 0
+                iWidth = ScreenWidth%
             End If
         End If
 
-        If ValueBackF4 + ValueBackF2 > ScreenHeight% Then
-            ValueBackF4 = ScreenHeight% - ValueBackF2
-            If ValueBackF4 < 0 Then
-                ValueBackF4 = 0
-                ValueBackF2 = ScreenHeight%
+        If iTop + iHeight > ScreenHeight% Then
+            iTop = ScreenHeight% - iHeight
+            If iTop < 0 Then
+                iTop = 0
+                iHeight = ScreenHeight%
             End If
         End If
 
         ' Manual start position lets the restored Location take effect.
         Me.StartPosition = FormStartPosition.Manual
-        Me.Location = New Point(ValueBackF3, ValueBackF4)
-        Me.Size = New Size(ValueBackF1, ValueBackF2)
+        Me.Location = New Point(iLeft, iTop)
+        Me.Size = New Size(iWidth, iHeight)
         SaveFormPosition()
     End Sub
 

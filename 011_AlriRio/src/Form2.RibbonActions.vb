@@ -211,22 +211,21 @@ Partial Public Class Form2
             .GroupBox3.Text = gLanguage.GetText("AboutDialog_OperatingSystem_Text", "")
             .GroupBox4.Text = gLanguage.GetText("AboutDialog_Memory_Text", "")
             .Label1.Text = Application.ProductVersion & " (" & RetrieveLinkerTimestamp(Application.ExecutablePath) & ")"
-            Dim bNewRevisionNr As Integer = 0
-            Dim iRevision As Integer = 0
+            Dim iProductId As Integer = 0
+            Dim iSerialNumber As Integer = 0
             Dim iFirmwareRevision As Integer = 0
-            CamControl1.GetCameraDetails(bNewRevisionNr, iFirmwareRevision, iRevision)
+            CamControl1.GetCameraDetails(iProductId, iFirmwareRevision, iSerialNumber)
 
             Dim strCamFirmwareRev As String = ""
-            Dim strCamSerialString As String = iFirmwareRevision
+            Dim strFirmware As String = iFirmwareRevision
             If iFirmwareRevision >= 1000 And iFirmwareRevision <= 9999 Then
-                strCamSerialString = strCamSerialString.Substring(0, 1) & "." & strCamSerialString.Substring(1, 1) & "." & strCamSerialString.Substring(2, 1) & "." & strCamSerialString.Substring(3, 1)
+                strFirmware = strFirmware.Substring(0, 1) & "." & strFirmware.Substring(1, 1) & "." & strFirmware.Substring(2, 1) & "." & strFirmware.Substring(3, 1)
             End If
 
-            .m_iSerialNumber = iRevision
-            ' When the camera reports no new revision number, the label shows "0" and no firmware
-            ' text.
-            If (bNewRevisionNr <> 0) Then
-                strCamFirmwareRev = iRevision & ", Firmware: " & strCamSerialString
+            .m_iSerialNumber = iSerialNumber
+            ' When the camera reports no product id, the label shows "0" and no firmware text.
+            If (iProductId <> 0) Then
+                strCamFirmwareRev = iSerialNumber & ", Firmware: " & strFirmware
             Else
                 strCamFirmwareRev = 0
             End If

@@ -200,7 +200,7 @@ Partial Public Class Form2
     Dim g_FileInfoMousePosition As Point
 
     'Set while FileView1_MouseLeave closes the preview
-    Private g As Boolean
+    Private m_bClosingPreview As Boolean
 
     'Sidebar menu state
     Private m_bMenuVisible As Boolean
