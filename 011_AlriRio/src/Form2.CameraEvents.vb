@@ -793,8 +793,7 @@ Partial Public Class Form2
     ''' </summary>
     Private Sub VelmeVia1_ReadRegistry(ByVal strRegSubFolder As String, ByVal strKey As String, ByRef strValue As String, ByVal strDefaultValue As String) Handles VelmeVia1.ReadRegistry
         Dim m_ClsRegistry As New ClsRegistry
-        Dim strRtnValues As String = m_ClsRegistry.GetStrValue(strRegSubFolder, strKey, strDefaultValue)
-        strValue = strRtnValues
+        strValue = m_ClsRegistry.GetStrValue(strRegSubFolder, strKey, strDefaultValue)
 
         m_ClsRegistry = Nothing
 

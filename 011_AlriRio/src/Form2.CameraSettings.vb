@@ -658,11 +658,9 @@ Partial Public Class Form2
             strTempName = strTempName.Substring(0, strTempName.Length - 4)
             strTempName = strTempName.Substring(6)
             Dim mytemp As Int64
-            Dim newval As Int32
             Try
                 mytemp = CLng(strTempName)
-                newval = CInt(mytemp) + 1
-                i = newval
+                i = CInt(mytemp) + 1
             Catch
 
             End Try

@@ -308,8 +308,7 @@ Partial Public Class Form2
         CamControl1.GetSelection(0, iLeft, iRight, iTop, iBottom)
         ' Converts edge coordinates to size. For example, left 10 and right 110 give a width of
         ' 100. If right is less than left, the width is negative.
-        Dim rcRect As Rectangle = New Rectangle(iLeft, iTop, iRight - iLeft, iBottom - iTop)
-        Return rcRect
+        Return New Rectangle(iLeft, iTop, iRight - iLeft, iBottom - iTop)
     End Function
 
     Private Sub RibbonBarSwitchCamStatus(ByVal bOn As Boolean)
@@ -511,7 +510,7 @@ Partial Public Class Form2
         If System.IO.File.Exists(gPaths.ProgramStartupPath & "\..\updater.exe") Then
             ' Shell waits up to 10000 ms for the updater, so the UI is blocked for at most 10
             ' seconds.
-            Dim x As Integer = Shell(gPaths.ProgramStartupPath & "\..\updater.exe " & strUpdateParam & " -url http://203.0.113.10/oms/updates/updates_4.ini", AppWinStyle.NormalFocus, True, 10000)
+            Shell(gPaths.ProgramStartupPath & "\..\updater.exe " & strUpdateParam & " -url http://203.0.113.10/oms/updates/updates_4.ini", AppWinStyle.NormalFocus, True, 10000)
         End If
     End Sub
 

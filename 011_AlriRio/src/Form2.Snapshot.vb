@@ -149,8 +149,7 @@ Partial Public Class Form2
     End Sub
 
     Private Sub m_IntroHelp_VisibilityChanged(ByVal bVisible As Boolean) Handles m_IntroHelp.VisibilityChanged
-        Dim bEnabled As Boolean = Not bVisible
-        ToggleButtons(bEnabled)
+        ToggleButtons(Not bVisible)
     End Sub
 
     Private Sub RB_Snapshot_Click(ByVal sender As Object, ByVal e As EventArgs) Handles RB_Snapshot.Click
@@ -230,9 +229,7 @@ Partial Public Class Form2
         Dim regKey As Microsoft.Win32.RegistryKey
         regKey = Registry.CurrentUser.OpenSubKey("Software\Telratro\Sceye5\Sceye_Service", False)
         If regKey IsNot Nothing Then
-            Dim strTemp As String
-            strTemp = CStr(regKey.GetValue("LastConnected", "0"))
-            strValue = strTemp.Trim
+            strValue = CStr(regKey.GetValue("LastConnected", "0")).Trim
             regKey.Close()
         End If
         Return strValue
