@@ -30,7 +30,7 @@ Class CompareBySecondColumn
 
         If TypeOf tag Is System.IO.FileInfo Then
             fileinfox = DirectCast(tag, System.IO.FileInfo)
-            xvalue = CType(fileinfox.LastWriteTime, Date)
+            xvalue = fileinfox.LastWriteTime
         End If
 
         Dim listitem_y As ListViewItem = CType(y, ListViewItem)
@@ -38,7 +38,7 @@ Class CompareBySecondColumn
 
         If TypeOf tagy Is System.IO.FileInfo Then
             fileinfoy = DirectCast(tagy, System.IO.FileInfo)
-            yvalue = CType(fileinfoy.LastWriteTime, Date)
+            yvalue = fileinfoy.LastWriteTime
         End If
         Select Case sort_order
             Case SortOrder.Ascending
