@@ -42,9 +42,9 @@ Partial Friend Class Dialog_USBunplug
         Dim RetVal As String
         strPath = ""
 
-        ' &H80000001 is HKEY_CURRENT_USER and access mask 1 is KEY_QUERY_VALUE, so the messages
-        ' are read per user and only read.
-        lRegResult = RegOpenKeyEx(&H80000001, sKey, 0, 1, lKeyValue) 'Try to access the key
+        ' The key is opened under HKEY_CURRENT_USER and access mask 1 is KEY_QUERY_VALUE, so the
+        ' messages are read per user and only read.
+        lRegResult = RegOpenKeyEx(HKEY_CURRENT_USER, sKey, 0, 1, lKeyValue) 'Try to access the key
 
         If lRegResult = 0 Then
             ' Passing 0 as the data buffer makes the call return only the value's size in

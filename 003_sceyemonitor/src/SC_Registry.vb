@@ -142,7 +142,7 @@ Module SC_Registry
         ReDim retArray(0)
 
         'open the key
-        RetVal = RegOpenKeyEx(HKEY_CURRENT_USER, StartFolder, 0, 8, hkey)
+        RetVal = RegOpenKeyEx(HKEY_CURRENT_USER, StartFolder, 0, KEY_ENUMERATE_SUB_KEYS, hkey)
 
         If RetVal Then
             Get_SubFolders = retArray.Clone()

@@ -14,9 +14,9 @@ Partial Public Class Form2
             ' below.
             Dim cp As System.Windows.Forms.CreateParams = MyBase.CreateParams
 
-            ' -12582913 is Not &HC00000, so this And clears exactly those two style bits and keeps
-            ' every other bit. It runs before the Or lines so it cannot wipe out any bit they add.
-            cp.Style = cp.Style And -12582913
+            ' This And clears exactly the two WS_CAPTION style bits and keeps every other bit. It
+            ' runs before the Or lines so it cannot wipe out any bit they add.
+            cp.Style = cp.Style And Not WS_CAPTION
             'Lets add Windows Dialog Frame Style
             cp.Style = cp.Style Or WS_DLGFRAME
             'and we want it to be resizable
