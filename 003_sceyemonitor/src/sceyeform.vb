@@ -11,19 +11,12 @@ Partial Friend Class sceyeform
 
 
     Private Sub CommandMinus_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles CommandMinus.Click
-        Dim retval As Integer
-
         ' Steps one unit from the control's current value rather than from a stored copy.
-        retval = ocx.GetBrightness
-
-        ocx.SetBrightness(retval - 1)
+        ocx.SetBrightness(ocx.GetBrightness - 1)
     End Sub
 
     Private Sub Commandplus_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles Commandplus.Click
-        Dim retval As Integer
-        retval = ocx.GetBrightness
-
-        ocx.SetBrightness(retval + 1)
+        ocx.SetBrightness(ocx.GetBrightness + 1)
 
     End Sub
 
