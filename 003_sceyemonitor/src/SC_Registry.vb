@@ -223,7 +223,7 @@ Module SC_Registry
     End Function
     'UPGRADE_NOTE: Default wurde hochgestuft in Default_Renamed. Klicken Sie hier, um weitere Informationen zu erhalten.
     Public Function GetSettingEx(ByRef group As String, ByRef Section As String, ByRef Key As String, ByRef Default_Renamed As String) As String
-        Dim lResult, lKeyDefaultL, lKeyValueL, lKeyTypeL As Integer
+        Dim lResult, lDataSizeL, lKeyValueL, lKeyTypeL As Integer
         Dim hKey As Integer
         Dim sRet As String
         Dim sInit As String
@@ -248,28 +248,28 @@ Module SC_Registry
         If lResult = 0 Then 'SUCCESS
 
             ' Get Size of Key
-            lResult = RegQueryValueExNULL(hKey, Key, 0, lKeyTypeL, 0, lKeyDefaultL)
+            lResult = RegQueryValueExNULL(hKey, Key, 0, lKeyTypeL, 0, lDataSizeL)
 
 
             If lResult = 0 Then ' Success
 
                 Select Case lKeyTypeL
                     Case REG_SZ 'String 
-                        sInit = New String(CChar(vbNullChar), lKeyDefaultL)
+                        sInit = New String(CChar(vbNullChar), lDataSizeL)
 
-                        lResult = RegQueryValueExString(hKey, Key, 0, lKeyTypeL, sInit, lKeyDefaultL)
+                        lResult = RegQueryValueExString(hKey, Key, 0, lKeyTypeL, sInit, lDataSizeL)
                         If lResult = 0 Then
-                            If (lKeyDefaultL > 0) Then
+                            If (lDataSizeL > 0) Then
                                 ' The reported size counts the terminating null, so that character
                                 ' is dropped: "abc" reports 4 and keeps 3 characters.
-                                sRet = Left(sInit, lKeyDefaultL - 1)
+                                sRet = Left(sInit, lDataSizeL - 1)
                             Else
                                 sRet = ""
                             End If
                         End If
 
                     Case REG_DWORD
-                        lResult = RegQueryValueExLong(hKey, Key, 0, lKeyTypeL, lKeyValueL, lKeyDefaultL)
+                        lResult = RegQueryValueExLong(hKey, Key, 0, lKeyTypeL, lKeyValueL, lDataSizeL)
                         If lResult = 0 Then
                             ' Option Strict Off lets the DWORD become its decimal text, so 42
                             ' comes back as "42".
