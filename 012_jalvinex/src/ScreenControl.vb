@@ -68,9 +68,9 @@ Public Class ScreenControl
     ' Used for the doubleclick detection on the toolbutton
     Dim m_ClickTime As Date
 
-    Dim ip1 As New Atalasoft.Imaging.ImageProcessing.Effects.AutoWhiteBalanceCommand
-    Dim ip2 As New Atalasoft.Imaging.ImageProcessing.Effects.HistogramStretchCommand(0, 1)
-    Dim ip3 As New Atalasoft.Imaging.ImageProcessing.Effects.AutoContrastCommand
+    Dim ip_autoWhiteBalance As New Atalasoft.Imaging.ImageProcessing.Effects.AutoWhiteBalanceCommand
+    Dim ip_histogramStretch As New Atalasoft.Imaging.ImageProcessing.Effects.HistogramStretchCommand(0, 1)
+    Dim ip_autoContrast As New Atalasoft.Imaging.ImageProcessing.Effects.AutoContrastCommand
     Dim ip_rotateLeft As New Atalasoft.Imaging.ImageProcessing.Transforms.RotateCommand(-90, CType(1, Atalasoft.Imaging.ImageProcessing.InterpolationMode))
     Dim ip_rotateRight As New Atalasoft.Imaging.ImageProcessing.Transforms.RotateCommand(90, CType(1, Atalasoft.Imaging.ImageProcessing.InterpolationMode))
 
@@ -519,13 +519,13 @@ Public Class ScreenControl
         ' 2 turns +90. Any value outside 0..2 is shown unrotated.
         Select Case m_iRotation
             Case 0
-                atalasaImage1 = ip2.Apply(atalasaImage1).Image
+                atalasaImage1 = ip_histogramStretch.Apply(atalasaImage1).Image
             Case 1
-                atalasaImage1 = ip_rotateLeft.Apply(ip2.Apply(atalasaImage1).Image).Image
+                atalasaImage1 = ip_rotateLeft.Apply(ip_histogramStretch.Apply(atalasaImage1).Image).Image
             Case 2
-                atalasaImage1 = ip_rotateRight.Apply(ip2.Apply(atalasaImage1).Image).Image
+                atalasaImage1 = ip_rotateRight.Apply(ip_histogramStretch.Apply(atalasaImage1).Image).Image
             Case Else
-                atalasaImage1 = ip2.Apply(atalasaImage1).Image
+                atalasaImage1 = ip_histogramStretch.Apply(atalasaImage1).Image
         End Select
 
 
