@@ -1424,7 +1424,7 @@ Public Class ScreenControl
 
     End Sub
 
-    Private Sub RadButtonElement4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RB_ToggleRotation.Click
+    Private Sub RB_ToggleRotation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RB_ToggleRotation.Click
         If m_bExitcontrol Then Exit Sub
 
         ' Cycles 0, 1, 2, 0, stores the choice and fits the zoom again.
