@@ -71,18 +71,18 @@ Public Class clsDocuwareControl
     ''' False.
     ''' </summary>
     Public Function DotNet30Present() As Boolean
-        Dim OperatingSystem As Microsoft.Win32.RegistryKey
+        Dim dotNetSetupKey As Microsoft.Win32.RegistryKey
         Dim bDotNet30Present As Boolean = False
-        OperatingSystem = Nothing
+        dotNetSetupKey = Nothing
 
         Try
-            OperatingSystem = Microsoft.Win32.Registry.LocalMachine.OpenSubKey( _
+            dotNetSetupKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey( _
                     "Software\Microsoft\NET Framework Setup\NDP\v3.0\Setup", False)
         Catch ex As Exception
-            OperatingSystem = Nothing
+            dotNetSetupKey = Nothing
         End Try
 
-        If OperatingSystem Is Nothing Then
+        If dotNetSetupKey Is Nothing Then
 
             Return bDotNet30Present
         End If
@@ -91,7 +91,7 @@ Public Class clsDocuwareControl
 
         Try
             ' Will return nothing with failing Code.
-            value = OperatingSystem.GetValue("InstallSuccess", "0")
+            value = dotNetSetupKey.GetValue("InstallSuccess", "0")
         Catch ex As Exception
             value = Nothing
         End Try
