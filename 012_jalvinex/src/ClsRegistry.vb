@@ -90,27 +90,27 @@ Public Class ClsRegistry
 
     Public Sub DeleteStrValue(ByVal SubKey As String, ByVal ValueName As String, Optional ByVal bNotDefaultPath As Boolean = False)
         Dim reg As Microsoft.Win32.RegistryKey
-        Dim m_keyName As String
+        Dim keyName As String
 
 
         If Not bNotDefaultPath Then
             If SubKey = "" Then
-                m_keyName = SceyeDefaultPath
+                keyName = SceyeDefaultPath
             Else
                 If SubKey.StartsWith("\") Then
-                    m_keyName = SceyeDefaultPath & SubKey
+                    keyName = SceyeDefaultPath & SubKey
                 Else
-                    m_keyName = SceyeDefaultPath & "\" & SubKey
+                    keyName = SceyeDefaultPath & "\" & SubKey
                 End If
             End If
-            reg = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(m_keyName, True)
+            reg = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(keyName, True)
             If reg Is Nothing Then
-                Log("Key not found: " & m_keyName, LOGSTYLENOTHING)
+                Log("Key not found: " & keyName, LOGSTYLENOTHING)
 
                 ' The key is created even though only a value is being deleted, so a missing key
                 ' ends up present but empty.
-                reg = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(m_keyName)
-                Log("Key created  : " & m_keyName, LOGSTYLEEVENT)
+                reg = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(keyName)
+                Log("Key created  : " & keyName, LOGSTYLEEVENT)
 
             End If
 
@@ -165,29 +165,29 @@ Public Class ClsRegistry
 
     Public Sub WriteStrValue(ByVal SubKey As String, ByVal ValueName As String, ByVal Value As String, Optional ByVal bNotDefaultPath As Boolean = False)
         Dim reg As Microsoft.Win32.RegistryKey
-        Dim m_keyName As String
+        Dim keyName As String
 
         If Not bNotDefaultPath Then
             If SubKey = "" Then
-                m_keyName = SceyeDefaultPath
+                keyName = SceyeDefaultPath
             Else
                 If SubKey.StartsWith("\") Then
-                    m_keyName = SceyeDefaultPath & SubKey
+                    keyName = SceyeDefaultPath & SubKey
                 Else
-                    m_keyName = SceyeDefaultPath & "\" & SubKey
+                    keyName = SceyeDefaultPath & "\" & SubKey
                 End If
             End If
 
             ' Opened writable, since a read-only handle would make SetValue throw.
-            reg = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(m_keyName, True)
+            reg = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(keyName, True)
 
             If reg Is Nothing Then
-                Log("Key not found: " & m_keyName, LOGSTYLENOTHING)
-                reg = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(m_keyName)
-                Log("Key created  : " & m_keyName, LOGSTYLEEVENT)
+                Log("Key not found: " & keyName, LOGSTYLENOTHING)
+                reg = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(keyName)
+                Log("Key created  : " & keyName, LOGSTYLEEVENT)
             End If
             reg.SetValue(ValueName, Value)
-            Log("SetValue " & m_keyName & " ValueName: " & ValueName & " , Value : " & Value)
+            Log("SetValue " & keyName & " ValueName: " & ValueName & " , Value : " & Value)
 
         Else
 
