@@ -1096,8 +1096,8 @@ Public Class Form1
         If e.Button = Windows.Forms.MouseButtons.Left And e.Location.Y < 20 Then
             Try
                 ReleaseCapture()
-                Dim curizp As New System.Runtime.InteropServices.HandleRef(Me, Me.Handle)
-                SendMessage(curizp, WM_NCLBUTTONDOWN, HT_CAPTION, 0)
+                Dim formHandle As New System.Runtime.InteropServices.HandleRef(Me, Me.Handle)
+                SendMessage(formHandle, WM_NCLBUTTONDOWN, HT_CAPTION, 0)
             Catch ex As Exception
                 ' No user32 (Mono): the window is not dragged.
             End Try
