@@ -802,7 +802,7 @@ Public Class Form1
 
     End Sub
 
-    Private Sub Button_EditProfile_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button_MainHelp.Click
+    Private Sub Button_MainHelp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button_MainHelp.Click
         ShowHelp()
     End Sub
 
