@@ -1282,13 +1282,13 @@ Public Class Form1
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         If Not m_tmpConfiguration Is Nothing Then
-            Dim strExtension As String = m_tmpConfiguration.PathExternalApp
-            If strExtension.Equals("-1") Then
-                strExtension = System.Windows.Forms.Application.StartupPath & "\external.vbs"
+            Dim strExternalApp As String = m_tmpConfiguration.PathExternalApp
+            If strExternalApp.Equals("-1") Then
+                strExternalApp = System.Windows.Forms.Application.StartupPath & "\external.vbs"
             End If
 
             Dim opd As New OpenFileDialog
-            opd.FileName = strExtension
+            opd.FileName = strExternalApp
             opd.Title = g_Language.GetText("SR_ExternalAppConfig_Text", "Select external file")
             If opd.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
                 ' Only an existing file is accepted. The path goes into the edit copy and is
