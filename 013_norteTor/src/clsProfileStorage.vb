@@ -109,11 +109,11 @@ Public Class clsProfileStorage
   ''' </summary>
   ''' <remarks></remarks>
   Public Sub Init()
-    Dim bat As RegistryKey = Nothing
+    Dim profileKey As RegistryKey = Nothing
     ' Only the key for profile 0 is checked. If it exists, no defaults are written for any index,
     ' even when other profile keys are missing.
-    bat = Registry.CurrentUser.OpenSubKey(m_strBaseRegPath & String.Format("{0:00}", 0), True)
-    If bat Is Nothing Then
+    profileKey = Registry.CurrentUser.OpenSubKey(m_strBaseRegPath & String.Format("{0:00}", 0), True)
+    If profileKey Is Nothing Then
       CreateBasePath()
 
       Dim i As Integer
@@ -316,30 +316,30 @@ Public Class clsProfileStorage
   End Sub
 
   Private Sub m_ProfileSettings_LoadSettings(ByVal iIndex As Integer, ByVal strSettingName As String, ByRef strSettingValue As String) Handles m_ProfileSettings.LoadSettings
-    Dim bat As RegistryKey = Nothing
+    Dim profileKey As RegistryKey = Nothing
 
     ' The key is opened read-only. If the key or the value is missing, strSettingValue is left as
     ' passed in, so the caller keeps its default.
-    bat = Registry.CurrentUser.OpenSubKey(m_strBaseRegPath & String.Format("{0:00}", iIndex), False)
-    If bat IsNot Nothing Then
-      Dim str As String = bat.GetValue(strSettingName)
+    profileKey = Registry.CurrentUser.OpenSubKey(m_strBaseRegPath & String.Format("{0:00}", iIndex), False)
+    If profileKey IsNot Nothing Then
+      Dim str As String = profileKey.GetValue(strSettingName)
       If str IsNot Nothing Then
         strSettingValue = str
       End If
-      bat.Close()
+      profileKey.Close()
     End If
   End Sub
 
 
   Private Sub m_ProfileSettings_SaveSettings(ByVal iIndex As Integer, ByVal strSettingName As String, ByVal strSettingValue As String) Handles m_ProfileSettings.SaveSettings
-    Dim bat As RegistryKey = Nothing
+    Dim profileKey As RegistryKey = Nothing
 
     ' Values for an index whose key does not exist are dropped without error, and keys are only
     ' created in CreateBasePath. Every value is written as a registry string.
-    bat = Registry.CurrentUser.OpenSubKey(m_strBaseRegPath & String.Format("{0:00}", iIndex), True)
-    If bat IsNot Nothing Then
-      bat.SetValue(strSettingName, strSettingValue, RegistryValueKind.String)
-      bat.Close()
+    profileKey = Registry.CurrentUser.OpenSubKey(m_strBaseRegPath & String.Format("{0:00}", iIndex), True)
+    If profileKey IsNot Nothing Then
+      profileKey.SetValue(strSettingName, strSettingValue, RegistryValueKind.String)
+      profileKey.Close()
     End If
   End Sub
 
