@@ -333,14 +333,12 @@ Public Class Form1
                         actionImage = ListView1.StateImageList.Images(2)
                         e.Graphics.DrawImage(actionImage, New Rectangle(e.Bounds.X + 4, e.Bounds.Y + 4, actionImage.Width - 8, actionImage.Height - 8), New Rectangle(0, 0, actionImage.Width, actionImage.Height), GraphicsUnit.Pixel)
                     Case 4
-                        Dim strExtension As String = ""
                         Dim strFile As String = System.Windows.Forms.Application.StartupPath
                         strFile &= "\external.vbs"
-                        strExtension = strFile
-                        If System.IO.File.Exists(strExtension) Then
+                        If System.IO.File.Exists(strFile) Then
                             actionImage = Nothing
                             Try
-                                actionImage = System.Drawing.Icon.ExtractAssociatedIcon(strExtension).ToBitmap()
+                                actionImage = System.Drawing.Icon.ExtractAssociatedIcon(strFile).ToBitmap()
                             Catch ex As Exception
                                 actionImage = Nothing
                             End Try
@@ -616,9 +614,7 @@ Public Class Form1
         End If
     End Sub
     Private Function GetSelectedProfile() As clsProfileSettings
-        Dim Profile As clsProfileSettings = Nothing
-        Profile = m_storage.GetItem(m_iSelectedProfile)
-        Return Profile
+        Return m_storage.GetItem(m_iSelectedProfile)
     End Function
 
     ''' <summary>
@@ -1165,14 +1161,12 @@ Public Class Form1
                     Else
                         cmd_img = Resample.Apply(ai).Image
                     End If
-                    Dim c As Atalasoft.Imaging.AtalaImage = cmd_img
-                    c.Draw(b.GetGraphics, New System.Drawing.Rectangle(0, 0, cmd_img.Width, cmd_img.Height))
+                    cmd_img.Draw(b.GetGraphics, New System.Drawing.Rectangle(0, 0, cmd_img.Width, cmd_img.Height))
                     If Not cmd_img Is Nothing Then cmd_img.Dispose()
                     cmd_img = Nothing
                 Else
                     'spread image over page
-                    Dim c As Atalasoft.Imaging.AtalaImage = ai
-                    c.Draw(b.GetGraphics, New System.Drawing.Rectangle((size.Width - ai.Width) / 2, (size.Height - ai.Height) / 2, ai.Width, ai.Height))
+                    ai.Draw(b.GetGraphics, New System.Drawing.Rectangle((size.Width - ai.Width) / 2, (size.Height - ai.Height) / 2, ai.Width, ai.Height))
                 End If
             End With
 

@@ -92,8 +92,7 @@ Public Class clsProfileSettings
 
   Public Property ProfileName() As String
     Get
-      Dim str As String = GetDictValue("ProfileName")
-      Return str
+      Return GetDictValue("ProfileName")
     End Get
     Set(ByVal value As String)
       SetDictValue("ProfileName", value)

@@ -289,11 +289,7 @@ Public Class clsProfileStorage
   ''' registry only on a later Save.
   ''' </summary>
   Public Function GetItem(ByVal iIndex As Integer) As clsProfileSettings
-    Dim aProfileSettings As clsProfileSettings = Nothing
-
-    aProfileSettings = m_lstSettings(iIndex)
-
-    Return aProfileSettings
+    Return m_lstSettings(iIndex)
   End Function
 
   ''' <summary>
