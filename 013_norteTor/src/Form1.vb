@@ -1212,7 +1212,7 @@ Public Class Form1
                         'profile selected
                         If ListView1.Items(ListView1.SelectedIndices(0)).Tag IsNot Nothing Then
 
-                            m_storage.Clear(CInt(ListView1.SelectedIndices(0) - 2))
+                            m_storage.Clear(ListView1.SelectedIndices(0) - 2)
                             RefreshListview()
                         End If
                     Else
