@@ -137,7 +137,7 @@ Public Class clsProfileSettings
 
   Public Property PathExternalApp() As String
     Get
-      ' string kann nicht als integer konvertiert werden und erzeugt fehler. (RaceC-42)
+      ' string kann nicht als integer konvertiert werden und erzeugt fehler.
       Return GetDictValue("PathExternalApp")
     End Get
     Set(ByVal value As String)
