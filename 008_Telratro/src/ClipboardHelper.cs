@@ -89,7 +89,7 @@ namespace Telratro
 
                 // Pixels start right after the header, at offset bV5Size (124 bytes), with no
                 // colour table since bV5ClrUsed is 0.
-                long p = (long)bi.bV5Size;
+                long p = bi.bV5Size;
 
                 // Write the pixels
                 IntPtr scan0 = (IntPtr)(target.ToInt64() + p);
