@@ -333,14 +333,12 @@ Public Class Form1
                         actionImage = ListView1.StateImageList.Images(2)
                         e.Graphics.DrawImage(actionImage, New Rectangle(e.Bounds.X + 4, e.Bounds.Y + 4, actionImage.Width - 8, actionImage.Height - 8), New Rectangle(0, 0, actionImage.Width, actionImage.Height), GraphicsUnit.Pixel)
                     Case 4
-                        Dim strExtension As String = ""
                         Dim strFile As String = System.Windows.Forms.Application.StartupPath
                         strFile &= "\external.vbs"
-                        strExtension = strFile
-                        If System.IO.File.Exists(strExtension) Then
+                        If System.IO.File.Exists(strFile) Then
                             actionImage = Nothing
                             Try
-                                actionImage = System.Drawing.Icon.ExtractAssociatedIcon(strExtension).ToBitmap()
+                                actionImage = System.Drawing.Icon.ExtractAssociatedIcon(strFile).ToBitmap()
                             Catch ex As Exception
                                 actionImage = Nothing
                             End Try
@@ -616,9 +614,7 @@ Public Class Form1
         End If
     End Sub
     Private Function GetSelectedProfile() As clsProfileSettings
-        Dim Profile As clsProfileSettings = Nothing
-        Profile = m_storage.GetItem(m_iSelectedProfile)
-        Return Profile
+        Return m_storage.GetItem(m_iSelectedProfile)
     End Function
 
     ''' <summary>
@@ -802,7 +798,7 @@ Public Class Form1
 
     End Sub
 
-    Private Sub Button_EditProfile_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button_MainHelp.Click
+    Private Sub Button_MainHelp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button_MainHelp.Click
         ShowHelp()
     End Sub
 
@@ -1096,8 +1092,8 @@ Public Class Form1
         If e.Button = Windows.Forms.MouseButtons.Left And e.Location.Y < 20 Then
             Try
                 ReleaseCapture()
-                Dim curizp As New System.Runtime.InteropServices.HandleRef(Me, Me.Handle)
-                SendMessage(curizp, WM_NCLBUTTONDOWN, HT_CAPTION, 0)
+                Dim formHandle As New System.Runtime.InteropServices.HandleRef(Me, Me.Handle)
+                SendMessage(formHandle, WM_NCLBUTTONDOWN, HT_CAPTION, 0)
             Catch ex As Exception
                 ' No user32 (Mono): the window is not dragged.
             End Try
@@ -1165,14 +1161,12 @@ Public Class Form1
                     Else
                         cmd_img = Resample.Apply(ai).Image
                     End If
-                    Dim c As Atalasoft.Imaging.AtalaImage = cmd_img
-                    c.Draw(b.GetGraphics, New System.Drawing.Rectangle(0, 0, cmd_img.Width, cmd_img.Height))
+                    cmd_img.Draw(b.GetGraphics, New System.Drawing.Rectangle(0, 0, cmd_img.Width, cmd_img.Height))
                     If Not cmd_img Is Nothing Then cmd_img.Dispose()
                     cmd_img = Nothing
                 Else
                     'spread image over page
-                    Dim c As Atalasoft.Imaging.AtalaImage = ai
-                    c.Draw(b.GetGraphics, New System.Drawing.Rectangle((size.Width - ai.Width) / 2, (size.Height - ai.Height) / 2, ai.Width, ai.Height))
+                    ai.Draw(b.GetGraphics, New System.Drawing.Rectangle((size.Width - ai.Width) / 2, (size.Height - ai.Height) / 2, ai.Width, ai.Height))
                 End If
             End With
 
@@ -1218,7 +1212,7 @@ Public Class Form1
                         'profile selected
                         If ListView1.Items(ListView1.SelectedIndices(0)).Tag IsNot Nothing Then
 
-                            m_storage.Clear(CInt(ListView1.SelectedIndices(0) - 2))
+                            m_storage.Clear(ListView1.SelectedIndices(0) - 2)
                             RefreshListview()
                         End If
                     Else
@@ -1282,13 +1276,13 @@ Public Class Form1
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         If Not m_tmpConfiguration Is Nothing Then
-            Dim strExtension As String = m_tmpConfiguration.PathExternalApp
-            If strExtension.Equals("-1") Then
-                strExtension = System.Windows.Forms.Application.StartupPath & "\external.vbs"
+            Dim strExternalApp As String = m_tmpConfiguration.PathExternalApp
+            If strExternalApp.Equals("-1") Then
+                strExternalApp = System.Windows.Forms.Application.StartupPath & "\external.vbs"
             End If
 
             Dim opd As New OpenFileDialog
-            opd.FileName = strExtension
+            opd.FileName = strExternalApp
             opd.Title = g_Language.GetText("SR_ExternalAppConfig_Text", "Select external file")
             If opd.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
                 ' Only an existing file is accepted. The path goes into the edit copy and is

@@ -407,9 +407,9 @@ Public Class ProgressBarList
 
         ' One shared blank bitmap for all cells. The base image cell gets an image to paint and
         ' never tries to treat the RowData value as one.
-        Static DoTheDamnWork As Bitmap = New Bitmap(1, 1, Imaging.PixelFormat.Format32bppArgb)
+        Static bmpBlank As Bitmap = New Bitmap(1, 1, Imaging.PixelFormat.Format32bppArgb)
 
-        Return DoTheDamnWork
+        Return bmpBlank
       End Function
 
 
@@ -418,17 +418,14 @@ Public Class ProgressBarList
                                     cellStyle As DataGridViewCellStyle, advancedBorderStyle As DataGridViewAdvancedBorderStyle,
                                     paintParts As DataGridViewPaintParts)
 
-        Dim r = value
         ' An empty cell paints as a default RowData with value 0.
-        Dim DisplayObject As RowData = If(value Is Nothing, Nothing, DirectCast(r, RowData))
-
-        Dim aRowData As RowData = DisplayObject
+        Dim aRowData As RowData = If(value Is Nothing, Nothing, DirectCast(value, RowData))
         Dim iValue As Integer = aRowData.value
         m_DrawColor = aRowData.ForeColor
 
         ' Fraction of the bar to fill, for example 45 gives 0.45. Only a negative value reaches
         ' the ElseIf and Else branches.
-        Dim end2 As Single = CSng((iValue / 100))
+        Dim sngFillFraction As Single = CSng((iValue / 100))
         cellStyle.BackColor = Color.White
 
 
@@ -438,16 +435,16 @@ Public Class ProgressBarList
 
         MyBase.Paint(g, clipBounds, cellBounds, rowIndex, cellState, value, formattedValue, errorText, cellStyle, advancedBorderStyle, paintParts)
 
-        If (end2 >= 0) Then
+        If (sngFillFraction >= 0) Then
 
           Dim DrawArea As New LinearGradientBrush(cellBounds, Color.FromArgb(240, aRowData.ForeColor2), Color.FromArgb(60, aRowData.ForeColor2), LinearGradientMode.Horizontal)
 
           'Background  without Line behind Text anyway
-          g.FillRectangle(New SolidBrush(m_DrawColor), cellBounds.X + 2, cellBounds.Y + 2, Convert.ToInt32((end2 * cellBounds.Width) - 4), cellBounds.Height - 4)
+          g.FillRectangle(New SolidBrush(m_DrawColor), cellBounds.X + 2, cellBounds.Y + 2, Convert.ToInt32((sngFillFraction * cellBounds.Width) - 4), cellBounds.Height - 4)
 
           ' Drawn over the solid fill. With a cell width of 200 at 50 %, the solid fill is 96
           ' pixels wide and the gradient 98.
-          g.FillRectangle(DrawArea, New Rectangle(cellBounds.X + 2, cellBounds.Y + 2, CInt(CSng(end2 * (cellBounds.Width - 4))), cellBounds.Height - 4))
+          g.FillRectangle(DrawArea, New Rectangle(cellBounds.X + 2, cellBounds.Y + 2, CInt(sngFillFraction * (cellBounds.Width - 4)), cellBounds.Height - 4))
 
           'Text-Layout  
           Dim sf As New StringFormat With {.Alignment = StringAlignment.Far, .LineAlignment = StringAlignment.Center}
@@ -466,9 +463,9 @@ Public Class ProgressBarList
           DrawArea.Dispose()
 
         ElseIf (DataGridView.CurrentCell IsNot Nothing) AndAlso DataGridView.CurrentCell.RowIndex = rowIndex Then
-          g.DrawString(iValue.ToString() & " %", cellStyle.Font, New SolidBrush(cellStyle.SelectionForeColor), CInt(cellBounds.X) + 6, CInt(cellBounds.Y) + 2)
+          g.DrawString(iValue.ToString() & " %", cellStyle.Font, New SolidBrush(cellStyle.SelectionForeColor), cellBounds.X + 6, cellBounds.Y + 2)
         Else
-          g.DrawString(iValue.ToString() & " %", cellStyle.Font, brOverallForeColor, CInt(cellBounds.X) + 6, CInt(cellBounds.Y) + 2)
+          g.DrawString(iValue.ToString() & " %", cellStyle.Font, brOverallForeColor, cellBounds.X + 6, cellBounds.Y + 2)
         End If
 
       End Sub

@@ -211,22 +211,21 @@ Partial Public Class Form2
             .GroupBox3.Text = gLanguage.GetText("AboutDialog_OperatingSystem_Text", "")
             .GroupBox4.Text = gLanguage.GetText("AboutDialog_Memory_Text", "")
             .Label1.Text = Application.ProductVersion & " (" & RetrieveLinkerTimestamp(Application.ExecutablePath) & ")"
-            Dim bNewRevisionNr As Integer = 0
-            Dim iRevision As Integer = 0
+            Dim iProductId As Integer = 0
+            Dim iSerialNumber As Integer = 0
             Dim iFirmwareRevision As Integer = 0
-            CamControl1.GetCameraDetails(bNewRevisionNr, iFirmwareRevision, iRevision)
+            CamControl1.GetCameraDetails(iProductId, iFirmwareRevision, iSerialNumber)
 
             Dim strCamFirmwareRev As String = ""
-            Dim strCamSerialString As String = iFirmwareRevision
+            Dim strFirmware As String = iFirmwareRevision
             If iFirmwareRevision >= 1000 And iFirmwareRevision <= 9999 Then
-                strCamSerialString = strCamSerialString.Substring(0, 1) & "." & strCamSerialString.Substring(1, 1) & "." & strCamSerialString.Substring(2, 1) & "." & strCamSerialString.Substring(3, 1)
+                strFirmware = strFirmware.Substring(0, 1) & "." & strFirmware.Substring(1, 1) & "." & strFirmware.Substring(2, 1) & "." & strFirmware.Substring(3, 1)
             End If
 
-            .m_iSerialNumber = iRevision
-            ' When the camera reports no new revision number, the label shows "0" and no firmware
-            ' text.
-            If (bNewRevisionNr <> 0) Then
-                strCamFirmwareRev = iRevision & ", Firmware: " & strCamSerialString
+            .m_iSerialNumber = iSerialNumber
+            ' When the camera reports no product id, the label shows "0" and no firmware text.
+            If (iProductId <> 0) Then
+                strCamFirmwareRev = iSerialNumber & ", Firmware: " & strFirmware
             Else
                 strCamFirmwareRev = 0
             End If
@@ -309,8 +308,7 @@ Partial Public Class Form2
         CamControl1.GetSelection(0, iLeft, iRight, iTop, iBottom)
         ' Converts edge coordinates to size. For example, left 10 and right 110 give a width of
         ' 100. If right is less than left, the width is negative.
-        Dim rcRect As Rectangle = New Rectangle(iLeft, iTop, iRight - iLeft, iBottom - iTop)
-        Return rcRect
+        Return New Rectangle(iLeft, iTop, iRight - iLeft, iBottom - iTop)
     End Function
 
     Private Sub RibbonBarSwitchCamStatus(ByVal bOn As Boolean)
@@ -512,7 +510,7 @@ Partial Public Class Form2
         If System.IO.File.Exists(gPaths.ProgramStartupPath & "\..\updater.exe") Then
             ' Shell waits up to 10000 ms for the updater, so the UI is blocked for at most 10
             ' seconds.
-            Dim x As Integer = Shell(gPaths.ProgramStartupPath & "\..\updater.exe " & strUpdateParam & " -url http://203.0.113.10/oms/updates/updates_4.ini", AppWinStyle.NormalFocus, True, 10000)
+            Shell(gPaths.ProgramStartupPath & "\..\updater.exe " & strUpdateParam & " -url http://203.0.113.10/oms/updates/updates_4.ini", AppWinStyle.NormalFocus, True, 10000)
         End If
     End Sub
 

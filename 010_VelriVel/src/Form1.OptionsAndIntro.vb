@@ -123,11 +123,11 @@ Partial Public Class Form1
 
         Dim iTimeoutCount As Integer
 
-        Dim iTimeoutCount_string As String = m_clsRegistry.GetStrValue("", "PageTimeoutCount", "20", False)
+        Dim strTimeoutCount As String = m_clsRegistry.GetStrValue("", "PageTimeoutCount", "20", False)
         ' A missing value gives "20". A non-numeric stored value also falls back to 20 instead
         ' of throwing.
-        If IsNumeric(iTimeoutCount_string) Then
-            iTimeoutCount = CInt(iTimeoutCount_string)
+        If IsNumeric(strTimeoutCount) Then
+            iTimeoutCount = CInt(strTimeoutCount)
         Else
             iTimeoutCount = 20
         End If
@@ -177,18 +177,16 @@ Partial Public Class Form1
 
         Dim oRegistry As New ClsRegistry
 
-        Dim bFastMode As Integer = 0
-        CamControl1.GetFastModeStatus(bFastMode)
+        Dim iFastMode As Integer = 0
+        CamControl1.GetFastModeStatus(iFastMode)
         ' Any non-zero status from the camera counts as fast mode on.
-        If bFastMode > 0 Then
+        If iFastMode > 0 Then
             frmOptions.RB_FastMode_on.Checked = True
             frmOptions.RB_FastMode_off.Checked = False
         Else
             frmOptions.RB_FastMode_on.Checked = False
             frmOptions.RB_FastMode_off.Checked = True
         End If
-
-        Dim iAutoDetectionSensibility2 As Integer
 
         ' The comparison ignores case. A missing value gives "de" and checks German, but any
         ' unknown code checks English.
@@ -320,8 +318,7 @@ Partial Public Class Form1
             m_clsRegistry.WriteStrValue("", "PageTimeoutCount", CStr(frmOptions.m_TrackbarData.iCurrentValue1), False)
             m_iPageTimeoutCount = frmOptions.m_TrackbarData.iCurrentValue1
 
-            iAutoDetectionSensibility2 = frmOptions.m_TrackbarData.iCurrentValue2
-            CamControl1.SetAutoDetectionSensibility(iAutoDetectionSensibility2)
+            CamControl1.SetAutoDetectionSensibility(frmOptions.m_TrackbarData.iCurrentValue2)
         End If
 
         ' Fast mode is applied whenever the dialog marked it as changed, whether or not the
