@@ -62,6 +62,7 @@ Module SC_Registry
     Private Const REG_SZ As Integer = &H1
     Private Const REG_DWORD As Integer = &H4
     Private Const REG_OPTION_NON_VOLATILE As Short = 0
+    Private Const ERROR_MORE_DATA As Integer = 234
 
     ''' <summary>
     ''' Shared by Get_SubFolders and Get_KeyValues; zero means success.
@@ -122,7 +123,7 @@ Module SC_Registry
             ElseIf bool_string = True Then   'bool_string = True
                 Dim lpValueString As String
                 lpValueString = CStr(Setting)
-                lResult = RegSetValueExString(phkResult, Key, 0, REG_SZ, lpValueString, Len(lpValueString))
+                lResult = RegSetValueExString(phkResult, Key, 0, REG_SZ, lpValueString, Len(lpValueString) + 1)
             End If
             Call RegCloseKey(phkResult)
         End If
@@ -180,7 +181,7 @@ Module SC_Registry
 
         'use this to return an array of keys in a reg key folder
         Dim Value, sfolder, retArray() As String
-        Dim Datelength, Datatype As Integer
+        Dim Datelength, Datatype, Datasize As Integer
         Dim byteArray(255) As Byte
         Dim hkey As Integer
         Dim valueindex As Integer
@@ -203,7 +204,14 @@ Module SC_Registry
             Datelength = Len(Value)
 
             'enumerate values
-            RetVal = RegEnumValue(hkey, valueindex, Value, Datelength, 0, Datatype, byteArray(0), 256)
+            Datasize = UBound(byteArray) + 1
+            RetVal = RegEnumValue(hkey, valueindex, Value, Datelength, 0, Datatype, byteArray(0), Datasize)
+            If RetVal = ERROR_MORE_DATA Then
+                ' Grow the data buffer to the reported size and read the same value again.
+                ReDim byteArray(Datasize - 1)
+                Datelength = Len(Value)
+                RetVal = RegEnumValue(hkey, valueindex, Value, Datelength, 0, Datatype, byteArray(0), Datasize)
+            End If
 
             'break on error
             If RetVal <> 0 Then Exit Do
@@ -314,7 +322,7 @@ Module SC_Registry
                     ' Setting is always stored as REG_SZ text made by CStr, so GetSettingEx reads
                     ' it back through its REG_SZ branch.
                     sString = CStr(Setting)
-                    lResult = RegSetValueExString(phkResult, Key, 0, REG_SZ, sString, Len(sString))
+                    lResult = RegSetValueExString(phkResult, Key, 0, REG_SZ, sString, Len(sString) + 1)
                 Case Else
                     Select Case VarType(Setting)
                         Case VariantType.Integer
