@@ -165,7 +165,13 @@ Partial Public Class CamControl
     End Function
     Private Function GetFrame(strFilename As String, iCaptureMode As Short) As Integer
         WriteLog(System.Reflection.MethodInfo.GetCurrentMethod().Name)
-        AxSC_MVCam11.SetSaveAddParam(23 + Me.m_CamMenuUserSettings.Filter * 32)
+        Dim iFilter As Integer
+        SyncLock m_objSyncLockCamMenuUserSettings
+            iFilter = Me.m_CamMenuUserSettings.Filter
+        End SyncLock
+        SyncLock m_objSyncLockOCXCall
+            AxSC_MVCam11.SetSaveAddParam(23 + iFilter * 32)
+        End SyncLock
         Return GetLastFrameExt(strFilename, iCaptureMode)
     End Function
 
@@ -432,7 +438,9 @@ Partial Public Class CamControl
         WriteLog(System.Reflection.MethodInfo.GetCurrentMethod().Name)
         ' Returns 0 until InitCameraExt has completed.
         If m_bCamInitialized Then
-            Return AxSC_MVCam11.GetAutoBrightnessSteadyState()
+            SyncLock m_objSyncLockOCXCall
+                Return AxSC_MVCam11.GetAutoBrightnessSteadyState()
+            End SyncLock
         Else
             Return 0
         End If
