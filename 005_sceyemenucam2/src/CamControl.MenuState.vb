@@ -386,10 +386,13 @@ Partial Public Class CamControl
                     End If
                 End SyncLock
             Else
-                ' Only Enabled is restored here. If the item was hidden while an A3 camera was
-                ' connected, it stays hidden.
+                ' Both Enabled and Visible are restored here, so an item hidden while an A3 camera
+                ' was connected is shown again, unless the host's hide list holds it.
                 If DPI400ToolstripMenuItem.Enabled = False Then
                     DPI400ToolstripMenuItem.Enabled = True
+                End If
+                If DPI400ToolstripMenuItem.Visible = False And Not IsItemInDisabledMenuItemList("400DPI") Then
+                    DPI400ToolstripMenuItem.Visible = True
                 End If
             End If
 
