@@ -358,11 +358,11 @@ Friend Class CamMenuSettings
         'create the registry paths if it has not yet been created..
 
         'If the registry path was not found, create it.
-        If Registry.CurrentUser.OpenSubKey("Software\Telratro") Is Nothing Then Registry.CurrentUser.CreateSubKey("Software\Telratro")
+        EnsureRegKey("Software\Telratro")
 
-        If Registry.CurrentUser.OpenSubKey("Software\Telratro\Sceye5") Is Nothing Then Registry.CurrentUser.CreateSubKey("Software\Telratro\Sceye5")
+        EnsureRegKey("Software\Telratro\Sceye5")
 
-        If Registry.CurrentUser.OpenSubKey("Software\Telratro\Sceye5\sceye_menu2") Is Nothing Then Registry.CurrentUser.CreateSubKey("Software\Telratro\Sceye5\sceye_menu2")
+        EnsureRegKey("Software\Telratro\Sceye5\sceye_menu2")
 
         ' This must be set before AppName is assigned below, because SetRegPath builds the key
         ' path from it.
@@ -612,7 +612,7 @@ Friend Class CamMenuSettings
         End If
 
         'Je hell, desto größer (29 = dunkelste, 1 = hellste)
-        If iBrightness < 28 Then
+        If iBrightness < 27 Then
            
                 Me.Brightness = iBrightness + 1
 
@@ -661,6 +661,15 @@ Friend Class CamMenuSettings
     End Function
 
     ''' <summary>
+    ''' Creates the given key below the current user if it is missing, closing every key opened.
+    ''' </summary>
+    Private Sub EnsureRegKey(ByVal strPath As String)
+        Dim aKey As RegistryKey = Registry.CurrentUser.OpenSubKey(strPath)
+        If aKey Is Nothing Then aKey = Registry.CurrentUser.CreateSubKey(strPath)
+        If aKey IsNot Nothing Then aKey.Close()
+    End Sub
+
+    ''' <summary>
     ''' Creates the key for the current application name if it is missing, then opens it writable
     ''' for SaveToReg.
     ''' </summary>
@@ -668,9 +677,10 @@ Friend Class CamMenuSettings
         'Set registry path if the registry path was not found, create it.
 
         'If the registry path was not found, create it.
-        If Registry.CurrentUser.OpenSubKey(m_strDefaultRegPath & "\" & m_strAppName) Is Nothing Then Registry.CurrentUser.CreateSubKey(m_strDefaultRegPath & "\" & m_strAppName)
+        EnsureRegKey(m_strDefaultRegPath & "\" & m_strAppName)
 
         If Not m_RegAccess Is Nothing Then
+            m_RegAccess.Close()
             m_RegAccess = Nothing
         End If
         'open again the given space to change
