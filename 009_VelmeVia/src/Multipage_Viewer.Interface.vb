@@ -74,10 +74,11 @@ Partial Public Class Multipage_Viewer
                 pdfEnc.Save(strmPdf, pdfImages, AddressOf PDFProgressEvent)
 
                 ' This is reached only if Save returned without an exception. Otherwise bRes
-                ' stays False, nothing is reported, and the copy step is skipped.
+                ' stays False, the error is reported, and the copy step is skipped.
                 bRes = True
 
-            Catch
+            Catch ex As Exception
+                RaiseEvent Messages(LogMessageType.ErrorMessage, "can't create pdf file: " & ex.Message)
 
             Finally
                 ' The stream is closed even after a failed save, so the temporary PDF is not
@@ -420,6 +421,7 @@ Partial Public Class Multipage_Viewer
         If DC_GetPageCount() <= 0 Then Exit Sub
 
         If m_bViewerMode = False Then
+            CopyCurrentPageToClipboard()
             DeleteCurrentPage(True)
         Else
             ' The selection is copied without clearing it, so the cut that follows acts on the
