@@ -103,6 +103,7 @@ Partial Public Class Multipage_Viewer
         ari = thumb.Create(atImage)
 
         ms = ari.ToByteArray(New JpegEncoder(30))
+        ari.Dispose()
 
 
         Dim tag As New Atalasoft.Imaging.Metadata.TiffTag(0, ms, _
@@ -273,13 +274,14 @@ Partial Public Class Multipage_Viewer
             If m_bDirty Then
                 ' Question 'Save Changes ?
                 Dim bSaveChanges As Boolean = FileMenu_QuestionSave()
-                ' FileMenu_QuestionSave is True only for Yes. No and Cancel both skip saving, and
-                ' an empty save-dialog result does too.
+                If m_bSaveQuestionCancelled Then Return result
+                ' FileMenu_QuestionSave is True only for Yes. No skips saving, and an empty
+                ' save-dialog result does too; Cancel keeps the document.
                 If bSaveChanges Then
                     Dim strSaveFilename As String = Me.FileMenu_SaveDialog(strPredefinedFilename, strPredefinedFolder)
                     If strSaveFilename.Trim().Length > 0 Then
                         ' Save Changes
-                        SaveFile(strSaveFilename)
+                        If Not SaveFile(strSaveFilename) Then Return result
                     End If
                 End If
 
@@ -305,11 +307,12 @@ Partial Public Class Multipage_Viewer
             If m_bDirty Then
                 ' Question 'Save Changes ?
                 Dim bSaveChanges As Boolean = FileMenu_QuestionSave()
+                If m_bSaveQuestionCancelled Then Return result
                 If bSaveChanges Then
                     Dim strSaveFilename As String = FileMenu_SaveDialog(strPredefinedFilename, strPredefinedFolder)
                     If strSaveFilename.Trim().Length > 0 Then
                         ' Save Changes
-                        SaveFile(strSaveFilename)
+                        If Not SaveFile(strSaveFilename) Then Return result
                     End If
                 End If
 
@@ -407,10 +410,12 @@ Partial Public Class Multipage_Viewer
     Public Sub SetDefaultExtension(strDefaultExtension As String)
         m_strDefaultExtension = strDefaultExtension
     End Sub
+    Private m_bSaveQuestionCancelled As Boolean = False
     Private Function FileMenu_QuestionSave() As Boolean
         Dim result As Boolean = False
         Dim mr As MsgBoxResult = MsgBox(GetLanguage("MPV_QuestionSave_Text", "Do you want to save current document ?"), _
                    MsgBoxStyle.YesNoCancel, Nothing)
+        m_bSaveQuestionCancelled = (mr = MsgBoxResult.Cancel)
         If mr = MsgBoxResult.Yes Then result = True
 
         Return result
@@ -732,7 +737,9 @@ Partial Public Class Multipage_Viewer
                 GetThumbFromOriginalFile(strCurrentFiletag, strThumbFilename)
                 Dim img As Image = CreateNewThumb(strThumbFilename)
 
+                Dim oldImg As Image = DirectCast(itm, RadButtonItem).Image
                 DirectCast(itm, RadButtonItem).Image = img
+                If oldImg IsNot Nothing AndAlso oldImg IsNot img Then oldImg.Dispose()
             End If
 
         Next
@@ -779,6 +786,8 @@ Partial Public Class Multipage_Viewer
         ' is harmless.
         If m_bLockCarousel = False Then Exit Sub
         If m_tmrUnlockCarousel IsNot Nothing Then
+            m_tmrUnlockCarousel.Enabled = False
+            m_tmrUnlockCarousel.Dispose()
             m_tmrUnlockCarousel = Nothing
         End If
         m_bLockCarousel = False
