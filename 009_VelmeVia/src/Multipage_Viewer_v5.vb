@@ -40,10 +40,11 @@ Partial Public Class Multipage_Viewer
             Try
                 strTiffFilename_Source = m_strTempPath & "source\file.tiff"
                 ' File.Copy without overwrite throws if source\file.tiff already exists. The
-                ' exception is swallowed, so the load ends with False and no message.
+                ' exception is reported, and the load ends with False.
                 File.Copy(strFilename, strTiffFilename_Source)
                 bResult = True
             Catch ex As Exception
+                RaiseEvent Messages(0, "Can't copy file to temp folder: " & ex.Message)
             End Try
             If bResult Then
                 '   Open tiff file
@@ -113,22 +114,20 @@ Partial Public Class Multipage_Viewer
             If bSuccessful Then
                 bSuccessful = False
                 Try
-                    ' File.Copy does not overwrite, so an existing destination is deleted first.
-                    ' If the copy then fails, the earlier destination file is already gone.
-                    If File.Exists(strFilename) Then File.Delete(strFilename)
-                    File.Copy(strTiffFilename_Target, strFilename)
+                    ' File.Copy overwrites an existing destination. If the copy can't start,
+                    ' the earlier destination file is kept.
+                    File.Copy(strTiffFilename_Target, strFilename, True)
                     bSuccessful = True
                 Catch ex As Exception
                     RaiseEvent Messages(0, "Can't copy tiff file: " & ex.Message)
                 End Try
                 If bSuccessful Then
                     Try
-                        ' The dirty flag and the True result depend on this delete too. If the
-                        ' temp file can't be removed, SaveFile returns False even though the
-                        ' destination was written.
-                        File.Delete(strTiffFilename_Target)
+                        ' The dirty flag and the True result are set before this delete. If the
+                        ' temp file can't be removed, only a message is raised.
                         m_bDirty = False
                         SaveFile = True
+                        File.Delete(strTiffFilename_Target)
                     Catch ex As Exception
                         RaiseEvent Messages(0, "Can't delete tiff file: " & ex.Message)
                     End Try
@@ -204,7 +203,9 @@ Partial Public Class Multipage_Viewer
 
                         Dim encoder As New Atalasoft.Imaging.Codec.TiffEncoder(TiffCompression.JpegCompression)
 
-                        rcWorkingCommand.Apply(image).Image.Save(strTempThumbFile, encoder, Nothing)
+                        Using resampled As AtalaImage = rcWorkingCommand.Apply(image).Image
+                            resampled.Save(strTempThumbFile, encoder, Nothing)
+                        End Using
 
                         encoder = Nothing
                         bCopySuccessful = True
@@ -237,6 +238,8 @@ Partial Public Class Multipage_Viewer
 
 
                 Catch ex As Exception
+                    strTargetPreviewFile = ""
+                    RaiseEvent Messages(0, "Can't add preview: " & ex.Message)
                 End Try
             End If
         End If
@@ -271,6 +274,7 @@ Partial Public Class Multipage_Viewer
                     End Using
                     bSuccessful = True
                 Catch ex As Exception
+                    RaiseEvent Messages(0, "can't create jpg file: " & ex.Message)
                 End Try
             Else
                 '   Export to JPG-file series
@@ -287,6 +291,7 @@ Partial Public Class Multipage_Viewer
                     Next
                     bSuccessful = True
                 Catch ex As Exception
+                    RaiseEvent Messages(0, "can't create jpg file: " & ex.Message)
                 End Try
             End If
         End If
@@ -306,9 +311,8 @@ Partial Public Class Multipage_Viewer
             Else
                 '   Must copy multipage file
                 Dim strFileNameBase As String = GetFileNameFromFullName(strJPGFilename)
-                ' strJPGFilename must contain a dot. Otherwise LastIndexOf returns -1 and
-                ' Substring throws outside any Try.
-                strFileNameBase = strFileNameBase.Substring(0, strFileNameBase.LastIndexOf("."))
+                ' The extension is cut off only when strJPGFilename contains a dot.
+                If strFileNameBase.LastIndexOf(".") >= 0 Then strFileNameBase = strFileNameBase.Substring(0, strFileNameBase.LastIndexOf("."))
                 Dim iPage As Integer = 1
                 Try
                     ' Numbering follows the sorted names ("JPGFile [001].jpg", ...), so the pages
@@ -317,10 +321,10 @@ Partial Public Class Multipage_Viewer
                         Dim strSourceFile As String = Filename
                         Dim strTargetFilename As String = GetFolderNameFromFullName(strJPGFilename) & "\" & strFileNameBase
                         Try
-                            ' A failed copy of a single file is ignored and the export still
-                            ' reports success.
+                            ' A failed copy of a single file ends the export with a message.
                             File.Copy(strSourceFile, strTargetFilename & String.Format(" [{0:000}].jpg", iPage))
                         Catch ex As Exception
+                            Throw
                         End Try
                         iPage += 1
                     Next
