@@ -177,6 +177,7 @@ Public Class clsOCR
         For j = strFilename.Length - 1 To 0 Step -1
             If strFilename.Substring(j, 1) = "." Then Exit For
         Next
+        If j <= i Then j = strFilename.Length
         If bWithExtension Then
             GetFilenameOnly = strFilename.Substring(i + 1)
         Else
@@ -418,8 +419,8 @@ Public Class clsOCR
             Using img As New Atalasoft.Imaging.AtalaImage(strTifFilename)
                 Dim strImage As String = m_strTempFolder & "\" & GetFilenameOnly(strTifFilename, False)
 
-                ' Only depths 24, 8 and 1 are written out. Colour and gray become JPEG at quality
-                ' 70. Bitonal becomes PNG, which is lossless.
+                ' Colour and gray become JPEG at quality 70, other depths after a change to 24-bit
+                ' colour. Bitonal becomes PNG, which is lossless.
                 If img.ColorDepth = 24 Then
                     strImage &= ".jpg"
                     img.Save(strImage, jCodec, Nothing)
@@ -433,6 +434,12 @@ Public Class clsOCR
                 If img.ColorDepth = 1 Then
                     strImage &= ".png"
                     img.Save(strImage, pCodec, Nothing)
+                End If
+                If Not (img.ColorDepth = 24 Or img.ColorDepth = 8 Or img.ColorDepth = 1) Then
+                    strImage &= ".jpg"
+                    Using img24 As Atalasoft.Imaging.AtalaImage = img.GetChangedPixelFormat(Atalasoft.Imaging.PixelFormat.Pixel24bppBgr)
+                        img24.Save(strImage, jCodec, Nothing)
+                    End Using
                 End If
 
 
@@ -474,7 +481,7 @@ Public Class clsOCR
 
     ''' <summary>
     ''' The engine writes into the temp folder, and the result is then copied over the target. A
-    ''' failed copy is swallowed, so success is judged only by the target file existing.
+    ''' failed copy returns False; otherwise success is judged by the target file existing.
     ''' </summary>
     Public Function CommitPDF() As Boolean
         Dim bSuccess As Boolean = False
@@ -485,6 +492,7 @@ Public Class clsOCR
             Try
                 IO.File.Copy(m_strTempFilename, m_strFilename, True)
             Catch ex As Exception
+                Return False
             End Try
 
             If IO.File.Exists(m_strFilename) Then
