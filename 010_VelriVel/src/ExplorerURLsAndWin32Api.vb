@@ -157,6 +157,7 @@ Public Module Win32Api
                         Return True
                     End If
                 Else
+                    ReleaseDC(IntPtr.Zero, hDC)
                     Return False
                 End If
             End If
