@@ -72,7 +72,7 @@ Partial Public Class Form1
 
         Dim strRes As String = m_clsRegistry.GetStrValue("", "Resolution", "300", False)
         ' Any other stored value leaves m_iSaveDPI unchanged.
-        If strRes = "100" Or strRes = "200" Or strRes = "300" Then
+        If strRes = "100" Or strRes = "200" Or strRes = "300" Or strRes = "400" Then
             m_iSaveDPI = CInt(CLng(strRes))
         End If
 
@@ -255,7 +255,7 @@ Partial Public Class Form1
 
     Private Function FilenameIsOK(ByVal fileNameAndPath As String) As Boolean
 
-        Dim strFilenameOnly As String = GetFilenameOnly(fileNameAndPath, True)
+        Dim strFilenameOnly As String = fileNameAndPath
         Dim c As Char
         For Each c In System.IO.Path.GetInvalidFileNameChars()
             If strFilenameOnly.Contains(c) Then
