@@ -306,11 +306,12 @@ Partial Public Class Form1
         zipOutputStream.SetLevel(5)
         ' 0-9, 9 being the highest level of compression         
 
-        Dim fs As FileStream
+        Dim fs As FileStream = Nothing
         Dim buffer As Byte()
         Dim entry As ZipEntry
         Dim tmp() As String
         Dim filename As String
+        Try
         For Each strFilename As String In lstFilenames
             ' Skips the archive itself should it appear in the list.
             If strFilename <> ZipFilename Then
@@ -336,7 +337,10 @@ Partial Public Class Form1
         Next
 
         zipOutputStream.Finish()
-        zipOutputStream.Close()
+        Finally
+            If Not fs Is Nothing Then fs.Close()
+            zipOutputStream.Close()
+        End Try
 
         ' Returns the source list, which the archive path is not added to.
         Return lstFilenames
@@ -357,11 +361,13 @@ Partial Public Class Form1
         Dim session As MAPISession
         emailMessage = New MAPIMessagesClass()
         session = New MAPISessionClass()
+        Dim bSignedOn As Boolean = False
         Try
             session.DownLoadMail = False
             ' False reuses an existing MAPI session instead of opening a new one.
             session.NewSession = False
             session.SignOn()
+            bSignedOn = True
             emailMessage.SessionID = session.SessionID
             emailMessage.Compose()
             emailMessage.RecipDisplayName = strTmpRecipient
@@ -371,9 +377,16 @@ Partial Public Class Form1
             emailMessage.AttachmentPathName = ZipFilePath
             ' True shows the compose dialog, so the user can edit and confirm before sending.
             emailMessage.Send(True)
-            session.SignOff()
         Catch e As Exception
             MsgBox(e.Message)
+        Finally
+            If bSignedOn Then
+                Try
+                    session.SignOff()
+                Catch ex As Exception
+                    MsgBox(ex.Message)
+                End Try
+            End If
         End Try
 
         RefreshThumbnailView(1)
