@@ -104,6 +104,8 @@ Partial Public Class Form1
             dlg.Show()
             Me.Cursor = Cursors.WaitCursor
 
+            Try
+
             ' The export progress window lists the pages in the order of the loop below.
             Dim lstExportFiles As List(Of String) = GetSelectedFilenamesOrAllFilenames()
             lstExportFiles.Reverse()
@@ -122,6 +124,14 @@ Partial Public Class Form1
                     dlg.ProgressBar1.Refresh()
                 End If
             Next i
+            Catch
+                Me.Cursor = Cursors.Default
+                dlg.Hide()
+                dlg.Close()
+                dlg.Dispose()
+                SwitchCameraActive(True)
+                Throw
+            End Try
 
             Me.Cursor = Cursors.Default
 
@@ -283,6 +293,7 @@ Partial Public Class Form1
         ' *******************************************
 
         Dim img As AtalaImage = New AtalaImage(strInputFilename)
+        Try
 
 
         ' *******************************************
@@ -372,8 +383,10 @@ Partial Public Class Form1
 
         End Using
 
+        Finally
         img.Dispose()
         img = Nothing
+        End Try
     End Sub
 
     Private Function GetFilenameOnly(ByVal strFilename As String, Optional ByVal bWithExtension As Boolean = True) As String
@@ -435,7 +448,7 @@ Partial Public Class Form1
         aColNewPageFilenames = CopySelectedImagesToMultipageFolder(aColPageFilenames)
 
         Dim OutputFilename As String = MergeToMultipageTiff(aColNewPageFilenames)
-        ' The merged file is named after the first selected item.
+        ' The merged file is named after the first selected item that gave pages.
         Dim strMultiNewFilename As String = GetFilenameOnly(aColPageFilenames(1))
 
         DeleteMultipageFiles(aColNewPageFilenames)
@@ -487,6 +500,7 @@ Partial Public Class Form1
         Dim strFileName As String
 
         aColNewPageFilenames = New Collection
+        Dim aColCopiedFilenames As New Collection
 
         For Each strFileName In aColPageFilenames
 
@@ -510,9 +524,16 @@ Partial Public Class Form1
                     ' *** Multipage TIFF
                     SplitTiffFile(strSourceFilename, aColNewPageFilenames)
                 End If
+                aColCopiedFilenames.Add(strFileName)
             Catch Ex As Exception
             End Try
 
+        Next
+
+        ' Only files that contributed pages stay in the caller's list of sources.
+        aColPageFilenames.Clear()
+        For Each strFileName In aColCopiedFilenames
+            aColPageFilenames.Add(strFileName)
         Next
         Return aColNewPageFilenames
     End Function
@@ -646,12 +667,13 @@ Partial Public Class Form1
                 objTF = Nothing
                 bFirst = False
             Else
+                Dim fs As System.IO.FileStream = Nothing
                 Try
                     ' *** Open single page
                     objTFOutput.Read(fsStreams(i))
                     objTF = New Atalasoft.Imaging.Codec.Tiff.TiffFile
 
-                    Dim fs As New System.IO.FileStream(OutputFilename, FileMode.Open, FileAccess.ReadWrite)
+                    fs = New System.IO.FileStream(OutputFilename, FileMode.Open, FileAccess.ReadWrite)
                     objTF.Read(fs)
 
                     ' *** Add single page to multipage file
@@ -667,6 +689,7 @@ Partial Public Class Form1
                     System.IO.File.Delete(OutputFilename)
                     System.IO.File.Move(OutputFilename + "test", OutputFilename)
                 Catch ex As Exception
+                    If fs IsNot Nothing Then fs.Close()
                 End Try
             End If
         Next
@@ -701,9 +724,12 @@ Partial Public Class Form1
         ' Opened with the default ReadWrite access, so a read-only or missing file throws here.
         ' CopySelectedImagesToMultipageFolder catches that; DoMerge does not.
         Dim fs As New System.IO.FileStream(strFilename, FileMode.Open)
+        Try
         tf.Read(fs)
         iPageCount = tf.Images.Count
+        Finally
         fs.Close()
+        End Try
         tf = Nothing
         fs.Dispose()
         fs = Nothing
