@@ -48,17 +48,23 @@ Partial Public Class Form1
                   ' The longest side is capped at 460 for the thumbnail, saved as a
                   ' JPEG-compressed TIFF. Any failure is swallowed, so a missing thumbnail raises
                   ' no error.
-                  myResample.Apply(myImage).Image.Save(m_strTempFolder_Thumbs & GetFilenameOnly(strImage1Filename, True), mytf_jpg, Nothing)
+                  Dim myResult As ImageResults = myResample.Apply(myImage)
+                  myResult.Image.Save(m_strTempFolder_Thumbs & GetFilenameOnly(strImage1Filename, True), mytf_jpg, Nothing)
+                  If myResult.Image IsNot myImage Then myResult.Image.Dispose()
                End Using
             Else
                Using myImage As New AtalaImage(strImage2Filename)
                   myResample.MaxSize = 460
-                  myResample.Apply(myImage).Image.Save(m_strTempFolder_Thumbs & GetFilenameOnly(strImage2Filename, True), mytf_jpg, Nothing)
+                  Dim myResult As ImageResults = myResample.Apply(myImage)
+                  myResult.Image.Save(m_strTempFolder_Thumbs & GetFilenameOnly(strImage2Filename, True), mytf_jpg, Nothing)
+                  If myResult.Image IsNot myImage Then myResult.Image.Dispose()
                End Using
 
                Using myImage As New AtalaImage(strImage3Filename)
                   myResample.MaxSize = 460
-                  myResample.Apply(myImage).Image.Save(m_strTempFolder_Thumbs & GetFilenameOnly(strImage3Filename, True), mytf_jpg, Nothing)
+                  Dim myResult As ImageResults = myResample.Apply(myImage)
+                  myResult.Image.Save(m_strTempFolder_Thumbs & GetFilenameOnly(strImage3Filename, True), mytf_jpg, Nothing)
+                  If myResult.Image IsNot myImage Then myResult.Image.Dispose()
                End Using
             End If
 
