@@ -161,7 +161,7 @@ Partial Public Class Form1
     'Konvertiere denLangen Dateinamen in shortnotation (8.3)
     Private Declare Function apiGetShortPathName Lib "Kernel32" Alias _
         "GetShortPathNameA" (ByVal lpszLongPath As String, ByVal _
-        lpszShortPath As String, ByVal cchBuffer As Long) As Long
+        lpszShortPath As String, ByVal cchBuffer As Integer) As Integer
 
     'Property for autofeed
     Private m_bAutoFeedInsertBarCodePage As Boolean
