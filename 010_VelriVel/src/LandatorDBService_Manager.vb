@@ -76,7 +76,7 @@ Public Class LandatorDBService_Manager
                     Return False
                 End If
                 'RegKey Tipps
-                RegKey_Tipps = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software").OpenSubKey("Telratro").OpenSubKey("landator5").OpenSubKey("Tipps").OpenSubKey(strProgramName, True)
+                RegKey_Tipps = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Telratro\landator5\Tipps\" & strProgramName, True)
             End If
 
             'Test Iniwerte setzen
@@ -86,7 +86,8 @@ Public Class LandatorDBService_Manager
             clsTest.DeleteStrValue("Software\Telratro\landator5\Tipps\" & strProgramName & "\New", "Init", True)
             clsTest.DeleteStrValue("Software\Telratro\landator5\Tipps\" & strProgramName & "\History", "Init", True)
 
-            RegKey_Tipps = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software").OpenSubKey("Telratro").OpenSubKey("landator5").OpenSubKey("Tipps").OpenSubKey(strProgramName, True)
+            If RegKey_Tipps IsNot Nothing Then RegKey_Tipps.Close()
+            RegKey_Tipps = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Telratro\landator5\Tipps\" & strProgramName, True)
             RegKey_New = RegKey_Tipps.OpenSubKey("New", True) 'Neue Tipps
             RegKey_History = RegKey_Tipps.OpenSubKey("History", True)
             InitDone = True
@@ -99,9 +100,13 @@ Public Class LandatorDBService_Manager
 
     Private Function CheckCreate(ByVal BaseFolder As String, ByVal CheckCreateFolder As String) As Boolean
         Try
-            Dim x As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(BaseFolder).OpenSubKey(CheckCreateFolder)
+            Dim xBase As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(BaseFolder)
+            Dim x As Microsoft.Win32.RegistryKey = xBase.OpenSubKey(CheckCreateFolder)
+            xBase.Close()
             If x Is Nothing Then
-                x = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(BaseFolder, True).CreateSubKey(CheckCreateFolder)
+                xBase = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(BaseFolder, True)
+                x = xBase.CreateSubKey(CheckCreateFolder)
+                xBase.Close()
                 If x Is Nothing Then
                     Return False
                 End If
