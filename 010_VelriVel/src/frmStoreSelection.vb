@@ -263,7 +263,7 @@ Public Class frmStoreSelection
             response = InputBox(m_strNewFilename, m_strNewFilenameTitle)
             ' A blank answer, including the empty string from cancelling InputBox, keeps the old
             ' name.
-            If response.Trim().Length > 0 Then
+            If response.Trim().Length > 0 AndAlso response.IndexOf(">"c) < 0 Then
                 Me.ListView1.SelectedItems.Item(0).SubItems(1).Text = response
             End If
         End If
