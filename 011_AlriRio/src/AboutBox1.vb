@@ -42,7 +42,7 @@ Public NotInheritable Class AboutBox1
                 ' FileVersionInfo.LegalCopyright
                 Dim myFileVersionInfo As FileVersionInfo = FileVersionInfo.GetVersionInfo(filename)
 
-                Dim myVersion As String = String.Format("{0}.{1}.{2}", myFileVersionInfo.ProductMajorPart, myFileVersionInfo.ProductMinorPart, myFileVersionInfo.ProductPrivatePart)
+                Dim myVersion As String = String.Format("{0}.{1}.{2}", myFileVersionInfo.ProductMajorPart, myFileVersionInfo.ProductMinorPart, myFileVersionInfo.ProductBuildPart)
 
 
                 Return myVersion
