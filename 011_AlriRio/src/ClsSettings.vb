@@ -601,6 +601,11 @@ Public Class ClsSettings
         Else
             Registry.WriteStrValue(strProfile, "LaserSwitch", "0", False)
         End If
+        If Me.LEDSwitch Then
+            Registry.WriteStrValue(strProfile, "LEDSwitch", "1", False)
+        Else
+            Registry.WriteStrValue(strProfile, "LEDSwitch", "0", False)
+        End If
 
         Registry.WriteStrValue(strProfile, "SelectionType", CStr(Me.SelectionType), False)
         Registry.WriteStrValue(strProfile, "Selection_left", CStr(Me.Selection.Left), False)
@@ -843,7 +848,7 @@ Public Class ClsSettings
         'delete profile 1
         'rename profile 2 to 1
         If iProfileIndex > iEndProfile Then
-            iProfileIndex = iEndProfile
+            Exit Sub
         End If
         For i = iProfileIndex To iEndProfile
 
