@@ -60,7 +60,8 @@ Partial Public Class Form2
             End If
             regKey.Close()
         Else
-            Registry.CurrentUser.CreateSubKey("Software\Telratro\Sceye5\AlriRio")
+            Using regNewKey As Microsoft.Win32.RegistryKey = Registry.CurrentUser.CreateSubKey("Software\Telratro\Sceye5\AlriRio")
+            End Using
             regKey = Registry.CurrentUser.OpenSubKey("Software\Telratro\Sceye5\AlriRio", True)
             If Not regKey Is Nothing Then
                 strVersion = CStr(regKey.GetValue("CurrentVersion", ""))
