@@ -103,7 +103,7 @@ Partial Public Class Form2
             ' The dialog receives its own name so it can tell which hint it is showing.
             gHinweisDialog.m_strDialog = strDialog
             gHinweisDialog.ShowDialog()
-            gHinweisDialog.Close()
+            gHinweisDialog.Dispose()
             gHinweisDialog = Nothing
             ' The main form is shown again after the modal hint closes.
             Me.Show()
@@ -167,7 +167,9 @@ Partial Public Class Form2
 
         ' GetTempFileName creates a new, uniquely named temp file on every call, so this mutex
         ' name differs on each run and another process cannot know it.
-        Mutexname = "AlriRio_" + GetFilenameOnly(My.Computer.FileSystem.GetTempFileName, True)
+        Dim strTempFile As String = My.Computer.FileSystem.GetTempFileName
+        Mutexname = "AlriRio_" + GetFilenameOnly(strTempFile, True)
+        System.IO.File.Delete(strTempFile)
 
 
         m_mutex_Snapshot = New System.Threading.Mutex(False, Mutexname)
