@@ -32,6 +32,7 @@ Partial Public Class Form2
             Threading.Thread.Sleep(100)
         End While
         bDoubleProtect = True
+        Try
 
         Dim Img As AtalaImage
         If LoadDirectlyFromAtala = False Then
@@ -115,6 +116,8 @@ Partial Public Class Form2
         End If
 
 
+        t.Images(0).Tags.Add(GalleryThumbTag)
+
         If System.IO.File.Exists(OutputFilename) Then
             System.IO.File.Delete(OutputFilename)
         End If
@@ -126,7 +129,9 @@ Partial Public Class Form2
         thfe = Nothing
         encTiff = Nothing
         tpe = Nothing
-        bDoubleProtect = False
+        Finally
+            bDoubleProtect = False
+        End Try
     End Sub
 
 
@@ -153,9 +158,11 @@ Partial Public Class Form2
         ' reports 0 pages.
         If Ergebnis = False Then Return Nothing
 
-        Dim pages As Integer = TiffFile.GetPageCount(s)
-        s.Close()
-        Return pages
+        Try
+            Return TiffFile.GetPageCount(s)
+        Finally
+            s.Close()
+        End Try
     End Function
 
     ''' <summary>
@@ -172,9 +179,8 @@ Partial Public Class Form2
         Catch ex As Exception
             Return False
         End Try
-        t.Read(s, 0)
-
         Try
+            t.Read(s, 0)
 
             Dim tt As Metadata.TiffTag = t.Images(PageIndex).Tags(0)
             ThumbImage = AtalaImage.FromByteArray(tt.Data, Nothing)
@@ -208,7 +214,9 @@ Partial Public Class Form2
 
         bmpout.Dispose()
         bmp2.Dispose()
-        InputImage.Draw(OutputImage.GetGraphics, New Rectangle(3, 3, InputImage.Width, InputImage.Height))
+        Using g As System.Drawing.Graphics = OutputImage.GetGraphics
+            InputImage.Draw(g, New Rectangle(3, 3, InputImage.Width, InputImage.Height))
+        End Using
 
 
     End Sub
@@ -422,12 +430,13 @@ Partial Public Class Form2
                     ' Send(True) shows the mail client's dialog, and SendMail returns True only if
                     ' this returns without an exception.
                     .Send(True)
-                    winMapiSession.SignOff()
                     SendMail = True
                 End With
 
             Catch ex As Exception
                 MsgBox(ex.Message)
+            Finally
+                If winMapiSession.SessionID <> 0 Then winMapiSession.SignOff()
             End Try
 
 
@@ -464,7 +473,7 @@ Partial Public Class Form2
                         ' With an empty g_strFilename this goes through the save dialog in
                         ' SaveFile.
                         SaveFile(g_strFilename)
-                        bAllowNewFile = True
+                        bAllowNewFile = Not VelmeVia1.IsDocumentDirty
                     Case DialogResult.No
                         bAllowNewFile = True
                     Case Else
@@ -684,10 +693,10 @@ Partial Public Class Form2
                 'Change Selected Node in Folderview
                 FolderView1.SelectNode(FolderPath, True, True)
             Else
-                SetArchiveFolder(gSettings.ArchiveFolder)
+                If Not FolderPath.Equals(gSettings.ArchiveFolder) Then SetArchiveFolder(gSettings.ArchiveFolder)
             End If
         Else
-            SetArchiveFolder(gSettings.ArchiveFolder)
+            If Not FolderPath.Equals(gSettings.ArchiveFolder) Then SetArchiveFolder(gSettings.ArchiveFolder)
 
         End If
 

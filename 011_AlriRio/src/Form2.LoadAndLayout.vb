@@ -55,10 +55,13 @@ Partial Public Class Form2
         If VelmeVia1.IsDocumentDirty Then
             result = NewFileSecurityDialog()
             Me.Show()
+            If result = DialogResult.OK OrElse result = DialogResult.Yes Then
+                SaveFile(g_strFilename)
+                If VelmeVia1.IsDocumentDirty Then result = DialogResult.Cancel
+            End If
 
             Select Case result
                 Case DialogResult.OK, DialogResult.Yes
-                    SaveFile(g_strFilename)
                 Case DialogResult.No
                 Case DialogResult.Cancel, DialogResult.Abort
                     e.Cancel = True
