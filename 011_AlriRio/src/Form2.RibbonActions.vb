@@ -129,7 +129,7 @@ Partial Public Class Form2
                     Dim dir As System.IO.DirectoryInfo = Nothing
                     Try
                         dir = New System.IO.DirectoryInfo(strAdditionalParameter)
-                        If (dir.Attributes And System.IO.FileAttributes.Directory = System.IO.FileAttributes.Directory) Then
+                        If ((dir.Attributes And System.IO.FileAttributes.Directory) = System.IO.FileAttributes.Directory) Then
                         Else
                             dir = Nothing
                         End If
