@@ -75,6 +75,7 @@ Public Class Form4
                         SrcFile.Read(fsrDocument, iPageNumber)
                         CurTiffImage = SrcFile.Images(0) 'get first image of selected TiffFile object SrcFile
                         CurTag = CurTiffImage.Tags(0)
+                        If Not (OverviewImage Is Nothing) Then OverviewImage.Dispose() : OverviewImage = Nothing
                         OverviewImage = AtalaImage.FromByteArray(CType(CurTag.Data, Byte()), Nothing)  'the overview image is the first tiff image saved with the document.
                         dimBorderImage = Nothing
                         AddBorderToThumb(OverviewImage, dimBorderImage)
@@ -92,6 +93,7 @@ Public Class Form4
                         SrcFile.Read(fsrDocument, iPageNumber)
                         CurTiffImage = SrcFile.Images(0) 'get first image of selected TiffFile object SrcFile
                         CurTag = CurTiffImage.Tags(0)
+                        If Not (OverviewImage Is Nothing) Then OverviewImage.Dispose() : OverviewImage = Nothing
                         OverviewImage = AtalaImage.FromByteArray(CType(CurTag.Data, Byte()), Nothing)  'the overview image is the first tiff image saved with the document.
                         dimBorderImage = Nothing
                         AddBorderToThumb(OverviewImage, dimBorderImage)
@@ -151,7 +153,9 @@ Public Class Form4
 
         ' The page is drawn last at (3,3), so it sits on top of the frame and is not shadowed
         ' itself.
-        InputImage.Draw(OutputImage.GetGraphics(), New Rectangle(3, 3, InputImage.Width, InputImage.Height))
+        Using gOutput As Graphics = OutputImage.GetGraphics()
+            InputImage.Draw(gOutput, New Rectangle(3, 3, InputImage.Width, InputImage.Height))
+        End Using
     End Sub
 
     Private Sub Form4_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
