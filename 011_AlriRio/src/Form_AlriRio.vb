@@ -67,7 +67,7 @@ Public Class clsMultiDetectHandler
                 System.IO.File.Move(strInputFilename, strTargetFilename)
                 System.Threading.Thread.Sleep(50)
 
-                System.IO.File.Move(strTargetFilename, strPath & "\" & strFilename & ".tif")
+                System.IO.File.Copy(strTargetFilename, strPath & "\" & strFilename & ".tif", True)
                 System.Threading.Thread.Sleep(50)
                 If System.IO.File.Exists(strTargetFilename) Then
                     System.IO.File.Delete(strTargetFilename)
