@@ -45,6 +45,13 @@ Public Class Form1
         ScrCtrl.Close()
     End Sub
 
+    Private Sub Form1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyDown
+        If (e.KeyCode = Keys.VolumeUp Or e.KeyCode = Keys.VolumeDown) Then
+            e.SuppressKeyPress = True
+            e.Handled = True
+        End If
+    End Sub
+
     Private Sub Form1_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles MyBase.KeyUp
         ' KeyPreview is on, so key presses reach here before child controls. Every key is
         ' forwarded, but only the volume keys are suppressed.
