@@ -95,6 +95,7 @@ Public Class clsDocuwareControl
         Catch ex As Exception
             value = Nothing
         End Try
+        dotNetSetupKey.Close()
 
         If value Is Nothing Then
             Return bDotNet30Present
