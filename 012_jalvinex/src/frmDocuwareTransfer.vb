@@ -100,9 +100,13 @@ Public Class frmDocuwareTransfer
 
             Exit Sub
         End Try
+        Dim i As Integer
+        Dim j As Integer
+        Try
         fileCabinets = serviceClient.GetAvailableFileCabinets(clientSession)
 
         ' If several cabinets share the configured DBName, the last one is used.
+        fileCabinet = Nothing
         For iCabinet As Integer = 0 To fileCabinets.Length - 1
             If fileCabinets(iCabinet).DBName = fcDBName Then
                 fileCabinet = fileCabinets(iCabinet)
@@ -110,6 +114,10 @@ Public Class frmDocuwareTransfer
         Next
 
 
+        If fileCabinet Is Nothing Then
+            MsgBox("Der Aktenschrank " & fcDBName & " wurde nicht gefunden.", MsgBoxStyle.Critical, "Fehler")
+            Exit Sub
+        End If
         fcSession = fcClient.Connect(clientSession, fileCabinet)
 
         Dim MyFields() As Field = fcClient.GetAllFields(fcSession)
@@ -143,7 +151,7 @@ Public Class frmDocuwareTransfer
 
         Dim EntryData As New MetaData
 
-        EntryData.Content = New ArrayOfKeyValueOfFieldstring_SzdRJmwLKeyValueOfFieldstring_SzdRJmwL(4) {}
+        EntryData.Content = New ArrayOfKeyValueOfFieldstring_SzdRJmwLKeyValueOfFieldstring_SzdRJmwL(3) {}
 
         EntryData.Content(0) = New ArrayOfKeyValueOfFieldstring_SzdRJmwLKeyValueOfFieldstring_SzdRJmwL()
         EntryData.Content(0).Key = FieldTrainer
@@ -163,7 +171,6 @@ Public Class frmDocuwareTransfer
 
         ' Index data is set before any file is added to the new document.
         documentClient.ModifyMetadata(documentSession, EntryData)
-        Dim i As Integer
 
         ProgressBar1.Enabled = True
         ' The folder is read again here, so the count may differ from the one shown at load.
@@ -175,7 +182,6 @@ Public Class frmDocuwareTransfer
         ProgressBar1.Minimum = 0
 
         Dim sPath As String
-        Dim j As Integer
         For j = 0 To i - 1
             ' Value runs from 1 to i against Maximum i, so the bar is full once the last file
             ' starts.
@@ -198,10 +204,14 @@ Public Class frmDocuwareTransfer
         Fileinfo.Text = i & " Dateien erfolgreich übertragen"
         Button_Transfer.Enabled = False
 
-        If serviceClient IsNot Nothing Then
-            serviceClient.Logoff(clientSession)
-            serviceClient.Close()
-        End If
+        Finally
+            If serviceClient IsNot Nothing Then
+                serviceClient.Logoff(clientSession)
+                serviceClient.Close()
+            End If
+            fcClient.Close()
+            documentClient.Close()
+        End Try
 
         Dim sDel As String
         sDel = ""
@@ -232,16 +242,20 @@ Public Class frmDocuwareTransfer
         filesClient.OpenFileWrite(fileSession)
 
         Dim stream As FileStream = New FileStream(file, FileMode.Open, FileAccess.Read, FileShare.Read)
-        ' Read returns 0 at end of file, so an empty file opens and closes the session without
-        ' writing a block.
-        Dim result As Integer = stream.Read(buffer, 0, buffer.Length)
-        While (result > 0)
-            filesClient.WriteBlock(fileSession, buffer, result)
-            result = stream.Read(buffer, 0, buffer.Length)
-        End While
-        stream.Close()
+        Try
+            ' Read returns 0 at end of file, so an empty file opens and closes the session without
+            ' writing a block.
+            Dim result As Integer = stream.Read(buffer, 0, buffer.Length)
+            While (result > 0)
+                filesClient.WriteBlock(fileSession, buffer, result)
+                result = stream.Read(buffer, 0, buffer.Length)
+            End While
+        Finally
+            stream.Close()
+        End Try
 
         filesClient.CloseFile(fileSession)
+        filesClient.Close()
 
     End Sub
 
