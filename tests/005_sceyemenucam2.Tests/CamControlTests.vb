@@ -67,6 +67,31 @@ Public Class CamControlTests
     End Sub
 
     <Fact>
+    Public Sub AnA3Camera_ReplacedByAColourCamera_Offers400DpiAgain()
+        Environment.SetEnvironmentVariable("SC_CAMERA_SERIAL", A3Serial)
+        Try
+            Using h As New CamHost()
+                h.Start()
+                Dim resolution As ToolStripDropDownItem = CType(h.Item("MainMenuButton_Resolution"), ToolStripDropDownItem)
+                resolution.ShowDropDown()   ' the A3 camera hides 400 dpi from the open menu
+                CamHost.Pump(700)
+                resolution.HideDropDown()
+                Assert.False(h.Item("DPI400ToolstripMenuItem").Available)
+                Environment.SetEnvironmentVariable("SC_CAMERA_SERIAL", Nothing)
+                Dim device As SC_MVCam1 = CType(h.Child(Of Control)("AxSC_MVCam11").Controls(0), SC_MVCam1)
+                device.ExitControl()   ' the A3 camera is unplugged, a colour camera plugged in
+                device.InitCamera()
+                CamHost.WaitFor(Function() h.Cam.GetSerialNumberString() = SC_MVCam1.SerialString)
+                CamHost.Pump(1200)
+                Assert.True(h.Item("DPI400ToolstripMenuItem").Available)
+                Assert.True(h.Item("DPI400ToolstripMenuItem").Enabled)
+            End Using
+        Finally
+            Environment.SetEnvironmentVariable("SC_CAMERA_SERIAL", Nothing)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub MenuChoices_ReachTheCamera_AreSaved_AndAreLoadedAtTheNextStart()
         Environment.SetEnvironmentVariable("SC_CAMERA_SERIAL", A3Serial)
         Dim h As New CamHost()
