@@ -95,4 +95,17 @@ Public Class EditTests
                        Assert.False(v.IsDocumentDirty)
                    End Sub)
     End Sub
+
+    <Fact>
+    Public Sub NewDocument_CancelledAtTheSaveQuestion_KeepsThePages()
+        WithViewer(Sub(v)
+                       Load(v, 2)
+                       v.DeleteCurrentPage()
+                       Answer(Function(f) f.GetType().Name = "MessageBoxForm",
+                              Sub(f) Find(Of Button)(f, Function(b) b.Text.Replace("&", "") = "Cancel").PerformClick())
+                       Assert.False(v.ShowMenu(VelmeVia.VelmeVia.ShowCommand.NewDialog, "", "", ""))
+                       Assert.Equal(1, v.PageCount)
+                       Assert.True(v.IsDocumentDirty)
+                   End Sub)
+    End Sub
 End Class

@@ -22,6 +22,11 @@ Public Class ExportTests
                        Dim names = Directory.GetFiles(dir).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(n) n).ToArray()
                        Assert.Equal({"scan [001].jpg", "scan [002].jpg", "scan [003].jpg"}, names)
                        Assert.Equal({1100, 1200, 1300}, names.Select(Function(n) Image.FromFile(Path.Combine(dir, n)).Width))
+
+                       ' a name without extension is numbered the same way
+                       dir = TempDir()
+                       Assert.True(v.DirectlyExportToJPG(Path.Combine(dir, "scan")))
+                       Assert.Equal(names, Directory.GetFiles(dir).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(n) n).ToArray())
                    End Sub)
     End Sub
 

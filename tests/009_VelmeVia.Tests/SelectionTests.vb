@@ -45,6 +45,17 @@ Public Class SelectionTests
                    End Sub)
     End Sub
 
+    <Fact>
+    Public Sub CutInTheCarousel_CopiesThePageBeforeRemovingIt()
+        WithViewer(Sub(v)
+                       Load(v, 2)
+                       Clipboard.Clear()
+                       v.Clipboard_Cut()
+                       Assert.True(Clipboard.ContainsImage())
+                       Assert.Equal(1, v.PageCount)
+                   End Sub)
+    End Sub
+
     ''' <summary>The darkest grey value inside the rectangle of the first page.</summary>
     Private Function Darkest(v As VelmeVia.VelmeVia, r As Rectangle) As Integer
         Using img As New AtalaImage(Mpv(v).DC_GetPageFilename(0)), bmp = img.ToBitmap()
