@@ -35,7 +35,23 @@ Public Class PageTests
     End Sub
 
     <Fact>
-    Public Sub Rename_F2AndTheContextMenu_RenameThePage_ATakenNameIsRefused()
+    Public Sub Merge_APageThatCannotBeRead_IsLeftOut_AndKept()
+        Using v As New Velri(bStart:=False)
+            Velri.AddPage("Akte 001.tif")
+            Velri.AddPage("Akte 002.tif")
+            Velri.AddPage("Akte 003.tif")
+            File.WriteAllBytes(Path.Combine(Velri.WorkFolder, "Akte 002.tif"), {})   ' what a failed save leaves behind
+            v.Start()
+
+            SelectPages(v, "Akte 001.tif", "Akte 002.tif", "Akte 003.tif")
+            v.Key(Keys.Z Or Keys.Control)
+            Velri.WaitFor(Function() v.Thumbs().Contains("Akte 001 [2 pages].tif"))
+            Assert.Equal({"Akte 001 [2 pages].tif", "Akte 002.tif"}, Velri.Pages())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Rename_F2AndTheContextMenu_RenameThePage_ATakenNameOrANameWithAFolderIsRefused()
         Using v As New Velri(bStart:=False)
             Velri.AddPage("Akte 001.tif")
             Velri.AddPage("Akte 002.tif")
@@ -59,6 +75,16 @@ Public Class PageTests
             Dim bRefused As Boolean = False
             SelectPages(v, "Rechnung.tif")
             rename("Vertrag")
+            Velri.Answer("Fehler", Sub(f)
+                                       bRefused = True
+                                       Velri.Press(f)
+                                   End Sub)
+            v.Key(Keys.F2)
+            Assert.True(bRefused)
+            Assert.Equal({"Rechnung.tif", "Vertrag.tif"}, Velri.Pages())
+
+            bRefused = False
+            rename("thumbs/Akte")
             Velri.Answer("Fehler", Sub(f)
                                        bRefused = True
                                        Velri.Press(f)
