@@ -143,12 +143,22 @@ Public Class DocumentTests
             Assert.Equal(1, asked)
             Assert.Equal(1, h.Viewer.PageCount)
 
+            ' Yes, then the save dialog cancelled: the unsaved page stays
+            Host.Answer(title, Sub(f)
+                                   asked += 1
+                                   Host.Answer(AddressOf Host.IsSaveDialog, Sub(d) Host.Click(d, "Cancel"))
+                                   Host.Click(f, "Yes")
+                               End Sub)
+            closeDoc.PerformClick()
+            Assert.Equal(2, asked)
+            Assert.Equal(1, h.Viewer.PageCount)
+
             Host.Answer(title, Sub(f)
                                    asked += 1
                                    Host.Click(f, "No")
                                End Sub)
             closeDoc.PerformClick()
-            Assert.Equal(2, asked)
+            Assert.Equal(3, asked)
             Assert.Equal(0, h.Viewer.PageCount)
             Assert.Empty(Directory.GetFiles(h.Archive))
         End Using
