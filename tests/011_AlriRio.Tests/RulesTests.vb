@@ -54,6 +54,7 @@ Public Class RulesTests
                              s.ProfileName = "mine"
                              s.SnapshotResolution = 400
                              s.SelectionType = 1
+                             s.LEDSwitch = False
                              s.SaveToProfile(-1)
                              Dim reg As New ClsRegistry()
                              Assert.Equal("mine", reg.GetProfileName(8))
@@ -66,6 +67,12 @@ Public Class RulesTests
                              s.SelectionType = 0
                              s.LoadFromProfile(7)
                              Assert.Equal({400, 1}, {s.SnapshotResolution, s.SelectionType})
+                             Assert.False(s.LEDSwitch)
+
+                             ' deleting the last profile leaves the others as they are
+                             s.DeleteProfile(7)
+                             Assert.Equal("image profile", reg.GetProfileName(6))
+                             Assert.Equal(7, reg.GetNextFreeProfileIndex())
                          End Sub)
     End Sub
 
