@@ -97,6 +97,13 @@ Public Class DocumentTests
             Host.Answer(AddressOf Host.IsMessageBox, Sub(f) Host.Click(f, "Cancel"))
             h.Form.Close()
             Assert.True(h.Form.Visible)
+            ' Yes, then the save dialog cancelled: the program stays open with the page
+            Host.Answer(AddressOf Host.IsMessageBox, Sub(f)
+                                                         Host.Answer(AddressOf Host.IsSaveDialog, Sub(d) Host.Click(d, "Cancel"))
+                                                         Host.Click(f, "Yes")
+                                                     End Sub)
+            h.Form.Close()
+            Assert.True(h.Form.Visible)
             Assert.True(h.Part(Of Timer)("Timer_SetFormMaxSize").Enabled)
             Host.Scan(h, 1)   ' the snapshot tasks run again
             Assert.Equal(2, h.Viewer.PageCount)
