@@ -110,6 +110,16 @@ Public Class DocumentTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub PageConversion_WorksAgainAfterAFileItCouldNotRead()
+        Using h As New Host()
+            Dim strPage As String = Path.Combine(h.Archive, "page.tif")
+            Assert.ThrowsAny(Of Exception)(Sub() h.Call("SaveJPGtoTIF_Atalasoft", Path.Combine(h.Archive, "missing.jpg"), strPage, False, Nothing))
+            Assert.True(Task.Run(Sub() h.Call("SaveJPGtoTIF_Atalasoft", h.Document, strPage, False, Nothing)).Wait(10000))
+            Assert.Equal(1, Host.TiffPages(strPage))
+        End Using
+    End Sub
+
     Private Shared Function PageSize(ByVal h As Host) As Size
         Using img As New Atalasoft.Imaging.AtalaImage(PageFile(h))
             Return img.Size
