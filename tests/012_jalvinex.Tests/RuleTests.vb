@@ -133,6 +133,23 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Public Sub TransferCabinet_AnUnknownOneIsNamed_NothingIsStoredOrDeleted()
+        OnUi(Sub()
+                 Dim folder = Path.Combine(Docs, "cabinet")
+                 Directory.CreateDirectory(folder)
+                 File.WriteAllText(Path.Combine(folder, "a.txt"), "a")
+                 Using server As New Archive()
+                     File.WriteAllLines(server.Ini, File.ReadAllLines(server.Ini).Select(Function(l) If(l.StartsWith("<FileCabinet>;"), "<FileCabinet>;ARCHIV", l)))
+                     Dim shown As String = Nothing
+                     server.Transfer(Nothing, New jalvinex.clsDocuwareControl(), folder, Sub(d) shown = Archive.Send(d, "trainer", "schulung"))
+                     Assert.Equal("Der Aktenschrank ARCHIV wurde nicht gefunden.", shown)
+                     Assert.Empty(server.Documents())
+                     Assert.True(File.Exists(Path.Combine(folder, "a.txt")))
+                 End Using
+             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Email_WithoutPagesOnlySaysSo_AMissingZipIsAnsweredWithMinus3()
         Run(Sub(f)
                 Dim cc = f.ScrCtrl
