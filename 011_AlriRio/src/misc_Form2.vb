@@ -172,7 +172,8 @@ Public Module Win32Api
         If Not hDC.Equals(IntPtr.Zero) Then
             x = GetDeviceCaps(hDC, LOGPIXELSX)
             y = GetDeviceCaps(hDC, LOGPIXELSY)
-            If x > 0 AndAlso y > 0 AndAlso ReleaseDC(IntPtr.Zero, hDC) <> 0 Then
+            Dim bReleased As Boolean = ReleaseDC(IntPtr.Zero, hDC) <> 0
+            If x > 0 AndAlso y > 0 AndAlso bReleased Then
                 Return True
             Else
                 Return False
