@@ -406,11 +406,12 @@ Partial Public Class Form1
                 Exit For
             End If
         Next iTo
+        If iTo <= iFrom Then iTo = strFilename.Length
 
         ' With no backslash, iFrom ends at -1 and the whole string comes back. Without the
-        ' extension, a dot must follow the last backslash. For "C:\scan\page1.tif", iFrom = 7, iTo
-        ' = 13 and the result is "page1". A name with no dot, or with a dot only in a folder name,
-        ' gives a negative length and throws.
+        ' extension, the text after the last dot that follows the last backslash is cut off. For
+        ' "C:\scan\page1.tif", iFrom = 7, iTo = 13 and the result is "page1". A name with no dot, or
+        ' with a dot only in a folder name, comes back whole.
         If bWithExtension = True Then
             Return strFilename.Substring(iFrom + 1)
         Else

@@ -310,12 +310,13 @@ Partial Public Class Form2
                 Exit For
             End If
         Next
+        If extensionpos <= i Then extensionpos = strFilename.Length
 
 
         If bWithExtension Then
             GetFilenameOnly = strFilename.Substring(i + 1)
         Else
-            ' Without the extension, a dot must follow the last backslash. Example:
+            ' Without the extension, a name with no dot after the last backslash comes back whole. Example:
             ' "C:\a\scan.tiff" gives i = 4 and extensionpos = 9, so Substring(5, 4) returns
             ' "scan".
             GetFilenameOnly = strFilename.Substring(i + 1, extensionpos - i - 1)
