@@ -226,6 +226,7 @@ Partial Public Class Form2
     End Sub
 
     Private Sub Clipboard_Cut(Optional ByVal bCopyToClipboard As Boolean = True)
+        If bCopyToClipboard Then VelmeVia1.Clipboard_Copy(False)
         VelmeVia1.CropSelection()
     End Sub
 

@@ -67,12 +67,14 @@ Public Class DocumentTests
             Dim top As New Rectangle(0, 0, page.Width, page.Height \ 3)   ' holds the document's black bar
             Assert.True(Darkest(h, top) < 100)
 
-            ' cut: the selection is taken out of the page (left white)
+            ' cut: the selection goes to the clipboard and is taken out of the page (left white)
             h.Viewer.SendKeyCommand(VelmeVia.VelmeVia.KeyCommand.key_ViewerZoomIn)
             Dim workspace As Atalasoft.Imaging.WinControls.WorkspaceViewer = Host.Find(Of Atalasoft.Imaging.WinControls.WorkspaceViewer)(h.Viewer, Function(w) True)
             Host.WaitFor(Function() workspace.Visible AndAlso workspace.Image IsNot Nothing)
             workspace.Selection.Bounds = top
+            Clipboard.Clear()
             h.Part(Of RadButtonElement)("RB_Cut").PerformClick()
+            Assert.True(Clipboard.ContainsImage())
             Assert.True(Darkest(h, top) > 200)
             Assert.Equal(page.Size, PageSize(h))
 
