@@ -58,15 +58,14 @@ Public Class clsMultiDetectHandler
             Dim strTempfilename As String = ""
             SplitBasePathAndFilenameAndExtension(strInputFilename, strBasePath, strFilename, strExtension)
             ' The file goes through a fixed temporary name in the same folder, so an old one left
-            ' there is deleted first. File.Move throws if the final .tif already exists, which
-            ' leaves the capture under the temporary name. The four pauses add about 200 ms per
-            ' renamed file.
+            ' there is deleted first. An existing final .tif is overwritten. The four pauses add
+            ' about 200 ms per renamed file.
             strTempfilename = strBasePath & "\sceye_tmp.tif"
             If System.IO.File.Exists(strTempfilename) = True Then System.IO.File.Delete(strTempfilename)
             System.Threading.Thread.Sleep(50)
             System.IO.File.Move(strInputFilename, strTempfilename)
             System.Threading.Thread.Sleep(50)
-            System.IO.File.Move(strTempfilename, strBasePath & "\" & strFilename & ".tif")
+            System.IO.File.Copy(strTempfilename, strBasePath & "\" & strFilename & ".tif", True)
             System.Threading.Thread.Sleep(50)
             If System.IO.File.Exists(strTempfilename) = True Then System.IO.File.Delete(strTempfilename)
             System.Threading.Thread.Sleep(50)

@@ -112,6 +112,7 @@ Public Class Form1
             If Profile.Colormode = 3 Then
                 'farbmodus
                 If strFilename.EndsWith(".jpg") Then
+                    If System.IO.File.Exists(strFilename.Replace(".jpg", ".tif")) Then System.IO.File.Delete(strFilename.Replace(".jpg", ".tif"))
                     System.IO.File.Move(strFilename, strFilename.Replace(".jpg", ".tif"))
                     strFilename = strFilename.Replace(".jpg", ".tif")
                 End If
@@ -1430,6 +1431,7 @@ Public Class Form1
             If Profile.Colormode = 3 Then
                 'farbmodus
                 If strFilename.EndsWith(".jpg") Then
+                    If System.IO.File.Exists(strFilename.Replace(".jpg", ".tif")) Then System.IO.File.Delete(strFilename.Replace(".jpg", ".tif"))
                     System.IO.File.Move(strFilename, strFilename.Replace(".jpg", ".tif"))
                     strFilename = strFilename.Replace(".jpg", ".tif")
                 End If
