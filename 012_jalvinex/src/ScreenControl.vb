@@ -1183,11 +1183,12 @@ Public Class ScreenControl
                 ' True shows the mail client's compose dialog, so the user picks the recipient
                 ' before anything is sent.
                 MAPI.Send(True)
-                Sess.SignOff()
                 retval = 0
             Catch ex As System.Runtime.InteropServices.COMException
                 strMessage = ex.Message
                 retval = -2
+            Finally
+                If Sess.SessionID <> 0 Then Sess.SignOff()
             End Try
         End If
         Return retval
