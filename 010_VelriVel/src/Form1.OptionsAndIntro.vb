@@ -97,7 +97,7 @@ Partial Public Class Form1
             m_frmHinweisDialog.m_strDialog = strDialog
             m_frmHinweisDialog.ShowDialog()
 
-            m_frmHinweisDialog.Close()
+            m_frmHinweisDialog.Dispose()
             m_frmHinweisDialog = Nothing
 
             Show()

@@ -73,7 +73,9 @@ Partial Public Class Form1
         canvasImage.Dispose()
 
         ' Draw image over border
-        InputImage.Draw(OutputImage.GetGraphics, New Rectangle(2, 2, InputImage.Width, InputImage.Height))
+        Using g As Graphics = OutputImage.GetGraphics
+            InputImage.Draw(g, New Rectangle(2, 2, InputImage.Width, InputImage.Height))
+        End Using
     End Sub
 
     Private Sub FolderThumbnailView1_MouseDoubleClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles FileThumb.MouseDoubleClick

@@ -159,7 +159,7 @@ namespace Atalasoft.Imaging
             return copy;
         }
 
-        // The image owns the Graphics it hands out (callers draw with it and don't dispose it). It goes with the
+        // The image owns the Graphics it hands out (callers draw with it; one that disposes it gets no new one). It goes with the
         // image, before the bitmap: a Graphics finalized after its bitmap crashes libgdiplus, so the image releases both.
         private Graphics graphics;
         public Graphics GetGraphics()
