@@ -314,31 +314,31 @@ Partial Public Class Form1
         Dim tmp() As String
         Dim filename As String
         Try
-        For Each strFilename As String In lstFilenames
-            ' Skips the archive itself should it appear in the list.
-            If strFilename <> ZipFilename Then
-                fs = File.OpenRead(strFilename)
+            For Each strFilename As String In lstFilenames
+                ' Skips the archive itself should it appear in the list.
+                If strFilename <> ZipFilename Then
+                    fs = File.OpenRead(strFilename)
 
-                ' Each file is read whole into memory; CInt limits a file to about 2 GB.
-                buffer = New Byte(CInt(fs.Length - 1)) {}
-                fs.Read(buffer, 0, buffer.Length)
+                    ' Each file is read whole into memory; CInt limits a file to about 2 GB.
+                    buffer = New Byte(CInt(fs.Length - 1)) {}
+                    fs.Read(buffer, 0, buffer.Length)
 
-                ' The entry name is the last path segment, so all entries sit at the archive root.
-                tmp = strFilename.Split("\"c)
-                filename = tmp(tmp.Length - 1)
+                    ' The entry name is the last path segment, so all entries sit at the archive root.
+                    tmp = strFilename.Split("\"c)
+                    filename = tmp(tmp.Length - 1)
 
-                entry = New ZipEntry(filename)
+                    entry = New ZipEntry(filename)
 
-                entry.DateTime = DateTime.Now
-                entry.Size = fs.Length
+                    entry.DateTime = DateTime.Now
+                    entry.Size = fs.Length
 
-                zipOutputStream.PutNextEntry(entry)
-                zipOutputStream.Write(buffer, 0, buffer.Length)
-                fs.Close()
-            End If
-        Next
+                    zipOutputStream.PutNextEntry(entry)
+                    zipOutputStream.Write(buffer, 0, buffer.Length)
+                    fs.Close()
+                End If
+            Next
 
-        zipOutputStream.Finish()
+            zipOutputStream.Finish()
         Finally
             If Not fs Is Nothing Then fs.Close()
             zipOutputStream.Close()

@@ -106,24 +106,24 @@ Partial Public Class Form1
 
             Try
 
-            ' The export progress window lists the pages in the order of the loop below.
-            Dim lstExportFiles As List(Of String) = GetSelectedFilenamesOrAllFilenames()
-            lstExportFiles.Reverse()
-            StartExportProgress(lstExportFiles)
+                ' The export progress window lists the pages in the order of the loop below.
+                Dim lstExportFiles As List(Of String) = GetSelectedFilenamesOrAllFilenames()
+                lstExportFiles.Reverse()
+                StartExportProgress(lstExportFiles)
 
-            For i = FileThumb.Items.Count - 1 To 0 Step -1
-                If FileThumb.Items(i).Selected Or FileThumb.SelectedItems.Count = 0 Then
-                    strFilenameOnly = GetFilenameOnly(CStr(FileThumb.Items(i).Tag))
-                    strSourceFile = strSourceFolder + "\" + strFilenameOnly
-                    strDestinationFile = strTargetFolder + "\" + strFilenameOnly
+                For i = FileThumb.Items.Count - 1 To 0 Step -1
+                    If FileThumb.Items(i).Selected Or FileThumb.SelectedItems.Count = 0 Then
+                        strFilenameOnly = GetFilenameOnly(CStr(FileThumb.Items(i).Tag))
+                        strSourceFile = strSourceFolder + "\" + strFilenameOnly
+                        strDestinationFile = strTargetFolder + "\" + strFilenameOnly
 
-                    Export(strSourceFile, strDestinationFile, iExportMode)
-                    FinishExportProgress(strFilenameOnly)
+                        Export(strSourceFile, strDestinationFile, iExportMode)
+                        FinishExportProgress(strFilenameOnly)
 
-                    dlg.ProgressBar1.Value = dlg.ProgressBar1.Value + 1
-                    dlg.ProgressBar1.Refresh()
-                End If
-            Next i
+                        dlg.ProgressBar1.Value = dlg.ProgressBar1.Value + 1
+                        dlg.ProgressBar1.Refresh()
+                    End If
+                Next i
             Catch
                 Me.Cursor = Cursors.Default
                 dlg.Hide()
@@ -296,96 +296,96 @@ Partial Public Class Form1
         Try
 
 
-        ' *******************************************
-        ' * generate thumbnail
-        ' *******************************************
+            ' *******************************************
+            ' * generate thumbnail
+            ' *******************************************
 
-        Dim ThumbSize As New Size(460, 460)
-        ' The thumbnail fits within 460 x 460 pixels.
-        Dim ThumbJob As Atalasoft.Imaging.ImageProcessing.Thumbnail = New Atalasoft.Imaging.ImageProcessing.Thumbnail(ThumbSize)
-        Dim AtalaThumb As Atalasoft.Imaging.AtalaImage = ThumbJob.Create(img)
+            Dim ThumbSize As New Size(460, 460)
+            ' The thumbnail fits within 460 x 460 pixels.
+            Dim ThumbJob As Atalasoft.Imaging.ImageProcessing.Thumbnail = New Atalasoft.Imaging.ImageProcessing.Thumbnail(ThumbSize)
+            Dim AtalaThumb As Atalasoft.Imaging.AtalaImage = ThumbJob.Create(img)
 
-        Using AtalaThumb
-            ' The output is created and truncated here, before the thumbnail work, so a failure
-            ' below leaves an empty file.
-            Using fs As FileStream = New FileStream(strOutputFilename, FileMode.Create, FileAccess.Write)
+            Using AtalaThumb
+                ' The output is created and truncated here, before the thumbnail work, so a failure
+                ' below leaves an empty file.
+                Using fs As FileStream = New FileStream(strOutputFilename, FileMode.Create, FileAccess.Write)
 
-                Dim strThumbFilename As String
+                    Dim strThumbFilename As String
 
-                ' *******************************************
-                ' * create thumbnail
-                ' *******************************************
+                    ' *******************************************
+                    ' * create thumbnail
+                    ' *******************************************
 
-                If bGenerateThumbnail = True Then
-                    ' *****************************************
-                    ' * save small file
-                    ' *****************************************
+                    If bGenerateThumbnail = True Then
+                        ' *****************************************
+                        ' * save small file
+                        ' *****************************************
 
-                    If m_bPageSnapshotMode = True Then
-                        strThumbFilename = m_strPageTempFolder_Thumbs + GetFilenameOnly(strInputFilename)
-                    Else
-                        strThumbFilename = m_strTempFolder_Thumbs + GetFilenameOnly(strInputFilename)
+                        If m_bPageSnapshotMode = True Then
+                            strThumbFilename = m_strPageTempFolder_Thumbs + GetFilenameOnly(strInputFilename)
+                        Else
+                            strThumbFilename = m_strTempFolder_Thumbs + GetFilenameOnly(strInputFilename)
+                        End If
+
+                        AtalaThumb.Save(strThumbFilename, New Atalasoft.Imaging.Codec.JpegEncoder(30), Nothing)
+                        ' The thumbnail JPEG is turned into a TIFF by a nested call with colormode 1
+                        ' and False, so recursion stops after one level; the JPEG is deleted
+                        ' afterwards. The TIFF name is made by replacing ".jpg", so the input name is
+                        ' expected to carry that extension.
+                        SaveToTif(1, strThumbFilename, strThumbFilename.Replace(".jpg", ".tif"), False)
+
+                        Try
+                            File.Delete(strThumbFilename)
+                        Catch ex As Exception
+                        End Try
                     End If
 
-                    AtalaThumb.Save(strThumbFilename, New Atalasoft.Imaging.Codec.JpegEncoder(30), Nothing)
-                    ' The thumbnail JPEG is turned into a TIFF by a nested call with colormode 1
-                    ' and False, so recursion stops after one level; the JPEG is deleted
-                    ' afterwards. The TIFF name is made by replacing ".jpg", so the input name is
-                    ' expected to carry that extension.
-                    SaveToTif(1, strThumbFilename, strThumbFilename.Replace(".jpg", ".tif"), False)
+                    ' *******************************************
+                    ' * create thumbnail bytearray
+                    ' *******************************************
 
-                    Try
-                        File.Delete(strThumbFilename)
-                    Catch ex As Exception
-                    End Try
-                End If
+                    Dim byteThumb() As Byte
+                    byteThumb = AtalaThumb.ToByteArray(New Atalasoft.Imaging.Codec.JpegEncoder(30))
+                    ' The same quality-30 JPEG is stored in the main file as tag 0 of its first
+                    ' directory.
+                    Dim thumbtag As New TiffTag(0, byteThumb, TiffTagDataType.Byte)
 
-                ' *******************************************
-                ' * create thumbnail bytearray
-                ' *******************************************
+                    ' *******************************************
+                    ' * create TIFF file
+                    ' *******************************************
 
-                Dim byteThumb() As Byte
-                byteThumb = AtalaThumb.ToByteArray(New Atalasoft.Imaging.Codec.JpegEncoder(30))
-                ' The same quality-30 JPEG is stored in the main file as tag 0 of its first
-                ' directory.
-                Dim thumbtag As New TiffTag(0, byteThumb, TiffTagDataType.Byte)
+                    Dim tf As New Atalasoft.Imaging.Codec.Tiff.TiffFile
+                    Dim tiffDir As Atalasoft.Imaging.Codec.Tiff.TiffDirectory
 
-                ' *******************************************
-                ' * create TIFF file
-                ' *******************************************
+                    ' Colormodes 1 and 2 use mytf_jpg; every other value uses mytf_tif.
+                    If iColormode = 1 Or iColormode = 2 Then
+                        tiffDir = New Atalasoft.Imaging.Codec.Tiff.TiffDirectory(img, mytf_jpg)
+                    Else
+                        tiffDir = New Atalasoft.Imaging.Codec.Tiff.TiffDirectory(img, mytf_tif)
+                    End If
 
-                Dim tf As New Atalasoft.Imaging.Codec.Tiff.TiffFile
-                Dim tiffDir As Atalasoft.Imaging.Codec.Tiff.TiffDirectory
+                    tf.Images.Add(tiffDir)
+                    tf.Images(0).Tags.Add(thumbtag)
+                    tf.Save(fs)
 
-                ' Colormodes 1 and 2 use mytf_jpg; every other value uses mytf_tif.
-                If iColormode = 1 Or iColormode = 2 Then
-                    tiffDir = New Atalasoft.Imaging.Codec.Tiff.TiffDirectory(img, mytf_jpg)
-                Else
-                    tiffDir = New Atalasoft.Imaging.Codec.Tiff.TiffDirectory(img, mytf_tif)
-                End If
+                    fs.Flush()
+                    fs.Close()
 
-                tf.Images.Add(tiffDir)
-                tf.Images(0).Tags.Add(thumbtag)
-                tf.Save(fs)
+                    tf = Nothing
 
-                fs.Flush()
-                fs.Close()
+                    AtalaThumb.Dispose()
 
-                tf = Nothing
+                    ' *** Free objects
+                    byteThumb = Nothing
+                    ThumbJob = Nothing
 
-                AtalaThumb.Dispose()
-
-                ' *** Free objects
-                byteThumb = Nothing
-                ThumbJob = Nothing
+                End Using
 
             End Using
 
-        End Using
-
         Finally
-        img.Dispose()
-        img = Nothing
+            img.Dispose()
+            img = Nothing
         End Try
     End Sub
 
@@ -726,10 +726,10 @@ Partial Public Class Form1
         ' CopySelectedImagesToMultipageFolder catches that; DoMerge does not.
         Dim fs As New System.IO.FileStream(strFilename, FileMode.Open)
         Try
-        tf.Read(fs)
-        iPageCount = tf.Images.Count
+            tf.Read(fs)
+            iPageCount = tf.Images.Count
         Finally
-        fs.Close()
+            fs.Close()
         End Try
         tf = Nothing
         fs.Dispose()

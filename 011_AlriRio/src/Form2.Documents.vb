@@ -34,101 +34,101 @@ Partial Public Class Form2
         bDoubleProtect = True
         Try
 
-        Dim Img As AtalaImage
-        If LoadDirectlyFromAtala = False Then
-            Img = New AtalaImage(InputFilename)
-            ' Only images loaded from a file are checked for 1 bit depth; images passed in
-            ' directly never take the Group 4 path.
-            If Img.ColorDepth = 1 Then
-                bReduceTo1Bit = True
-            End If
-        Else
-            Img = AtalaImg
-        End If
-
-        'Erstelle Thumb:  Thumb Breite max 200 Pixel, oder max 200 Pixel bei Hochformatig
-        Dim encTiff As TiffEncoder = New TiffEncoder()
-        Dim tpe As Codec.TiffEncoder
-        tpe = New Codec.TiffEncoder
-        tpe.Compression = TiffCompression.PackBits
-        tpe.Append = False
-        tpe.StripSize = -1
-
-        encTiff.Compression = TiffCompression.JpegCompression
-
-        ' A setting of 0 maps to quality 5; any other value n gives n × 10, for example 7 gives
-        ' quality 70.
-        If gSettings.SnapshotCompression = 0 Then
-            encTiff.JpegQuality = 5
-        Else
-            encTiff.JpegQuality = gSettings.SnapshotCompression * 10
-        End If
-
-        encTiff.Append = False
-        encTiff.StripSize = 32
-
-        'Aus Seiteninhalt Thumb erstellen
-        Dim EfSize As Size = New Size(200, 200)
-        Dim thfe As New Thumbnail(EfSize)
-        Dim tempImage As AtalaImage = thfe.Create(Img)
-
-        Dim ThumbByteArray() As Byte
-        ThumbByteArray = tempImage.ToByteArray(New Codec.JpegEncoder(30))
-        ' The thumbnail JPEG is stored in the page as a tag with id 0, so a gallery can show it
-        ' without decoding the page. GetThumbImageFromTiffFile reads it back from the page's first
-        ' tag.
-        Dim GalleryThumbTag As TiffTag = New TiffTag(0, ThumbByteArray, Metadata.TiffTagDataType.Byte)
-
-        'Tiff Erstellen
-        Dim t As New TiffFile
-
-        Dim e2 As Codec.TiffEncoder
-        Dim EConverted As Codec.TiffEncoder
-
-        ' SnapshotCompressionType 0: 1 bit pages get Group 4 and all others get JPEG-in-TIFF. Any
-        ' other value: 1 bit pages get Group 4 and all others get PackBits.
-        If gSettings.SnapshotCompressionType = 0 Then
-            If bReduceTo1Bit = True Then
-                e2 = New TiffEncoder
-                e2.Compression = TiffCompression.Group4FaxEncoding
-                e2.WriteTiled = False
-                e2.StripSize = 32
-
-                Dim td2 As TiffDirectory = New TiffDirectory(Img, e2)
-                t.Images.Add(td2)
+            Dim Img As AtalaImage
+            If LoadDirectlyFromAtala = False Then
+                Img = New AtalaImage(InputFilename)
+                ' Only images loaded from a file are checked for 1 bit depth; images passed in
+                ' directly never take the Group 4 path.
+                If Img.ColorDepth = 1 Then
+                    bReduceTo1Bit = True
+                End If
             Else
-                Dim td As TiffDirectory = New TiffDirectory(Img, encTiff)
-                t.Images.Add(td)
+                Img = AtalaImg
             End If
-        Else
-            If bReduceTo1Bit = True Then
-                EConverted = New TiffEncoder
-                EConverted.Compression = TiffCompression.Group4FaxEncoding
-                EConverted.WriteTiled = False
-                EConverted.StripSize = 32
-                Dim td12 As TiffDirectory = New TiffDirectory(Img, EConverted)
-                t.Images.Add(td12)
+
+            'Erstelle Thumb:  Thumb Breite max 200 Pixel, oder max 200 Pixel bei Hochformatig
+            Dim encTiff As TiffEncoder = New TiffEncoder()
+            Dim tpe As Codec.TiffEncoder
+            tpe = New Codec.TiffEncoder
+            tpe.Compression = TiffCompression.PackBits
+            tpe.Append = False
+            tpe.StripSize = -1
+
+            encTiff.Compression = TiffCompression.JpegCompression
+
+            ' A setting of 0 maps to quality 5; any other value n gives n × 10, for example 7 gives
+            ' quality 70.
+            If gSettings.SnapshotCompression = 0 Then
+                encTiff.JpegQuality = 5
             Else
-                Dim tdPackBits As TiffDirectory = New TiffDirectory(Img, tpe) 'Packbits
-                t.Images.Add(tdPackBits)
+                encTiff.JpegQuality = gSettings.SnapshotCompression * 10
             End If
 
-        End If
+            encTiff.Append = False
+            encTiff.StripSize = 32
+
+            'Aus Seiteninhalt Thumb erstellen
+            Dim EfSize As Size = New Size(200, 200)
+            Dim thfe As New Thumbnail(EfSize)
+            Dim tempImage As AtalaImage = thfe.Create(Img)
+
+            Dim ThumbByteArray() As Byte
+            ThumbByteArray = tempImage.ToByteArray(New Codec.JpegEncoder(30))
+            ' The thumbnail JPEG is stored in the page as a tag with id 0, so a gallery can show it
+            ' without decoding the page. GetThumbImageFromTiffFile reads it back from the page's first
+            ' tag.
+            Dim GalleryThumbTag As TiffTag = New TiffTag(0, ThumbByteArray, Metadata.TiffTagDataType.Byte)
+
+            'Tiff Erstellen
+            Dim t As New TiffFile
+
+            Dim e2 As Codec.TiffEncoder
+            Dim EConverted As Codec.TiffEncoder
+
+            ' SnapshotCompressionType 0: 1 bit pages get Group 4 and all others get JPEG-in-TIFF. Any
+            ' other value: 1 bit pages get Group 4 and all others get PackBits.
+            If gSettings.SnapshotCompressionType = 0 Then
+                If bReduceTo1Bit = True Then
+                    e2 = New TiffEncoder
+                    e2.Compression = TiffCompression.Group4FaxEncoding
+                    e2.WriteTiled = False
+                    e2.StripSize = 32
+
+                    Dim td2 As TiffDirectory = New TiffDirectory(Img, e2)
+                    t.Images.Add(td2)
+                Else
+                    Dim td As TiffDirectory = New TiffDirectory(Img, encTiff)
+                    t.Images.Add(td)
+                End If
+            Else
+                If bReduceTo1Bit = True Then
+                    EConverted = New TiffEncoder
+                    EConverted.Compression = TiffCompression.Group4FaxEncoding
+                    EConverted.WriteTiled = False
+                    EConverted.StripSize = 32
+                    Dim td12 As TiffDirectory = New TiffDirectory(Img, EConverted)
+                    t.Images.Add(td12)
+                Else
+                    Dim tdPackBits As TiffDirectory = New TiffDirectory(Img, tpe) 'Packbits
+                    t.Images.Add(tdPackBits)
+                End If
+
+            End If
 
 
-        t.Images(0).Tags.Add(GalleryThumbTag)
+            t.Images(0).Tags.Add(GalleryThumbTag)
 
-        If System.IO.File.Exists(OutputFilename) Then
-            System.IO.File.Delete(OutputFilename)
-        End If
+            If System.IO.File.Exists(OutputFilename) Then
+                System.IO.File.Delete(OutputFilename)
+            End If
 
-        t.Save(OutputFilename)
+            t.Save(OutputFilename)
 
-        tempImage.Dispose()
-        Img.Dispose()
-        thfe = Nothing
-        encTiff = Nothing
-        tpe = Nothing
+            tempImage.Dispose()
+            Img.Dispose()
+            thfe = Nothing
+            encTiff = Nothing
+            tpe = Nothing
         Finally
             bDoubleProtect = False
         End Try

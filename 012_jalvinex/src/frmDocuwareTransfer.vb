@@ -103,106 +103,106 @@ Public Class frmDocuwareTransfer
         Dim i As Integer
         Dim j As Integer
         Try
-        fileCabinets = serviceClient.GetAvailableFileCabinets(clientSession)
+            fileCabinets = serviceClient.GetAvailableFileCabinets(clientSession)
 
-        ' If several cabinets share the configured DBName, the last one is used.
-        fileCabinet = Nothing
-        For iCabinet As Integer = 0 To fileCabinets.Length - 1
-            If fileCabinets(iCabinet).DBName = fcDBName Then
-                fileCabinet = fileCabinets(iCabinet)
+            ' If several cabinets share the configured DBName, the last one is used.
+            fileCabinet = Nothing
+            For iCabinet As Integer = 0 To fileCabinets.Length - 1
+                If fileCabinets(iCabinet).DBName = fcDBName Then
+                    fileCabinet = fileCabinets(iCabinet)
+                End If
+            Next
+
+
+            If fileCabinet Is Nothing Then
+                MsgBox("Der Aktenschrank " & fcDBName & " wurde nicht gefunden.", MsgBoxStyle.Critical, "Fehler")
+                Exit Sub
             End If
-        Next
+            fcSession = fcClient.Connect(clientSession, fileCabinet)
+
+            Dim MyFields() As Field = fcClient.GetAllFields(fcSession)
+            Dim FieldTrainer As Field = Nothing
+            Dim FieldKurs As Field = Nothing
+            Dim FieldBetreff As Field = Nothing
+            Dim FieldNotiz As Field = Nothing
 
 
-        If fileCabinet Is Nothing Then
-            MsgBox("Der Aktenschrank " & fcDBName & " wurde nicht gefunden.", MsgBoxStyle.Critical, "Fehler")
-            Exit Sub
-        End If
-        fcSession = fcClient.Connect(clientSession, fileCabinet)
+            For iField As Integer = 0 To MyFields.Length - 1
+                ' Each label's Tag holds the database field name read from the ini file at load, so
+                ' the ini must define all four attributes. If two fields share a name, the last one
+                ' wins.
+                If MyFields(iField).DbName = TextBox5.Tag Then
+                    FieldTrainer = MyFields(iField)
+                End If
+                If MyFields(iField).DbName = TextBox6.Tag Then
+                    FieldKurs = MyFields(iField)
+                End If
+                If MyFields(iField).DbName = TextBox7.Tag Then
+                    FieldBetreff = MyFields(iField)
+                End If
+                If MyFields(iField).DbName = TextBox8.Tag Then
+                    FieldNotiz = MyFields(iField)
+                End If
 
-        Dim MyFields() As Field = fcClient.GetAllFields(fcSession)
-        Dim FieldTrainer As Field = Nothing
-        Dim FieldKurs As Field = Nothing
-        Dim FieldBetreff As Field = Nothing
-        Dim FieldNotiz As Field = Nothing
-
-
-        For iField As Integer = 0 To MyFields.Length - 1
-            ' Each label's Tag holds the database field name read from the ini file at load, so
-            ' the ini must define all four attributes. If two fields share a name, the last one
-            ' wins.
-            If MyFields(iField).DbName = TextBox5.Tag Then
-                FieldTrainer = MyFields(iField)
-            End If
-            If MyFields(iField).DbName = TextBox6.Tag Then
-                FieldKurs = MyFields(iField)
-            End If
-            If MyFields(iField).DbName = TextBox7.Tag Then
-                FieldBetreff = MyFields(iField)
-            End If
-            If MyFields(iField).DbName = TextBox8.Tag Then
-                FieldNotiz = MyFields(iField)
-            End If
-
-        Next
+            Next
 
 
-        documentSession = documentClient.OpenNewDocument(fcSession)
+            documentSession = documentClient.OpenNewDocument(fcSession)
 
-        Dim EntryData As New MetaData
+            Dim EntryData As New MetaData
 
-        EntryData.Content = New ArrayOfKeyValueOfFieldstring_SzdRJmwLKeyValueOfFieldstring_SzdRJmwL(3) {}
+            EntryData.Content = New ArrayOfKeyValueOfFieldstring_SzdRJmwLKeyValueOfFieldstring_SzdRJmwL(3) {}
 
-        EntryData.Content(0) = New ArrayOfKeyValueOfFieldstring_SzdRJmwLKeyValueOfFieldstring_SzdRJmwL()
-        EntryData.Content(0).Key = FieldTrainer
-        EntryData.Content(0).Value = TBox_Trainernummer.Text
+            EntryData.Content(0) = New ArrayOfKeyValueOfFieldstring_SzdRJmwLKeyValueOfFieldstring_SzdRJmwL()
+            EntryData.Content(0).Key = FieldTrainer
+            EntryData.Content(0).Value = TBox_Trainernummer.Text
 
-        EntryData.Content(1) = New ArrayOfKeyValueOfFieldstring_SzdRJmwLKeyValueOfFieldstring_SzdRJmwL()
-        EntryData.Content(1).Key = FieldKurs
-        EntryData.Content(1).Value = TBox_Kursnummer.Text
+            EntryData.Content(1) = New ArrayOfKeyValueOfFieldstring_SzdRJmwLKeyValueOfFieldstring_SzdRJmwL()
+            EntryData.Content(1).Key = FieldKurs
+            EntryData.Content(1).Value = TBox_Kursnummer.Text
 
-        EntryData.Content(2) = New ArrayOfKeyValueOfFieldstring_SzdRJmwLKeyValueOfFieldstring_SzdRJmwL()
-        EntryData.Content(2).Key = FieldBetreff
-        EntryData.Content(2).Value = TBox_Betreff.Text
+            EntryData.Content(2) = New ArrayOfKeyValueOfFieldstring_SzdRJmwLKeyValueOfFieldstring_SzdRJmwL()
+            EntryData.Content(2).Key = FieldBetreff
+            EntryData.Content(2).Value = TBox_Betreff.Text
 
-        EntryData.Content(3) = New ArrayOfKeyValueOfFieldstring_SzdRJmwLKeyValueOfFieldstring_SzdRJmwL()
-        EntryData.Content(3).Key = FieldNotiz
-        EntryData.Content(3).Value = TBox_Notiz.Text
+            EntryData.Content(3) = New ArrayOfKeyValueOfFieldstring_SzdRJmwLKeyValueOfFieldstring_SzdRJmwL()
+            EntryData.Content(3).Key = FieldNotiz
+            EntryData.Content(3).Value = TBox_Notiz.Text
 
-        ' Index data is set before any file is added to the new document.
-        documentClient.ModifyMetadata(documentSession, EntryData)
+            ' Index data is set before any file is added to the new document.
+            documentClient.ModifyMetadata(documentSession, EntryData)
 
-        ProgressBar1.Enabled = True
-        ' The folder is read again here, so the count may differ from the one shown at load.
-        MyFiles = My.Computer.FileSystem.GetFiles(ImgFolder)
-        MyFiles = New Global.System.Collections.ObjectModel.ReadOnlyCollection(Of String)(MyFiles.OrderBy(Function(f) f, StringComparer.OrdinalIgnoreCase).ToList())
+            ProgressBar1.Enabled = True
+            ' The folder is read again here, so the count may differ from the one shown at load.
+            MyFiles = My.Computer.FileSystem.GetFiles(ImgFolder)
+            MyFiles = New Global.System.Collections.ObjectModel.ReadOnlyCollection(Of String)(MyFiles.OrderBy(Function(f) f, StringComparer.OrdinalIgnoreCase).ToList())
 
-        i = MyFiles.Count()
-        ProgressBar1.Maximum = i
-        ProgressBar1.Minimum = 0
+            i = MyFiles.Count()
+            ProgressBar1.Maximum = i
+            ProgressBar1.Minimum = 0
 
-        Dim sPath As String
-        For j = 0 To i - 1
-            ' Value runs from 1 to i against Maximum i, so the bar is full once the last file
-            ' starts.
-            ProgressBar1.Value = j + 1
-            Fileinfo.Text = "Datei: " + FileSystem.Dir(MyFiles(j), FileAttribute.Normal)
-            Me.Refresh()
-            ProgressBar1.Refresh()
-            Fileinfo.Refresh()
-            sPath = MyFiles(j)
-            ' j becomes the file's position inside the document, so pages follow the order of
-            ' their file names.
-            fileSession = documentClient.UploadFile(documentSession, j, Path.GetExtension(sPath))
-            UploadFile(fileSession, sPath)
-        Next
-        ProgressBar1.Enabled = False
-        ' Deletion below runs only after Store and CloseDocument return. Any exception earlier
-        ' leaves every local file in place.
-        documentClient.Store(documentSession)
-        documentClient.CloseDocument(documentSession)
-        Fileinfo.Text = i & " Dateien erfolgreich übertragen"
-        Button_Transfer.Enabled = False
+            Dim sPath As String
+            For j = 0 To i - 1
+                ' Value runs from 1 to i against Maximum i, so the bar is full once the last file
+                ' starts.
+                ProgressBar1.Value = j + 1
+                Fileinfo.Text = "Datei: " + FileSystem.Dir(MyFiles(j), FileAttribute.Normal)
+                Me.Refresh()
+                ProgressBar1.Refresh()
+                Fileinfo.Refresh()
+                sPath = MyFiles(j)
+                ' j becomes the file's position inside the document, so pages follow the order of
+                ' their file names.
+                fileSession = documentClient.UploadFile(documentSession, j, Path.GetExtension(sPath))
+                UploadFile(fileSession, sPath)
+            Next
+            ProgressBar1.Enabled = False
+            ' Deletion below runs only after Store and CloseDocument return. Any exception earlier
+            ' leaves every local file in place.
+            documentClient.Store(documentSession)
+            documentClient.CloseDocument(documentSession)
+            Fileinfo.Text = i & " Dateien erfolgreich übertragen"
+            Button_Transfer.Enabled = False
 
         Finally
             If serviceClient IsNot Nothing Then
