@@ -73,7 +73,9 @@ Partial Public Class Form1
         canvasImage.Dispose()
 
         ' Draw image over border
-        InputImage.Draw(OutputImage.GetGraphics, New Rectangle(2, 2, InputImage.Width, InputImage.Height))
+        Using g As Graphics = OutputImage.GetGraphics
+            InputImage.Draw(g, New Rectangle(2, 2, InputImage.Width, InputImage.Height))
+        End Using
     End Sub
 
     Private Sub FolderThumbnailView1_MouseDoubleClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles FileThumb.MouseDoubleClick
@@ -306,37 +308,41 @@ Partial Public Class Form1
         zipOutputStream.SetLevel(5)
         ' 0-9, 9 being the highest level of compression         
 
-        Dim fs As FileStream
+        Dim fs As FileStream = Nothing
         Dim buffer As Byte()
         Dim entry As ZipEntry
         Dim tmp() As String
         Dim filename As String
-        For Each strFilename As String In lstFilenames
-            ' Skips the archive itself should it appear in the list.
-            If strFilename <> ZipFilename Then
-                fs = File.OpenRead(strFilename)
+        Try
+            For Each strFilename As String In lstFilenames
+                ' Skips the archive itself should it appear in the list.
+                If strFilename <> ZipFilename Then
+                    fs = File.OpenRead(strFilename)
 
-                ' Each file is read whole into memory; CInt limits a file to about 2 GB.
-                buffer = New Byte(CInt(fs.Length - 1)) {}
-                fs.Read(buffer, 0, buffer.Length)
+                    ' Each file is read whole into memory; CInt limits a file to about 2 GB.
+                    buffer = New Byte(CInt(fs.Length - 1)) {}
+                    fs.Read(buffer, 0, buffer.Length)
 
-                ' The entry name is the last path segment, so all entries sit at the archive root.
-                tmp = strFilename.Split("\"c)
-                filename = tmp(tmp.Length - 1)
+                    ' The entry name is the last path segment, so all entries sit at the archive root.
+                    tmp = strFilename.Split("\"c)
+                    filename = tmp(tmp.Length - 1)
 
-                entry = New ZipEntry(filename)
+                    entry = New ZipEntry(filename)
 
-                entry.DateTime = DateTime.Now
-                entry.Size = fs.Length
+                    entry.DateTime = DateTime.Now
+                    entry.Size = fs.Length
 
-                zipOutputStream.PutNextEntry(entry)
-                zipOutputStream.Write(buffer, 0, buffer.Length)
-                fs.Close()
-            End If
-        Next
+                    zipOutputStream.PutNextEntry(entry)
+                    zipOutputStream.Write(buffer, 0, buffer.Length)
+                    fs.Close()
+                End If
+            Next
 
-        zipOutputStream.Finish()
-        zipOutputStream.Close()
+            zipOutputStream.Finish()
+        Finally
+            If Not fs Is Nothing Then fs.Close()
+            zipOutputStream.Close()
+        End Try
 
         ' Returns the source list, which the archive path is not added to.
         Return lstFilenames
@@ -357,11 +363,13 @@ Partial Public Class Form1
         Dim session As MAPISession
         emailMessage = New MAPIMessagesClass()
         session = New MAPISessionClass()
+        Dim bSignedOn As Boolean = False
         Try
             session.DownLoadMail = False
             ' False reuses an existing MAPI session instead of opening a new one.
             session.NewSession = False
             session.SignOn()
+            bSignedOn = True
             emailMessage.SessionID = session.SessionID
             emailMessage.Compose()
             emailMessage.RecipDisplayName = strTmpRecipient
@@ -371,9 +379,16 @@ Partial Public Class Form1
             emailMessage.AttachmentPathName = ZipFilePath
             ' True shows the compose dialog, so the user can edit and confirm before sending.
             emailMessage.Send(True)
-            session.SignOff()
         Catch e As Exception
             MsgBox(e.Message)
+        Finally
+            If bSignedOn Then
+                Try
+                    session.SignOff()
+                Catch ex As Exception
+                    MsgBox(ex.Message)
+                End Try
+            End If
         End Try
 
         RefreshThumbnailView(1)

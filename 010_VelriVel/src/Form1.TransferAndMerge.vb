@@ -104,24 +104,34 @@ Partial Public Class Form1
             dlg.Show()
             Me.Cursor = Cursors.WaitCursor
 
-            ' The export progress window lists the pages in the order of the loop below.
-            Dim lstExportFiles As List(Of String) = GetSelectedFilenamesOrAllFilenames()
-            lstExportFiles.Reverse()
-            StartExportProgress(lstExportFiles)
+            Try
 
-            For i = FileThumb.Items.Count - 1 To 0 Step -1
-                If FileThumb.Items(i).Selected Or FileThumb.SelectedItems.Count = 0 Then
-                    strFilenameOnly = GetFilenameOnly(CStr(FileThumb.Items(i).Tag))
-                    strSourceFile = strSourceFolder + "\" + strFilenameOnly
-                    strDestinationFile = strTargetFolder + "\" + strFilenameOnly
+                ' The export progress window lists the pages in the order of the loop below.
+                Dim lstExportFiles As List(Of String) = GetSelectedFilenamesOrAllFilenames()
+                lstExportFiles.Reverse()
+                StartExportProgress(lstExportFiles)
 
-                    Export(strSourceFile, strDestinationFile, iExportMode)
-                    FinishExportProgress(strFilenameOnly)
+                For i = FileThumb.Items.Count - 1 To 0 Step -1
+                    If FileThumb.Items(i).Selected Or FileThumb.SelectedItems.Count = 0 Then
+                        strFilenameOnly = GetFilenameOnly(CStr(FileThumb.Items(i).Tag))
+                        strSourceFile = strSourceFolder + "\" + strFilenameOnly
+                        strDestinationFile = strTargetFolder + "\" + strFilenameOnly
 
-                    dlg.ProgressBar1.Value = dlg.ProgressBar1.Value + 1
-                    dlg.ProgressBar1.Refresh()
-                End If
-            Next i
+                        Export(strSourceFile, strDestinationFile, iExportMode)
+                        FinishExportProgress(strFilenameOnly)
+
+                        dlg.ProgressBar1.Value = dlg.ProgressBar1.Value + 1
+                        dlg.ProgressBar1.Refresh()
+                    End If
+                Next i
+            Catch
+                Me.Cursor = Cursors.Default
+                dlg.Hide()
+                dlg.Close()
+                dlg.Dispose()
+                SwitchCameraActive(True)
+                Throw
+            End Try
 
             Me.Cursor = Cursors.Default
 
@@ -283,97 +293,100 @@ Partial Public Class Form1
         ' *******************************************
 
         Dim img As AtalaImage = New AtalaImage(strInputFilename)
+        Try
 
 
-        ' *******************************************
-        ' * generate thumbnail
-        ' *******************************************
+            ' *******************************************
+            ' * generate thumbnail
+            ' *******************************************
 
-        Dim ThumbSize As New Size(460, 460)
-        ' The thumbnail fits within 460 x 460 pixels.
-        Dim ThumbJob As Atalasoft.Imaging.ImageProcessing.Thumbnail = New Atalasoft.Imaging.ImageProcessing.Thumbnail(ThumbSize)
-        Dim AtalaThumb As Atalasoft.Imaging.AtalaImage = ThumbJob.Create(img)
+            Dim ThumbSize As New Size(460, 460)
+            ' The thumbnail fits within 460 x 460 pixels.
+            Dim ThumbJob As Atalasoft.Imaging.ImageProcessing.Thumbnail = New Atalasoft.Imaging.ImageProcessing.Thumbnail(ThumbSize)
+            Dim AtalaThumb As Atalasoft.Imaging.AtalaImage = ThumbJob.Create(img)
 
-        Using AtalaThumb
-            ' The output is created and truncated here, before the thumbnail work, so a failure
-            ' below leaves an empty file.
-            Using fs As FileStream = New FileStream(strOutputFilename, FileMode.Create, FileAccess.Write)
+            Using AtalaThumb
+                ' The output is created and truncated here, before the thumbnail work, so a failure
+                ' below leaves an empty file.
+                Using fs As FileStream = New FileStream(strOutputFilename, FileMode.Create, FileAccess.Write)
 
-                Dim strThumbFilename As String
+                    Dim strThumbFilename As String
 
-                ' *******************************************
-                ' * create thumbnail
-                ' *******************************************
+                    ' *******************************************
+                    ' * create thumbnail
+                    ' *******************************************
 
-                If bGenerateThumbnail = True Then
-                    ' *****************************************
-                    ' * save small file
-                    ' *****************************************
+                    If bGenerateThumbnail = True Then
+                        ' *****************************************
+                        ' * save small file
+                        ' *****************************************
 
-                    If m_bPageSnapshotMode = True Then
-                        strThumbFilename = m_strPageTempFolder_Thumbs + GetFilenameOnly(strInputFilename)
-                    Else
-                        strThumbFilename = m_strTempFolder_Thumbs + GetFilenameOnly(strInputFilename)
+                        If m_bPageSnapshotMode = True Then
+                            strThumbFilename = m_strPageTempFolder_Thumbs + GetFilenameOnly(strInputFilename)
+                        Else
+                            strThumbFilename = m_strTempFolder_Thumbs + GetFilenameOnly(strInputFilename)
+                        End If
+
+                        AtalaThumb.Save(strThumbFilename, New Atalasoft.Imaging.Codec.JpegEncoder(30), Nothing)
+                        ' The thumbnail JPEG is turned into a TIFF by a nested call with colormode 1
+                        ' and False, so recursion stops after one level; the JPEG is deleted
+                        ' afterwards. The TIFF name is made by replacing ".jpg", so the input name is
+                        ' expected to carry that extension.
+                        SaveToTif(1, strThumbFilename, strThumbFilename.Replace(".jpg", ".tif"), False)
+
+                        Try
+                            File.Delete(strThumbFilename)
+                        Catch ex As Exception
+                        End Try
                     End If
 
-                    AtalaThumb.Save(strThumbFilename, New Atalasoft.Imaging.Codec.JpegEncoder(30), Nothing)
-                    ' The thumbnail JPEG is turned into a TIFF by a nested call with colormode 1
-                    ' and False, so recursion stops after one level; the JPEG is deleted
-                    ' afterwards. The TIFF name is made by replacing ".jpg", so the input name is
-                    ' expected to carry that extension.
-                    SaveToTif(1, strThumbFilename, strThumbFilename.Replace(".jpg", ".tif"), False)
+                    ' *******************************************
+                    ' * create thumbnail bytearray
+                    ' *******************************************
 
-                    Try
-                        File.Delete(strThumbFilename)
-                    Catch ex As Exception
-                    End Try
-                End If
+                    Dim byteThumb() As Byte
+                    byteThumb = AtalaThumb.ToByteArray(New Atalasoft.Imaging.Codec.JpegEncoder(30))
+                    ' The same quality-30 JPEG is stored in the main file as tag 0 of its first
+                    ' directory.
+                    Dim thumbtag As New TiffTag(0, byteThumb, TiffTagDataType.Byte)
 
-                ' *******************************************
-                ' * create thumbnail bytearray
-                ' *******************************************
+                    ' *******************************************
+                    ' * create TIFF file
+                    ' *******************************************
 
-                Dim byteThumb() As Byte
-                byteThumb = AtalaThumb.ToByteArray(New Atalasoft.Imaging.Codec.JpegEncoder(30))
-                ' The same quality-30 JPEG is stored in the main file as tag 0 of its first
-                ' directory.
-                Dim thumbtag As New TiffTag(0, byteThumb, TiffTagDataType.Byte)
+                    Dim tf As New Atalasoft.Imaging.Codec.Tiff.TiffFile
+                    Dim tiffDir As Atalasoft.Imaging.Codec.Tiff.TiffDirectory
 
-                ' *******************************************
-                ' * create TIFF file
-                ' *******************************************
+                    ' Colormodes 1 and 2 use mytf_jpg; every other value uses mytf_tif.
+                    If iColormode = 1 Or iColormode = 2 Then
+                        tiffDir = New Atalasoft.Imaging.Codec.Tiff.TiffDirectory(img, mytf_jpg)
+                    Else
+                        tiffDir = New Atalasoft.Imaging.Codec.Tiff.TiffDirectory(img, mytf_tif)
+                    End If
 
-                Dim tf As New Atalasoft.Imaging.Codec.Tiff.TiffFile
-                Dim tiffDir As Atalasoft.Imaging.Codec.Tiff.TiffDirectory
+                    tf.Images.Add(tiffDir)
+                    tf.Images(0).Tags.Add(thumbtag)
+                    tf.Save(fs)
 
-                ' Colormodes 1 and 2 use mytf_jpg; every other value uses mytf_tif.
-                If iColormode = 1 Or iColormode = 2 Then
-                    tiffDir = New Atalasoft.Imaging.Codec.Tiff.TiffDirectory(img, mytf_jpg)
-                Else
-                    tiffDir = New Atalasoft.Imaging.Codec.Tiff.TiffDirectory(img, mytf_tif)
-                End If
+                    fs.Flush()
+                    fs.Close()
 
-                tf.Images.Add(tiffDir)
-                tf.Images(0).Tags.Add(thumbtag)
-                tf.Save(fs)
+                    tf = Nothing
 
-                fs.Flush()
-                fs.Close()
+                    AtalaThumb.Dispose()
 
-                tf = Nothing
+                    ' *** Free objects
+                    byteThumb = Nothing
+                    ThumbJob = Nothing
 
-                AtalaThumb.Dispose()
-
-                ' *** Free objects
-                byteThumb = Nothing
-                ThumbJob = Nothing
+                End Using
 
             End Using
 
-        End Using
-
-        img.Dispose()
-        img = Nothing
+        Finally
+            img.Dispose()
+            img = Nothing
+        End Try
     End Sub
 
     Private Function GetFilenameOnly(ByVal strFilename As String, Optional ByVal bWithExtension As Boolean = True) As String
@@ -393,11 +406,12 @@ Partial Public Class Form1
                 Exit For
             End If
         Next iTo
+        If iTo <= iFrom Then iTo = strFilename.Length
 
         ' With no backslash, iFrom ends at -1 and the whole string comes back. Without the
-        ' extension, a dot must follow the last backslash. For "C:\scan\page1.tif", iFrom = 7, iTo
-        ' = 13 and the result is "page1". A name with no dot, or with a dot only in a folder name,
-        ' gives a negative length and throws.
+        ' extension, the text after the last dot that follows the last backslash is cut off. For
+        ' "C:\scan\page1.tif", iFrom = 7, iTo = 13 and the result is "page1". A name with no dot, or
+        ' with a dot only in a folder name, comes back whole.
         If bWithExtension = True Then
             Return strFilename.Substring(iFrom + 1)
         Else
@@ -435,7 +449,7 @@ Partial Public Class Form1
         aColNewPageFilenames = CopySelectedImagesToMultipageFolder(aColPageFilenames)
 
         Dim OutputFilename As String = MergeToMultipageTiff(aColNewPageFilenames)
-        ' The merged file is named after the first selected item.
+        ' The merged file is named after the first selected item that gave pages.
         Dim strMultiNewFilename As String = GetFilenameOnly(aColPageFilenames(1))
 
         DeleteMultipageFiles(aColNewPageFilenames)
@@ -487,6 +501,7 @@ Partial Public Class Form1
         Dim strFileName As String
 
         aColNewPageFilenames = New Collection
+        Dim aColCopiedFilenames As New Collection
 
         For Each strFileName In aColPageFilenames
 
@@ -510,9 +525,16 @@ Partial Public Class Form1
                     ' *** Multipage TIFF
                     SplitTiffFile(strSourceFilename, aColNewPageFilenames)
                 End If
+                aColCopiedFilenames.Add(strFileName)
             Catch Ex As Exception
             End Try
 
+        Next
+
+        ' Only files that contributed pages stay in the caller's list of sources.
+        aColPageFilenames.Clear()
+        For Each strFileName In aColCopiedFilenames
+            aColPageFilenames.Add(strFileName)
         Next
         Return aColNewPageFilenames
     End Function
@@ -646,12 +668,13 @@ Partial Public Class Form1
                 objTF = Nothing
                 bFirst = False
             Else
+                Dim fs As System.IO.FileStream = Nothing
                 Try
                     ' *** Open single page
                     objTFOutput.Read(fsStreams(i))
                     objTF = New Atalasoft.Imaging.Codec.Tiff.TiffFile
 
-                    Dim fs As New System.IO.FileStream(OutputFilename, FileMode.Open, FileAccess.ReadWrite)
+                    fs = New System.IO.FileStream(OutputFilename, FileMode.Open, FileAccess.ReadWrite)
                     objTF.Read(fs)
 
                     ' *** Add single page to multipage file
@@ -667,6 +690,7 @@ Partial Public Class Form1
                     System.IO.File.Delete(OutputFilename)
                     System.IO.File.Move(OutputFilename + "test", OutputFilename)
                 Catch ex As Exception
+                    If fs IsNot Nothing Then fs.Close()
                 End Try
             End If
         Next
@@ -701,9 +725,12 @@ Partial Public Class Form1
         ' Opened with the default ReadWrite access, so a read-only or missing file throws here.
         ' CopySelectedImagesToMultipageFolder catches that; DoMerge does not.
         Dim fs As New System.IO.FileStream(strFilename, FileMode.Open)
-        tf.Read(fs)
-        iPageCount = tf.Images.Count
-        fs.Close()
+        Try
+            tf.Read(fs)
+            iPageCount = tf.Images.Count
+        Finally
+            fs.Close()
+        End Try
         tf = Nothing
         fs.Dispose()
         fs = Nothing

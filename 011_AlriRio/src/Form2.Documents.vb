@@ -32,101 +32,106 @@ Partial Public Class Form2
             Threading.Thread.Sleep(100)
         End While
         bDoubleProtect = True
+        Try
 
-        Dim Img As AtalaImage
-        If LoadDirectlyFromAtala = False Then
-            Img = New AtalaImage(InputFilename)
-            ' Only images loaded from a file are checked for 1 bit depth; images passed in
-            ' directly never take the Group 4 path.
-            If Img.ColorDepth = 1 Then
-                bReduceTo1Bit = True
-            End If
-        Else
-            Img = AtalaImg
-        End If
-
-        'Erstelle Thumb:  Thumb Breite max 200 Pixel, oder max 200 Pixel bei Hochformatig
-        Dim encTiff As TiffEncoder = New TiffEncoder()
-        Dim tpe As Codec.TiffEncoder
-        tpe = New Codec.TiffEncoder
-        tpe.Compression = TiffCompression.PackBits
-        tpe.Append = False
-        tpe.StripSize = -1
-
-        encTiff.Compression = TiffCompression.JpegCompression
-
-        ' A setting of 0 maps to quality 5; any other value n gives n × 10, for example 7 gives
-        ' quality 70.
-        If gSettings.SnapshotCompression = 0 Then
-            encTiff.JpegQuality = 5
-        Else
-            encTiff.JpegQuality = gSettings.SnapshotCompression * 10
-        End If
-
-        encTiff.Append = False
-        encTiff.StripSize = 32
-
-        'Aus Seiteninhalt Thumb erstellen
-        Dim EfSize As Size = New Size(200, 200)
-        Dim thfe As New Thumbnail(EfSize)
-        Dim tempImage As AtalaImage = thfe.Create(Img)
-
-        Dim ThumbByteArray() As Byte
-        ThumbByteArray = tempImage.ToByteArray(New Codec.JpegEncoder(30))
-        ' The thumbnail JPEG is stored in the page as a tag with id 0, so a gallery can show it
-        ' without decoding the page. GetThumbImageFromTiffFile reads it back from the page's first
-        ' tag.
-        Dim GalleryThumbTag As TiffTag = New TiffTag(0, ThumbByteArray, Metadata.TiffTagDataType.Byte)
-
-        'Tiff Erstellen
-        Dim t As New TiffFile
-
-        Dim e2 As Codec.TiffEncoder
-        Dim EConverted As Codec.TiffEncoder
-
-        ' SnapshotCompressionType 0: 1 bit pages get Group 4 and all others get JPEG-in-TIFF. Any
-        ' other value: 1 bit pages get Group 4 and all others get PackBits.
-        If gSettings.SnapshotCompressionType = 0 Then
-            If bReduceTo1Bit = True Then
-                e2 = New TiffEncoder
-                e2.Compression = TiffCompression.Group4FaxEncoding
-                e2.WriteTiled = False
-                e2.StripSize = 32
-
-                Dim td2 As TiffDirectory = New TiffDirectory(Img, e2)
-                t.Images.Add(td2)
+            Dim Img As AtalaImage
+            If LoadDirectlyFromAtala = False Then
+                Img = New AtalaImage(InputFilename)
+                ' Only images loaded from a file are checked for 1 bit depth; images passed in
+                ' directly never take the Group 4 path.
+                If Img.ColorDepth = 1 Then
+                    bReduceTo1Bit = True
+                End If
             Else
-                Dim td As TiffDirectory = New TiffDirectory(Img, encTiff)
-                t.Images.Add(td)
+                Img = AtalaImg
             End If
-        Else
-            If bReduceTo1Bit = True Then
-                EConverted = New TiffEncoder
-                EConverted.Compression = TiffCompression.Group4FaxEncoding
-                EConverted.WriteTiled = False
-                EConverted.StripSize = 32
-                Dim td12 As TiffDirectory = New TiffDirectory(Img, EConverted)
-                t.Images.Add(td12)
+
+            'Erstelle Thumb:  Thumb Breite max 200 Pixel, oder max 200 Pixel bei Hochformatig
+            Dim encTiff As TiffEncoder = New TiffEncoder()
+            Dim tpe As Codec.TiffEncoder
+            tpe = New Codec.TiffEncoder
+            tpe.Compression = TiffCompression.PackBits
+            tpe.Append = False
+            tpe.StripSize = -1
+
+            encTiff.Compression = TiffCompression.JpegCompression
+
+            ' A setting of 0 maps to quality 5; any other value n gives n × 10, for example 7 gives
+            ' quality 70.
+            If gSettings.SnapshotCompression = 0 Then
+                encTiff.JpegQuality = 5
             Else
-                Dim tdPackBits As TiffDirectory = New TiffDirectory(Img, tpe) 'Packbits
-                t.Images.Add(tdPackBits)
+                encTiff.JpegQuality = gSettings.SnapshotCompression * 10
             End If
 
-        End If
+            encTiff.Append = False
+            encTiff.StripSize = 32
+
+            'Aus Seiteninhalt Thumb erstellen
+            Dim EfSize As Size = New Size(200, 200)
+            Dim thfe As New Thumbnail(EfSize)
+            Dim tempImage As AtalaImage = thfe.Create(Img)
+
+            Dim ThumbByteArray() As Byte
+            ThumbByteArray = tempImage.ToByteArray(New Codec.JpegEncoder(30))
+            ' The thumbnail JPEG is stored in the page as a tag with id 0, so a gallery can show it
+            ' without decoding the page. GetThumbImageFromTiffFile reads it back from the page's first
+            ' tag.
+            Dim GalleryThumbTag As TiffTag = New TiffTag(0, ThumbByteArray, Metadata.TiffTagDataType.Byte)
+
+            'Tiff Erstellen
+            Dim t As New TiffFile
+
+            Dim e2 As Codec.TiffEncoder
+            Dim EConverted As Codec.TiffEncoder
+
+            ' SnapshotCompressionType 0: 1 bit pages get Group 4 and all others get JPEG-in-TIFF. Any
+            ' other value: 1 bit pages get Group 4 and all others get PackBits.
+            If gSettings.SnapshotCompressionType = 0 Then
+                If bReduceTo1Bit = True Then
+                    e2 = New TiffEncoder
+                    e2.Compression = TiffCompression.Group4FaxEncoding
+                    e2.WriteTiled = False
+                    e2.StripSize = 32
+
+                    Dim td2 As TiffDirectory = New TiffDirectory(Img, e2)
+                    t.Images.Add(td2)
+                Else
+                    Dim td As TiffDirectory = New TiffDirectory(Img, encTiff)
+                    t.Images.Add(td)
+                End If
+            Else
+                If bReduceTo1Bit = True Then
+                    EConverted = New TiffEncoder
+                    EConverted.Compression = TiffCompression.Group4FaxEncoding
+                    EConverted.WriteTiled = False
+                    EConverted.StripSize = 32
+                    Dim td12 As TiffDirectory = New TiffDirectory(Img, EConverted)
+                    t.Images.Add(td12)
+                Else
+                    Dim tdPackBits As TiffDirectory = New TiffDirectory(Img, tpe) 'Packbits
+                    t.Images.Add(tdPackBits)
+                End If
+
+            End If
 
 
-        If System.IO.File.Exists(OutputFilename) Then
-            System.IO.File.Delete(OutputFilename)
-        End If
+            t.Images(0).Tags.Add(GalleryThumbTag)
 
-        t.Save(OutputFilename)
+            If System.IO.File.Exists(OutputFilename) Then
+                System.IO.File.Delete(OutputFilename)
+            End If
 
-        tempImage.Dispose()
-        Img.Dispose()
-        thfe = Nothing
-        encTiff = Nothing
-        tpe = Nothing
-        bDoubleProtect = False
+            t.Save(OutputFilename)
+
+            tempImage.Dispose()
+            Img.Dispose()
+            thfe = Nothing
+            encTiff = Nothing
+            tpe = Nothing
+        Finally
+            bDoubleProtect = False
+        End Try
     End Sub
 
 
@@ -153,9 +158,11 @@ Partial Public Class Form2
         ' reports 0 pages.
         If Ergebnis = False Then Return Nothing
 
-        Dim pages As Integer = TiffFile.GetPageCount(s)
-        s.Close()
-        Return pages
+        Try
+            Return TiffFile.GetPageCount(s)
+        Finally
+            s.Close()
+        End Try
     End Function
 
     ''' <summary>
@@ -172,9 +179,8 @@ Partial Public Class Form2
         Catch ex As Exception
             Return False
         End Try
-        t.Read(s, 0)
-
         Try
+            t.Read(s, 0)
 
             Dim tt As Metadata.TiffTag = t.Images(PageIndex).Tags(0)
             ThumbImage = AtalaImage.FromByteArray(tt.Data, Nothing)
@@ -208,7 +214,9 @@ Partial Public Class Form2
 
         bmpout.Dispose()
         bmp2.Dispose()
-        InputImage.Draw(OutputImage.GetGraphics, New Rectangle(3, 3, InputImage.Width, InputImage.Height))
+        Using g As System.Drawing.Graphics = OutputImage.GetGraphics
+            InputImage.Draw(g, New Rectangle(3, 3, InputImage.Width, InputImage.Height))
+        End Using
 
 
     End Sub
@@ -218,6 +226,7 @@ Partial Public Class Form2
     End Sub
 
     Private Sub Clipboard_Cut(Optional ByVal bCopyToClipboard As Boolean = True)
+        If bCopyToClipboard Then VelmeVia1.Clipboard_Copy(False)
         VelmeVia1.CropSelection()
     End Sub
 
@@ -302,12 +311,13 @@ Partial Public Class Form2
                 Exit For
             End If
         Next
+        If extensionpos <= i Then extensionpos = strFilename.Length
 
 
         If bWithExtension Then
             GetFilenameOnly = strFilename.Substring(i + 1)
         Else
-            ' Without the extension, a dot must follow the last backslash. Example:
+            ' Without the extension, a name with no dot after the last backslash comes back whole. Example:
             ' "C:\a\scan.tiff" gives i = 4 and extensionpos = 9, so Substring(5, 4) returns
             ' "scan".
             GetFilenameOnly = strFilename.Substring(i + 1, extensionpos - i - 1)
@@ -422,12 +432,13 @@ Partial Public Class Form2
                     ' Send(True) shows the mail client's dialog, and SendMail returns True only if
                     ' this returns without an exception.
                     .Send(True)
-                    winMapiSession.SignOff()
                     SendMail = True
                 End With
 
             Catch ex As Exception
                 MsgBox(ex.Message)
+            Finally
+                If winMapiSession.SessionID <> 0 Then winMapiSession.SignOff()
             End Try
 
 
@@ -464,7 +475,7 @@ Partial Public Class Form2
                         ' With an empty g_strFilename this goes through the save dialog in
                         ' SaveFile.
                         SaveFile(g_strFilename)
-                        bAllowNewFile = True
+                        bAllowNewFile = Not VelmeVia1.IsDocumentDirty
                     Case DialogResult.No
                         bAllowNewFile = True
                     Case Else
@@ -684,10 +695,10 @@ Partial Public Class Form2
                 'Change Selected Node in Folderview
                 FolderView1.SelectNode(FolderPath, True, True)
             Else
-                SetArchiveFolder(gSettings.ArchiveFolder)
+                If Not FolderPath.Equals(gSettings.ArchiveFolder) Then SetArchiveFolder(gSettings.ArchiveFolder)
             End If
         Else
-            SetArchiveFolder(gSettings.ArchiveFolder)
+            If Not FolderPath.Equals(gSettings.ArchiveFolder) Then SetArchiveFolder(gSettings.ArchiveFolder)
 
         End If
 

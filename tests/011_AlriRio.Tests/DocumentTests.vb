@@ -67,12 +67,14 @@ Public Class DocumentTests
             Dim top As New Rectangle(0, 0, page.Width, page.Height \ 3)   ' holds the document's black bar
             Assert.True(Darkest(h, top) < 100)
 
-            ' cut: the selection is taken out of the page (left white)
+            ' cut: the selection goes to the clipboard and is taken out of the page (left white)
             h.Viewer.SendKeyCommand(VelmeVia.VelmeVia.KeyCommand.key_ViewerZoomIn)
             Dim workspace As Atalasoft.Imaging.WinControls.WorkspaceViewer = Host.Find(Of Atalasoft.Imaging.WinControls.WorkspaceViewer)(h.Viewer, Function(w) True)
             Host.WaitFor(Function() workspace.Visible AndAlso workspace.Image IsNot Nothing)
             workspace.Selection.Bounds = top
+            Clipboard.Clear()
             h.Part(Of RadButtonElement)("RB_Cut").PerformClick()
+            Assert.True(Clipboard.ContainsImage())
             Assert.True(Darkest(h, top) > 200)
             Assert.Equal(page.Size, PageSize(h))
 
@@ -97,9 +99,26 @@ Public Class DocumentTests
             Host.Answer(AddressOf Host.IsMessageBox, Sub(f) Host.Click(f, "Cancel"))
             h.Form.Close()
             Assert.True(h.Form.Visible)
+            ' Yes, then the save dialog cancelled: the program stays open with the page
+            Host.Answer(AddressOf Host.IsMessageBox, Sub(f)
+                                                         Host.Answer(AddressOf Host.IsSaveDialog, Sub(d) Host.Click(d, "Cancel"))
+                                                         Host.Click(f, "Yes")
+                                                     End Sub)
+            h.Form.Close()
+            Assert.True(h.Form.Visible)
             Assert.True(h.Part(Of Timer)("Timer_SetFormMaxSize").Enabled)
             Host.Scan(h, 1)   ' the snapshot tasks run again
             Assert.Equal(2, h.Viewer.PageCount)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PageConversion_WorksAgainAfterAFileItCouldNotRead()
+        Using h As New Host()
+            Dim strPage As String = Path.Combine(h.Archive, "page.tif")
+            Assert.ThrowsAny(Of Exception)(Sub() h.Call("SaveJPGtoTIF_Atalasoft", Path.Combine(h.Archive, "missing.jpg"), strPage, False, Nothing))
+            Assert.True(Task.Run(Sub() h.Call("SaveJPGtoTIF_Atalasoft", h.Document, strPage, False, Nothing)).Wait(10000))
+            Assert.Equal(1, Host.TiffPages(strPage))
         End Using
     End Sub
 
@@ -143,12 +162,22 @@ Public Class DocumentTests
             Assert.Equal(1, asked)
             Assert.Equal(1, h.Viewer.PageCount)
 
+            ' Yes, then the save dialog cancelled: the unsaved page stays
+            Host.Answer(title, Sub(f)
+                                   asked += 1
+                                   Host.Answer(AddressOf Host.IsSaveDialog, Sub(d) Host.Click(d, "Cancel"))
+                                   Host.Click(f, "Yes")
+                               End Sub)
+            closeDoc.PerformClick()
+            Assert.Equal(2, asked)
+            Assert.Equal(1, h.Viewer.PageCount)
+
             Host.Answer(title, Sub(f)
                                    asked += 1
                                    Host.Click(f, "No")
                                End Sub)
             closeDoc.PerformClick()
-            Assert.Equal(2, asked)
+            Assert.Equal(3, asked)
             Assert.Equal(0, h.Viewer.PageCount)
             Assert.Empty(Directory.GetFiles(h.Archive))
         End Using
