@@ -273,11 +273,11 @@ Partial Public Class Multipage_Viewer
             ' Is Dirty ?
             If m_bDirty Then
                 ' Question 'Save Changes ?
-                Dim bSaveChanges As Boolean = FileMenu_QuestionSave()
-                If m_bSaveQuestionCancelled Then Return result
-                ' FileMenu_QuestionSave is True only for Yes. No skips saving, and an empty
-                ' save-dialog result does too; Cancel keeps the document.
-                If bSaveChanges Then
+                Dim mrSaveChanges As MsgBoxResult = FileMenu_QuestionSave()
+                If mrSaveChanges = MsgBoxResult.Cancel Then Return result
+                ' Only Yes saves. No skips saving, and an empty save-dialog result does too;
+                ' Cancel keeps the document.
+                If mrSaveChanges = MsgBoxResult.Yes Then
                     Dim strSaveFilename As String = Me.FileMenu_SaveDialog(strPredefinedFilename, strPredefinedFolder)
                     If strSaveFilename.Trim().Length > 0 Then
                         ' Save Changes
@@ -306,9 +306,9 @@ Partial Public Class Multipage_Viewer
             ' Is Dirty ?
             If m_bDirty Then
                 ' Question 'Save Changes ?
-                Dim bSaveChanges As Boolean = FileMenu_QuestionSave()
-                If m_bSaveQuestionCancelled Then Return result
-                If bSaveChanges Then
+                Dim mrSaveChanges As MsgBoxResult = FileMenu_QuestionSave()
+                If mrSaveChanges = MsgBoxResult.Cancel Then Return result
+                If mrSaveChanges = MsgBoxResult.Yes Then
                     Dim strSaveFilename As String = FileMenu_SaveDialog(strPredefinedFilename, strPredefinedFolder)
                     If strSaveFilename.Trim().Length > 0 Then
                         ' Save Changes
@@ -410,15 +410,9 @@ Partial Public Class Multipage_Viewer
     Public Sub SetDefaultExtension(strDefaultExtension As String)
         m_strDefaultExtension = strDefaultExtension
     End Sub
-    Private m_bSaveQuestionCancelled As Boolean = False
-    Private Function FileMenu_QuestionSave() As Boolean
-        Dim result As Boolean = False
-        Dim mr As MsgBoxResult = MsgBox(GetLanguage("MPV_QuestionSave_Text", "Do you want to save current document ?"), _
+    Private Function FileMenu_QuestionSave() As MsgBoxResult
+        Return MsgBox(GetLanguage("MPV_QuestionSave_Text", "Do you want to save current document ?"), _
                    MsgBoxStyle.YesNoCancel, Nothing)
-        m_bSaveQuestionCancelled = (mr = MsgBoxResult.Cancel)
-        If mr = MsgBoxResult.Yes Then result = True
-
-        Return result
     End Function
     Private Function SaveFilenameDialog(strDefaultExt As String, strFilter As String, strPrefinedFilename As String, strPredefinedFolder As String) As String
         Dim result As String = ""
