@@ -424,18 +424,13 @@ Public Class clsOCR
                 If img.ColorDepth = 24 Then
                     strImage &= ".jpg"
                     img.Save(strImage, jCodec, Nothing)
-                End If
-
-                If img.ColorDepth = 8 Then
+                ElseIf img.ColorDepth = 8 Then
                     strImage &= ".jpg"
                     img.Save(strImage, jCodec, Nothing)
-                End If
-
-                If img.ColorDepth = 1 Then
+                ElseIf img.ColorDepth = 1 Then
                     strImage &= ".png"
                     img.Save(strImage, pCodec, Nothing)
-                End If
-                If Not (img.ColorDepth = 24 Or img.ColorDepth = 8 Or img.ColorDepth = 1) Then
+                Else
                     strImage &= ".jpg"
                     Using img24 As Atalasoft.Imaging.AtalaImage = img.GetChangedPixelFormat(Atalasoft.Imaging.PixelFormat.Pixel24bppBgr)
                         img24.Save(strImage, jCodec, Nothing)
