@@ -320,12 +320,8 @@ Partial Public Class Multipage_Viewer
                     For Each Filename As String In Directory.GetFiles(GetFolderNameFromFullName(strTiffFilename_Target), "*.jpg").OrderBy(Function(f) f, StringComparer.Ordinal)
                         Dim strSourceFile As String = Filename
                         Dim strTargetFilename As String = GetFolderNameFromFullName(strJPGFilename) & "\" & strFileNameBase
-                        Try
-                            ' A failed copy of a single file ends the export with a message.
-                            File.Copy(strSourceFile, strTargetFilename & String.Format(" [{0:000}].jpg", iPage))
-                        Catch ex As Exception
-                            Throw
-                        End Try
+                        ' A failed copy of a single file ends the export with a message.
+                        File.Copy(strSourceFile, strTargetFilename & String.Format(" [{0:000}].jpg", iPage))
                         iPage += 1
                     Next
                     bSuccessful = True
