@@ -72,26 +72,18 @@ Public Class PageTests
             Assert.Equal({"Rechnung.tif", "Vertrag.tif"}, Velri.Pages())
             Assert.True(File.Exists(Path.Combine(Velri.WorkFolder, "thumbs", "Rechnung.tif")))
 
-            Dim bRefused As Boolean = False
             SelectPages(v, "Rechnung.tif")
-            rename("Vertrag")
-            Velri.Answer("Fehler", Sub(f)
-                                       bRefused = True
-                                       Velri.Press(f)
-                                   End Sub)
-            v.Key(Keys.F2)
-            Assert.True(bRefused)
-            Assert.Equal({"Rechnung.tif", "Vertrag.tif"}, Velri.Pages())
-
-            bRefused = False
-            rename("thumbs/Akte")
-            Velri.Answer("Fehler", Sub(f)
-                                       bRefused = True
-                                       Velri.Press(f)
-                                   End Sub)
-            v.Key(Keys.F2)
-            Assert.True(bRefused)
-            Assert.Equal({"Rechnung.tif", "Vertrag.tif"}, Velri.Pages())
+            For Each strRefused As String In {"Vertrag", "thumbs/Akte"}   ' a taken name, a name with a folder
+                Dim bRefused As Boolean = False
+                rename(strRefused)
+                Velri.Answer("Fehler", Sub(f)
+                                           bRefused = True
+                                           Velri.Press(f)
+                                       End Sub)
+                v.Key(Keys.F2)
+                Assert.True(bRefused)
+                Assert.Equal({"Rechnung.tif", "Vertrag.tif"}, Velri.Pages())
+            Next
         End Using
     End Sub
 
