@@ -511,7 +511,7 @@ Partial Public Class CamControl
         ' The key is opened for writing but not created, so if it is missing nothing is written.
         regKey = Registry.CurrentUser.OpenSubKey("Software\Telratro\sceye5\sceye_ocx", True)
         If Not (regKey Is Nothing) Then
-            regKey.SetValue("CaptureProgress", "0")
+            regKey.SetValue("CaptureProgress", iValue.ToString)
             regKey.Close()
         End If
     End Sub
