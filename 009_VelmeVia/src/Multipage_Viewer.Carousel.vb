@@ -256,16 +256,18 @@ Partial Class Multipage_Viewer
 
     Private Sub DC_RemoveItemByTag(ByVal strTag As String)
         ' Scans backwards from the last page, skipping the trailing dummies. The matching item is
-        ' selected, and that selected item is what gets removed.
+        ' selected, and that selected item is what gets removed; without a match nothing is.
+        Dim bFound As Boolean = False
         For i As Integer = MyRadCarousel.Items.Count - 1 - PageOffset To PageOffset Step -1
             If CarouselGetTag(i) = strTag Then
                 MyRadCarousel.SelectedItem = MyRadCarousel.Items(i)
+                bFound = True
                 Exit For
             End If
         Next
 
         SetAllPagesInvisible()
-        If MyRadCarousel.SelectedItem IsNot Nothing Then
+        If bFound Then
             Dim col As Telerik.WinControls.RadItemCollection
             ' The removal rebuilds the whole list through a copy, the same way the load methods
             ' add items.
