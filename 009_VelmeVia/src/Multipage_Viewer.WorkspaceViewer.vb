@@ -830,10 +830,9 @@ Partial Public Class Multipage_Viewer
             ' page fits the carousel.
             ChangeZoomValue(-1, False)
             UpdateOnZoomChanged()
-            Do While _
+            Do While m_iZoomValue > 2 AndAlso _
                (WorkspaceViewer1.Image.Width * WorkspaceViewer1.Zoom > MyRadCarousel.Width Or _
-                WorkspaceViewer1.Image.Height * WorkspaceViewer1.Zoom > MyRadCarousel.Height) And _
-                m_iZoomValue > 2
+                WorkspaceViewer1.Image.Height * WorkspaceViewer1.Zoom > MyRadCarousel.Height)
                 ChangeZoomValue(-2, False)
                 UpdateOnZoomChanged()
             Loop
@@ -887,15 +886,17 @@ Partial Public Class Multipage_Viewer
 
             ChangeZoomValue(-1, False)
             UpdateOnZoomChanged()
-            Do While (WorkspaceViewer1.Image.Width * WorkspaceViewer1.Zoom > MyRadCarousel.Width) And _
-                  m_iZoomValue > 2
+            Dim bStepped As Boolean = False
+            Do While m_iZoomValue > 2 AndAlso _
+                  (WorkspaceViewer1.Image.Width * WorkspaceViewer1.Zoom > MyRadCarousel.Width)
                 ChangeZoomValue(-2, False)
                 UpdateOnZoomChanged()
+                bStepped = True
             Loop
 
-            ' This undoes the last 2-step. It takes effect at the UpdateOnZoomChanged below,
-            ' because the timer is not started.
-            ChangeZoomValue(+2, False)
+            ' This undoes the last 2-step, if one was taken. It takes effect at the
+            ' UpdateOnZoomChanged below, because the timer is not started.
+            If bStepped Then ChangeZoomValue(+2, False)
         Else
             ChangeZoomValue(+1, False)
             UpdateOnZoomChanged()
@@ -957,15 +958,17 @@ Partial Public Class Multipage_Viewer
 
             ChangeZoomValue(-1, False)
             UpdateOnZoomChanged()
-            Do While WorkspaceViewer1.Image.Height * WorkspaceViewer1.Zoom > MyRadCarousel.Height And _
-                  m_iZoomValue > 2
+            Dim bStepped As Boolean = False
+            Do While m_iZoomValue > 2 AndAlso _
+                  WorkspaceViewer1.Image.Height * WorkspaceViewer1.Zoom > MyRadCarousel.Height
                 ChangeZoomValue(-2, False)
                 UpdateOnZoomChanged()
+                bStepped = True
             Loop
 
-            ' This undoes the last 2-step. It takes effect at the UpdateOnZoomChanged below,
-            ' because the timer is not started.
-            ChangeZoomValue(+2, False)
+            ' This undoes the last 2-step, if one was taken. It takes effect at the
+            ' UpdateOnZoomChanged below, because the timer is not started.
+            If bStepped Then ChangeZoomValue(+2, False)
 
         End If
 
