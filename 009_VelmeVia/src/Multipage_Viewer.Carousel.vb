@@ -131,6 +131,10 @@ Partial Class Multipage_Viewer
             UpdateLabelsAndTrackbar()
         Catch ex As Exception
             Beep()
+            ' The update batch is closed and the carousel shown again; the caller reports the failure.
+            MyRadCarousel.CarouselElement.EndUpdate()
+            MyRadCarousel.Visible = True
+            Throw
         End Try
     End Sub
 
@@ -180,6 +184,9 @@ Partial Class Multipage_Viewer
             UpdateLabelsAndTrackbar()
         Catch ex As Exception
             Beep()
+            ' The update batch is closed and the carousel shown again.
+            MyRadCarousel.CarouselElement.EndUpdate()
+            MyRadCarousel.Visible = True
         End Try
 
         DebugOutput_Carousel("DC_LoadPage 3")
