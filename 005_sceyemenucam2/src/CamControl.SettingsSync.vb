@@ -236,10 +236,14 @@ Partial Public Class CamControl
     Private Sub CamControl_BackColorChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.BackColorChanged
         WriteLog(MethodInfo.GetCurrentMethod.Name)
         ' Features 4000, 4001 and 4002 take the red, green and blue bytes (0 to 255) of the back
-        ' colour. SetMenuWidth sends the same three values under the camera-call lock.
-        AxSC_MVCam11.SetSpecialFeatures(4000, BackColor.R)
-        AxSC_MVCam11.SetSpecialFeatures(4001, BackColor.G)
-        AxSC_MVCam11.SetSpecialFeatures(4002, BackColor.B)
+        ' colour. Before the camera is initialized nothing is sent: SetMenuWidth sends the same
+        ' three values once it is.
+        If m_bCamInitialized = False Then Exit Sub
+        SyncLock m_objSyncLockOCXCall
+            AxSC_MVCam11.SetSpecialFeatures(4000, BackColor.R)
+            AxSC_MVCam11.SetSpecialFeatures(4001, BackColor.G)
+            AxSC_MVCam11.SetSpecialFeatures(4002, BackColor.B)
+        End SyncLock
     End Sub
 
     Private Sub CamControl_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
