@@ -878,8 +878,9 @@ Partial Public Class Form1
             idx1 = strTiffFilename.LastIndexOf("[")
             idx2 = strTiffFilename.LastIndexOf("]")
             ' The cut is made only when "[" comes before the last "]" and sits past index 1, so a
-            ' leading bracket leaves the name whole.
-            If idx1 < idx2 And idx1 > 1 Then
+            ' leading bracket leaves the name whole. It is not made when its first page name is
+            ' taken, e.g. by the pages of "doc [3].tif" split before, so those stay.
+            If idx1 < idx2 And idx1 > 1 AndAlso Not File.Exists(strTiffFilename.Substring(0, idx1 - 1) & "_001.tif") Then
                 ' This cuts the name one character before the last "[" and drops everything after
                 ' it, including the extension. "C:\scan\doc [2].tif" becomes "C:\scan\doc", so its
                 ' pages are "C:\scan\doc_001.tif" and so on. Without brackets the full name is
