@@ -1371,8 +1371,8 @@ Public Class ScreenControl
             If camID = 7750 Then
                 If deviceId >= 12700000 And deviceId <= 12729999 Then
                     ' Menucam portrait mounting
-                    m_BitmapWidth = 1374
-                    m_BitmapHeight = 1832
+                    m_BitmapWidth = 1832
+                    m_BitmapHeight = 1372
                 Else
                     ' Menucam landscape mounting
                     m_BitmapWidth = 1374
