@@ -965,6 +965,7 @@ Partial Public Class Multipage_Viewer
 
         Dim firstpage As Boolean
         firstpage = True
+        Dim bPageMissing As Boolean = False
 
         Dim iCounter As Integer
 
@@ -972,7 +973,7 @@ Partial Public Class Multipage_Viewer
             strkey = acimCopy.Item(iCounter)
             streamsIn(iCounter) = New FileStream(strkey, FileMode.Open, FileAccess.Read, FileShare.Read)
             ' The first file is read whole into tfImage. Later files add only their first
-            ' directory, and a later file that fails to read is skipped.
+            ' directory; a later file that fails to read is reported, and the merge then fails.
             If firstpage Then
                 tfImage.Read(streamsIn(iCounter))
                 firstpage = False
@@ -982,7 +983,9 @@ Partial Public Class Multipage_Viewer
                     tfImage.Images.Add(tfPage.Images(0))
                     tfPage = Nothing
                     tfPage = New TiffFile
-                Catch
+                Catch ex As Exception
+                    RaiseEvent Messages(0, "Can't read tiff file: " & ex.Message)
+                    bPageMissing = True
                 End Try
             End If
 
@@ -1018,7 +1021,7 @@ Partial Public Class Multipage_Viewer
             fstreamOutput = Nothing
             System.GC.Collect()
 
-            bReturn = True
+            bReturn = Not bPageMissing
         Catch ex As Exception
             ' failed
         End Try
