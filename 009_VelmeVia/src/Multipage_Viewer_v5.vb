@@ -301,9 +301,8 @@ Partial Public Class Multipage_Viewer
 
             If DC_GetPageCount() = 1 Then
                 Try
-                    ' This throws if strJPGFilename already exists, because File.Copy does not
-                    ' overwrite.
-                    File.Copy(strTiffFilename_Target, strJPGFilename)
+                    ' An existing strJPGFilename is overwritten; the save dialog has asked first.
+                    File.Copy(strTiffFilename_Target, strJPGFilename, True)
                     bSuccessful = True
                 Catch ex As Exception
                     RaiseEvent Messages(0, "can't copy file: " & ex.Message)
