@@ -439,6 +439,16 @@ Public Class ScreenControl
 
 
     End Sub
+    ''' <summary>
+    ''' Returns the command's result and disposes the image it was made from, unless the command
+    ''' worked on that image in place.
+    ''' </summary>
+    Private Function ApplyAndDispose(ByVal cmd As ImageCommand, ByVal img As AtalaImage) As AtalaImage
+        Dim result As AtalaImage = cmd.Apply(img).Image
+        If result IsNot img Then img.Dispose()
+        Return result
+    End Function
+
     Private Sub RefreshMainWindow()
 
         If m_bExitcontrol Then Exit Sub
@@ -508,24 +518,24 @@ Public Class ScreenControl
         If deviceId >= 12700000 And deviceId <= 12729999 Then
             Dim tmpSize As New System.Drawing.Size(m_BitmapHeight, m_BitmapWidth)
             Dim r As ResampleCommand = New Atalasoft.Imaging.ImageProcessing.ResampleCommand(tmpSize, CType(2, ResampleMethod))
-            atalasaImage1 = AtalaImage.FromBitmap(m_LiveBitmap, False)
-            atalasaImage1 = r.Apply(atalasaImage1).Image
+            atalasaImage1 = ApplyAndDispose(r, AtalaImage.FromBitmap(m_LiveBitmap, False))
             r = Nothing
         Else
             atalasaImage1 = AtalaImage.FromBitmap(m_LiveBitmap, False)
         End If
 
         ' The histogram stretch always runs first. Rotation 1 then turns -90 degrees and rotation
-        ' 2 turns +90. Any value outside 0..2 is shown unrotated.
+        ' 2 turns +90. Any value outside 0..2 is shown unrotated. Each step disposes the image
+        ' it was made from.
         Select Case m_iRotation
             Case 0
-                atalasaImage1 = ip_histogramStretch.Apply(atalasaImage1).Image
+                atalasaImage1 = ApplyAndDispose(ip_histogramStretch, atalasaImage1)
             Case 1
-                atalasaImage1 = ip_rotateLeft.Apply(ip_histogramStretch.Apply(atalasaImage1).Image).Image
+                atalasaImage1 = ApplyAndDispose(ip_rotateLeft, ApplyAndDispose(ip_histogramStretch, atalasaImage1))
             Case 2
-                atalasaImage1 = ip_rotateRight.Apply(ip_histogramStretch.Apply(atalasaImage1).Image).Image
+                atalasaImage1 = ApplyAndDispose(ip_rotateRight, ApplyAndDispose(ip_histogramStretch, atalasaImage1))
             Case Else
-                atalasaImage1 = ip_histogramStretch.Apply(atalasaImage1).Image
+                atalasaImage1 = ApplyAndDispose(ip_histogramStretch, atalasaImage1)
         End Select
 
 
