@@ -35,6 +35,32 @@ Public Class PageTests
     End Sub
 
     <Fact>
+    Public Sub Split_ASecondDocumentOfTheSameName_KeepsThePagesOfTheFirstSplit()
+        Using v As New Velri(bStart:=False)
+            Velri.AddPage("Akte 001.tif")
+            Velri.AddPage("Akte 002.tif", 2)
+            Velri.AddPage("Akte 001 [2 pages].tif", 2)   ' a capture of two pages under the same name
+            v.Start()
+
+            SelectPages(v, "Akte 001.tif", "Akte 002.tif")
+            v.Key(Keys.Z Or Keys.Control)
+            Velri.WaitFor(Function() v.Thumbs().Contains("Akte 001 [3 pages].tif"))
+            SelectPages(v, "Akte 001 [3 pages].tif")
+            v.Member(Of ToolStripMenuItem)("CtxMenu_SplitPages").PerformClick()
+            Velri.WaitFor(Function() Not v.Thumbs().Contains("Akte 001 [3 pages].tif"))
+            Dim firstSplit As String() = {"Akte 001_001.tif", "Akte 001_002.tif", "Akte 001_003.tif"}
+            Dim before As Byte()() = firstSplit.Select(Function(f) File.ReadAllBytes(Path.Combine(Velri.WorkFolder, f))).ToArray()
+
+            SelectPages(v, "Akte 001 [2 pages].tif")
+            v.Member(Of ToolStripMenuItem)("CtxMenu_SplitPages").PerformClick()
+            Velri.WaitFor(Function() Not v.Thumbs().Contains("Akte 001 [2 pages].tif"))
+            Assert.Equal({"Akte 001 [2 pages].tif_001.tif", "Akte 001 [2 pages].tif_002.tif", "Akte 001_001.tif", "Akte 001_002.tif", "Akte 001_003.tif"},
+                         Velri.Pages().OrderBy(Function(f) f, StringComparer.Ordinal))
+            Assert.Equal(before, firstSplit.Select(Function(f) File.ReadAllBytes(Path.Combine(Velri.WorkFolder, f))).ToArray())
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Merge_APageThatCannotBeRead_IsLeftOut_AndKept()
         Using v As New Velri(bStart:=False)
             Velri.AddPage("Akte 001.tif")
