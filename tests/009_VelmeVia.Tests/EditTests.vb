@@ -97,6 +97,19 @@ Public Class EditTests
     End Sub
 
     <Fact>
+    Public Sub SaveFile_WithALaterPageUnreadable_FailsAndKeepsTheDocument()
+        WithViewer(Sub(v)
+                       Dim file = Load(v, 3)
+                       Dim msgs As New List(Of String)
+                       AddHandler v.Messages, Sub(id, m) msgs.Add(m)
+                       IO.File.WriteAllText(Mpv(v).DC_GetPageFilename(1), "not a tiff")
+                       Assert.False(v.SaveFile(file))
+                       Assert.Contains(msgs, Function(m) m.StartsWith("Can't read tiff file"))
+                       Assert.Equal("1100 1200 1300", Widths(file))
+                   End Sub)
+    End Sub
+
+    <Fact>
     Public Sub NewDocument_CancelledAtTheSaveQuestion_KeepsThePages()
         WithViewer(Sub(v)
                        Load(v, 2)

@@ -37,6 +37,10 @@ Public Class ExportTests
                        Dim dir = TempDir()
                        Assert.True(v.DirectlyExportToJPG(Path.Combine(dir, "scan.jpg")))
                        Assert.Equal({"scan.jpg"}, Directory.GetFiles(dir).Select(Function(f) Path.GetFileName(f)).ToArray())
+
+                       ' exporting again to the same name replaces the file
+                       Assert.True(v.DirectlyExportToJPG(Path.Combine(dir, "scan.jpg")))
+                       Assert.Equal({"scan.jpg"}, Directory.GetFiles(dir).Select(Function(f) Path.GetFileName(f)).ToArray())
                    End Sub)
     End Sub
 

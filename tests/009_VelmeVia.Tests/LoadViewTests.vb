@@ -28,6 +28,23 @@ Public Class LoadViewTests
     End Sub
 
     <Fact>
+    Public Sub LoadFile_OfAPageThatCantBeDecoded_FailsAndShowsTheCarousel()
+        WithViewer(Sub(v)
+                       Dim file = MakeTiff(Path.Combine(TempDir(), "damaged.tif"), 1)
+                       ' the page's JPEG data, from after its start marker at 8 up to its end marker, is damaged
+                       Dim data = IO.File.ReadAllBytes(file)
+                       Dim i = 10
+                       Do Until data(i) = &HFF AndAlso data(i + 1) = &HD9
+                           data(i) = 0
+                           i += 1
+                       Loop
+                       IO.File.WriteAllBytes(file, data)
+                       Assert.False(v.LoadFile(file))
+                       Assert.True(Part(Of Control)(v, "MyRadCarousel").Visible)
+                   End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ZoomInAndOut_OpensAndClosesThePageInTheViewer()
         WithViewer(Sub(v)
                        Load(v, 3)
@@ -56,6 +73,55 @@ Public Class LoadViewTests
                        Assert.InRange(wv.Height, carousel.Height \ 2, carousel.Height)
                        Part(Of ToolStripMenuItem)(v, "OverviewToolStripMenuItem").PerformClick()
                        Assert.False(wv.Visible)
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub FitWidthAndHeight_OfAPageTooLarge_ZoomOutUntilItFits()
+        WithViewer(Sub(v)
+                       Load(v, 2)
+                       Dim wv = OpenViewer(v)
+                       Dim carousel = Part(Of Control)(v, "MyRadCarousel")
+                       ' zoom in until the page is wider than the carousel; one level less fits
+                       Do While wv.Image.Width * wv.Zoom <= carousel.Width
+                           Dim z = wv.Zoom
+                           v.SendKeyCommand(VK.key_ViewerZoomIn)
+                           Assert.True(WaitFor(Function() wv.Zoom > z))
+                       Loop
+                       Dim before = wv.Zoom
+                       Part(Of ToolStripMenuItem)(v, "PageWidthToolStripMenuItem").PerformClick()
+                       Assert.True(wv.Zoom < before)
+                       Assert.InRange(wv.Image.Width * wv.Zoom, 0, carousel.Width)
+
+                       Part(Of ToolStripMenuItem)(v, "OverviewToolStripMenuItem").PerformClick()
+                       wv = OpenViewer(v)
+                       Do While wv.Image.Height * wv.Zoom <= carousel.Height
+                           Dim z = wv.Zoom
+                           v.SendKeyCommand(VK.key_ViewerZoomIn)
+                           Assert.True(WaitFor(Function() wv.Zoom > z))
+                       Loop
+                       before = wv.Zoom
+                       Part(Of ToolStripMenuItem)(v, "PageHeightToolStripMenuItem").PerformClick()
+                       Assert.True(wv.Zoom < before)
+                       Assert.InRange(wv.Image.Height * wv.Zoom, 0, carousel.Height)
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub FitCommands_AfterTheWindowShrinksUnderAnOpenPage_DoNotFail()
+        WithViewer(Sub(v)
+                       Load(v, 2)
+                       Dim wv = Part(Of WorkspaceViewer)(v, "WorkspaceViewer1")
+                       For Each item In {"ToolStripMenuItem2", "PageWidthToolStripMenuItem", "PageHeightToolStripMenuItem"}
+                           v.FindForm().Height = 700
+                           Pump(100)
+                           OpenViewer(v)
+                           ' the page open at the first level is now taller than the carousel
+                           v.FindForm().Height = 400
+                           Pump(100)
+                           Part(Of ToolStripMenuItem)(v, item).PerformClick()
+                           Assert.Equal(wv.Image IsNot Nothing, wv.Visible)
+                       Next
                    End Sub)
     End Sub
 
