@@ -147,8 +147,8 @@ Partial Class Multipage_Viewer
         End If
         DebugOutput_Carousel("DC_LoadPage 2")
 
+        Dim col As Telerik.WinControls.RadItemCollection = Nothing
         Try
-            Dim col As Telerik.WinControls.RadItemCollection
             col = New Telerik.WinControls.RadItemCollection(MyRadCarousel.Items)
 
             MyRadCarousel.Visible = False
@@ -184,7 +184,9 @@ Partial Class Multipage_Viewer
             UpdateLabelsAndTrackbar()
         Catch ex As Exception
             Beep()
-            ' The update batch is closed and the carousel shown again.
+            ' The pages taken out are put back, the update batch is closed and the carousel shown
+            ' again.
+            If col IsNot Nothing AndAlso MyRadCarousel.Items.Count = 0 Then MyRadCarousel.Items.AddRange(col)
             MyRadCarousel.CarouselElement.EndUpdate()
             MyRadCarousel.Visible = True
         End Try
