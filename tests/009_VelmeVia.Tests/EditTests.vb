@@ -11,6 +11,9 @@ Public Class EditTests
                        Assert.Equal(3, v.PageCount)
                        Assert.Equal(New Size(1100, 1400), PageSize(v, 2))
                        Assert.True(v.IsDocumentDirty)
+                       ' a page that can't be decoded leaves the pages there
+                       v.AddPage(MakeDamagedTiff(Path.Combine(TempDir(), "damaged.tif")))
+                       Assert.Equal(3, v.PageCount)
                    End Sub)
     End Sub
 

@@ -30,16 +30,7 @@ Public Class LoadViewTests
     <Fact>
     Public Sub LoadFile_OfAPageThatCantBeDecoded_FailsAndShowsTheCarousel()
         WithViewer(Sub(v)
-                       Dim file = MakeTiff(Path.Combine(TempDir(), "damaged.tif"), 1)
-                       ' the page's JPEG data, from after its start marker at 8 up to its end marker, is damaged
-                       Dim data = IO.File.ReadAllBytes(file)
-                       Dim i = 10
-                       Do Until data(i) = &HFF AndAlso data(i + 1) = &HD9
-                           data(i) = 0
-                           i += 1
-                       Loop
-                       IO.File.WriteAllBytes(file, data)
-                       Assert.False(v.LoadFile(file))
+                       Assert.False(v.LoadFile(MakeDamagedTiff(Path.Combine(TempDir(), "damaged.tif"))))
                        Assert.True(Part(Of Control)(v, "MyRadCarousel").Visible)
                    End Sub)
     End Sub

@@ -28,6 +28,18 @@ Friend Module Pages
         Return file
     End Function
 
+    ''' <summary>A one-page TIFF whose JPEG data, from after its start marker at 8 up to its end marker, is damaged.</summary>
+    Function MakeDamagedTiff(file As String) As String
+        Dim data = IO.File.ReadAllBytes(MakeTiff(file, 1))
+        Dim i = 10
+        Do Until data(i) = &HFF AndAlso data(i + 1) = &HD9
+            data(i) = 0
+            i += 1
+        Loop
+        IO.File.WriteAllBytes(file, data)
+        Return file
+    End Function
+
     ''' <summary>The widths of the pages of a TIFF file, as ImageMagick reads them.</summary>
     Function Widths(file As String) As String
         Return Tool("identify", "-format ""%w "" """ & file & """").Trim()
