@@ -131,6 +131,10 @@ Partial Class Multipage_Viewer
             UpdateLabelsAndTrackbar()
         Catch ex As Exception
             Beep()
+            ' The update batch is closed and the carousel shown again; the caller reports the failure.
+            MyRadCarousel.CarouselElement.EndUpdate()
+            MyRadCarousel.Visible = True
+            Throw
         End Try
     End Sub
 
@@ -143,8 +147,8 @@ Partial Class Multipage_Viewer
         End If
         DebugOutput_Carousel("DC_LoadPage 2")
 
+        Dim col As Telerik.WinControls.RadItemCollection = Nothing
         Try
-            Dim col As Telerik.WinControls.RadItemCollection
             col = New Telerik.WinControls.RadItemCollection(MyRadCarousel.Items)
 
             MyRadCarousel.Visible = False
@@ -180,6 +184,11 @@ Partial Class Multipage_Viewer
             UpdateLabelsAndTrackbar()
         Catch ex As Exception
             Beep()
+            ' The pages taken out are put back, the update batch is closed and the carousel shown
+            ' again.
+            If col IsNot Nothing AndAlso MyRadCarousel.Items.Count = 0 Then MyRadCarousel.Items.AddRange(col)
+            MyRadCarousel.CarouselElement.EndUpdate()
+            MyRadCarousel.Visible = True
         End Try
 
         DebugOutput_Carousel("DC_LoadPage 3")
@@ -256,16 +265,18 @@ Partial Class Multipage_Viewer
 
     Private Sub DC_RemoveItemByTag(ByVal strTag As String)
         ' Scans backwards from the last page, skipping the trailing dummies. The matching item is
-        ' selected, and that selected item is what gets removed.
+        ' selected, and that selected item is what gets removed; without a match nothing is.
+        Dim bFound As Boolean = False
         For i As Integer = MyRadCarousel.Items.Count - 1 - PageOffset To PageOffset Step -1
             If CarouselGetTag(i) = strTag Then
                 MyRadCarousel.SelectedItem = MyRadCarousel.Items(i)
+                bFound = True
                 Exit For
             End If
         Next
 
         SetAllPagesInvisible()
-        If MyRadCarousel.SelectedItem IsNot Nothing Then
+        If bFound Then
             Dim col As Telerik.WinControls.RadItemCollection
             ' The removal rebuilds the whole list through a copy, the same way the load methods
             ' add items.

@@ -11,6 +11,9 @@ Public Class EditTests
                        Assert.Equal(3, v.PageCount)
                        Assert.Equal(New Size(1100, 1400), PageSize(v, 2))
                        Assert.True(v.IsDocumentDirty)
+                       ' a page that can't be decoded leaves the pages there
+                       v.AddPage(MakeDamagedTiff(Path.Combine(TempDir(), "damaged.tif")))
+                       Assert.Equal(3, v.PageCount)
                    End Sub)
     End Sub
 
@@ -93,6 +96,19 @@ Public Class EditTests
                        Assert.Equal("1100 1200 1400", Widths(target))
                        Assert.Equal("JPEG", Tool("identify", "-format ""%C"" """ & target & "[2]""").Trim())
                        Assert.False(v.IsDocumentDirty)
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SaveFile_WithALaterPageUnreadable_FailsAndKeepsTheDocument()
+        WithViewer(Sub(v)
+                       Dim file = Load(v, 3)
+                       Dim msgs As New List(Of String)
+                       AddHandler v.Messages, Sub(id, m) msgs.Add(m)
+                       IO.File.WriteAllText(Mpv(v).DC_GetPageFilename(1), "not a tiff")
+                       Assert.False(v.SaveFile(file))
+                       Assert.Contains(msgs, Function(m) m.StartsWith("Can't read tiff file"))
+                       Assert.Equal("1100 1200 1300", Widths(file))
                    End Sub)
     End Sub
 
