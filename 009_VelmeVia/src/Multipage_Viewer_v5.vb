@@ -301,7 +301,7 @@ Partial Public Class Multipage_Viewer
 
             If DC_GetPageCount() = 1 Then
                 Try
-                    ' An existing strJPGFilename is overwritten; the save dialog has asked first.
+                    ' An existing strJPGFilename is overwritten, as the PDF export does.
                     File.Copy(strTiffFilename_Target, strJPGFilename, True)
                     bSuccessful = True
                 Catch ex As Exception
